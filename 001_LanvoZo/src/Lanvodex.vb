@@ -586,7 +586,7 @@ Module Lanvodex
             dataSetCMD.Parameters.AddWithValue("@SiteID", ReadSetting("S"))
             Dim remoteCRC As String = GetRemoteCRC(dataSetCMD)
 
-            If remoteCRC <> My.Application.INI(_settingName, "") Or File.Exists(Application.StartupPath & " \ " & _fileName) Or Not _dataTable Is Nothing Then
+            If remoteCRC <> My.Application.INI(_settingName, "") Or Not File.Exists(Application.StartupPath & "\" & _fileName & If(_encrypt, "E", "")) Or _dataTable Is Nothing Then
                 'Do we need to download?
                 Dim remoteDataSet As DataSet = GetRemoteDataset(dataSetCMD)
                 dataSetCMD.Dispose()

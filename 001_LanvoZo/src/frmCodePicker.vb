@@ -7,7 +7,7 @@ Public Class frmCodePicker
     ''' Returns the chosen type ID, the TO BE DETERMINED marker GUID, or Nothing after Cancel.
     ''' Closing by any other route leaves returnGuid untouched.
     ''' </summary>
-    Public Function ShowDialog(owner As Form, _ChangeMode As Boolean)
+    Public Overloads Function ShowDialog(owner As Form, _ChangeMode As Boolean)
         ChangeMode = _ChangeMode
         TextBoxSearch.Focus()
         ' Load repeats this check, so the button is shown whichever path runs first.

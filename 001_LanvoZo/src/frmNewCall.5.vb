@@ -156,6 +156,8 @@ Partial Public Class frmNewCall
     Public Sub vdClick(sender As Object, e As EventArgs)
         Try
             Dim dialog As New dialogVehicleAnswers
+            Dim response As String = dialog.ShowDialog(Me, CType(sender, Button).AccessibleDescription, CStr(CType(sender, Button).Tag))
+            If response <> "" Then CType(sender, Button).AccessibleDescription = response
 
         Catch ex As Exception
 

@@ -12,7 +12,6 @@ Imports GMap.NET.WindowsForms.Markers
 Imports Microsoft.Reporting.WinForms
 Imports System.Management
 Imports System.Threading.Thread
-Imports System.Data.SqlClient.SqlDataReader
 Imports LogicFunctions
 Imports Mindscape.Raygun4Net
 

@@ -307,7 +307,7 @@ Partial Public Class frmStatusMap
 
         Dim fileReader As String
         fileReader = System.IO.File.ReadAllText(_path)
-        Return CryptoZ.Decrypt(fileReader, "YOUR_ENCRYPTION_KEY")
+        Return CryptoZ.Decrypt(fileReader, "ENCRYPTION_KEY_PLACEHOLDER")
     End Function
 
     ''' <summary>

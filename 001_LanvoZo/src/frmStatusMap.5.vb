@@ -474,7 +474,7 @@ Partial Public Class frmStatusMap
 
     Private Sub ButtonChat_Click(sender As Object, e As EventArgs) Handles ButtonChat.Click
         Try
-            Dim S2 As New frmWebDetailChromium
+            Dim S2 As New frmWebDetail
             S2.Text = "SeldaVelPulse Chat"
             Dim td, pd As String
 
@@ -490,9 +490,10 @@ Partial Public Class frmStatusMap
             pd = HttpUtility.UrlEncode(My.Application.INI("DispatchDescription", ""))
 
             Dim url As String = SharedFunctions.ReadSetting("U").ToString.Replace("gTour", "gTour2")
-            ' The Chromium form takes its address through Tag rather than a Navigate call. The
-            ' description goes as loc.
+            ' frmWebDetail loads the chat page from its title on Reload; the Tag only keeps this
+            ' address. The description goes as loc.
             S2.Tag = String.Format("https://chat.example/cometchat/pulse-sso.php?sid={1}&uid={2}&desktop=1&loc={3}", url, SharedFunctions.ReadSetting("S").ToString, td, pd)
+            S2.RefreshToolStripMenuItem.PerformClick()
             S2.Show(Me)
             ButtonChat.Enabled = False
         Catch ex As Exception

@@ -1,0 +1,3 @@
+Public Class frmDeviceDetail
+
+End Class
