@@ -1,0 +1,4 @@
+SELECT Clients_ReportCreation.ID, Clients_ReportCreation.Filename, Clients_ReportCreation.FriendlyName
+FROM Clients_ReportCreation
+WHERE Clients_ReportCreation.ClientID = @ClientID
+ORDER BY Clients_ReportCreation.FriendlyName
