@@ -215,6 +215,10 @@ End Class
 Public Class TransparentToolstrip
     Inherits ToolStrip
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get
             ' WS_EX_TRANSPARENT = 0x20 &H20 (32)

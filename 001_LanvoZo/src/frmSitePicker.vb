@@ -1,0 +1,60 @@
+''' <summary>
+''' Lists the sites of the activated account; OK stores the chosen site's settings as the sync does,
+''' makes the site's centre the dispatch point, and opens the status map.
+''' </summary>
+Public Class frmSitePicker
+
+    Private Sub frmSitePicker_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Try
+            Dim command As SqlClient.SqlCommand = New SqlClient.SqlCommand(My.Resources.sqlSites, Nothing)
+            command.Parameters.AddWithValue("@ActivationToken", CInt(SharedFunctions.ReadSetting("AT")))
+            command.Parameters.AddWithValue("@ClientName", SharedFunctions.ReadSetting("CN"))
+            Dim ds As DataSet = Lanvodex.GetRemoteDataset(command)
+            command.Dispose()
+            ListSites.DisplayMember = "SiteDescription"
+            ListSites.DataSource = ds.Tables(0)
+        Catch ex As Exception
+            MsgBox("The account's sites could not be loaded!", vbCritical, "SeldaVelPulse")
+        End Try
+    End Sub
+
+    Private Sub OK_Click(sender As Object, e As EventArgs) Handles OK.Click
+        If ListSites.SelectedItem Is Nothing Then
+            MsgBox("Choose a site!", vbExclamation, "SeldaVelPulse")
+            Return
+        End If
+        Dim row As DataRow = CType(ListSites.SelectedItem, DataRowView).Row
+        My.Application.INI("SiteCenterLong") = row("SiteCenterLong").ToString
+        My.Application.INI("SiteCenterLat") = row("SiteCenterLat").ToString
+        My.Application.INI("GeoFenceLatitude") = row("GeoFenceLatitude").ToString
+        My.Application.INI("GeoFenceLongitude") = row("GeoFenceLongitude").ToString
+        My.Application.INI("GeoFenceWidthLongitude") = row("GeoFenceWidthLongitude").ToString
+        My.Application.INI("GeoFenceHeightLatitude") = row("GeoFenceHeightLatitude").ToString
+        My.Application.INI("SiteZoomLevel") = row("SiteZoomLevel").ToString
+        My.Application.INI("JoinedName") = row("JoinedName").ToString
+        My.Application.INI("DisableDST") = row("DisableDST").ToString
+        My.Application.INI("TimeZone") = row("TimeZone").ToString
+        My.Application.INI("EnableDispatcher") = CStr(IIf(row("EnableDispatching") = "0", False, True))
+        My.Application.INI("SiteCity") = row("Site_City").ToString
+        My.Application.INI("SiteState") = row("Site_State").ToString
+        My.Application.INI("SiteZip") = row("Site_Zip").ToString
+        My.Application.INI("SiteAddress1") = row("Site_Address1").ToString
+        My.Application.INI("SiteDescription") = row("SiteDescription").ToString
+        My.Application.INI("BaseMap") = row("BaseMap").ToString
+        SharedFunctions.WriteSetting(row("id").ToString(), "S")
+        My.Application.INI("SN") = row("SiteDescription").ToString
+        My.Application.INI("AllowCustomerGeocoding") = row("AllowCustomerGeocoding").ToString
+        My.Application.INI("DispatchLatitude") = row("SiteCenterLat").ToString
+        My.Application.INI("DispatchLongitude") = row("SiteCenterLong").ToString
+        My.Application.INI("DispatchDescription") = row("SiteDescription").ToString
+        My.Application.INI.Save()
+
+        Me.Close()
+        My.Application.ShowStatusMap()
+    End Sub
+
+    Private Sub Cancel_Click(sender As Object, e As EventArgs) Handles Cancel.Click
+        Application.Exit()
+    End Sub
+
+End Class

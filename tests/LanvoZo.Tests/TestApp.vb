@@ -1,0 +1,98 @@
+Imports System.Diagnostics
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports Mono.Data.Sqlite
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' What the app's tests share: the dispatch service stand-in on a free loopback port over a fresh SQLite file, the
+''' settings as a successful activation leaves them, and a clean program folder. Under vstest the program's folder
+''' (Application.StartupPath) is the test host's, so its settings and cache files are reset there.
+''' </summary>
+Public Module TestApp
+
+    Private _service As Process
+    Public Property DatabaseFile As String
+    Public Property ServiceUrl As String
+
+    Public ReadOnly CacheFiles As String() = {"LanvoZo.ini", "reportbinaries.xml", "users.xml", "codes.xml", "mapcodes.xml", "geozones.xml", "dwellings.xml", "dwellings.xmlE", "inspections.xml", "milestones.xml", "reportcreation.xml", "userrights.xml", "outdoormarkers.xml", "callers.xml", "recentcalls.xml", "recentcallsstatus.xml"}
+
+    Public ReadOnly Property INI As IniSettings
+        Get
+            Return Global.LanvoZo.My.MyProject.Application.INI
+        End Get
+    End Property
+
+    ''' <summary>Starts a new service over a new database (with the shipped sample data when asked) and resets the program.</summary>
+    Public Sub Start(Optional ByVal sample As Boolean = True)
+        [Stop]()
+        DatabaseFile = Path.Combine(Path.GetTempPath(), "lanvozo-" & Guid.NewGuid.ToString("N") & ".db")
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
+        listener.Stop()
+        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DispatchService.exe")
+        _service = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}""{3}", exe, port, DatabaseFile, If(sample, " --sample", ""))) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        _service.StandardOutput.ReadLine()
+        ServiceUrl = String.Format("http://127.0.0.1:{0}/gTour/", port)
+        ResetProgram()
+    End Sub
+
+    Public Sub [Stop]()
+        If _service IsNot Nothing AndAlso Not _service.HasExited Then _service.Kill()
+        _service = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Empties the program's folder of its settings and caches, forgets the settings in memory and the map's Shared
+    ''' tables, and writes the settings a successful activation of the sample account leaves.
+    ''' </summary>
+    Public Sub ResetProgram()
+        For Each name In CacheFiles
+            File.Delete(Path.Combine(Application.StartupPath, name))
+        Next
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LanvoZo.defaults.ini"), Path.Combine(Application.StartupPath, "LanvoZo.defaults.ini"), True)
+        GetType(IniSettings).GetField("_values", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(INI, Nothing)
+        For Each field In GetType(frmStatusMap).GetFields(BindingFlags.Public Or BindingFlags.Static)
+            If field.FieldType Is GetType(DataTable) Then field.SetValue(Nothing, Nothing)
+        Next
+        SharedFunctions.WriteSetting("True", "A")
+        SharedFunctions.WriteSetting(ServiceUrl, "U")
+        SharedFunctions.WriteSetting("Sample Client", "CN")
+        SharedFunctions.WriteSetting("1", "C")
+        SharedFunctions.WriteSetting("1234", "AT")
+        INI.Save()
+    End Sub
+
+    ''' <summary>Runs SQL straight on the service's database (test data).</summary>
+    Public Function Sql(ByVal text As String) As Integer
+        Using connection As New SqliteConnection("Data Source=" & DatabaseFile & ";Version=3")
+            connection.Open()
+            Using command As New SqliteCommand(text, connection)
+                Return command.ExecuteNonQuery()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Reads one value straight from the service's database.</summary>
+    Public Function Scalar(ByVal text As String) As Object
+        Using connection As New SqliteConnection("Data Source=" & DatabaseFile & ";Version=3")
+            connection.Open()
+            Using command As New SqliteCommand(text, connection)
+                Return command.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Lets queued window messages and timers run for a while.</summary>
+    Public Sub Pump(Optional ByVal milliseconds As Integer = 300)
+        Dim until As Date = Now.AddMilliseconds(milliseconds)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop While Now < until
+    End Sub
+
+End Module
