@@ -1,3 +1,5 @@
+Imports System.Reflection
+
 Public Class StartTests
 
     <Fact>
@@ -10,5 +12,85 @@ Public Class StartTests
         Assert.Equal("x", New IniSettings(Path.Combine(Application.StartupPath, "LanvoZo.ini"), "").Item("Missing"))
         Assert.Equal("1234", SharedFunctions.ReadSetting("AT"))
     End Sub
+
+    <Fact>
+    Public Sub StartShowsTheActivationUntilActivatedAndItChecksItsFieldsAndIsRefused()
+        TestApp.Start(sample:=False)
+        SharedFunctions.WriteSetting("False", "A")
+        Dim activation As frmActivation = StartProgram()
+        Try
+            Assert.True(activation.Visible)
+            Assert.Empty(Application.OpenForms.OfType(Of frmSitePicker))
+            Assert.Equal("Account Name is missing!", ClickAnswering(activation.OK))
+            activation.accountNameTextbox.Text = "Sample Client"
+            Assert.Equal("Account License # is missing!", ClickAnswering(activation.OK))
+            activation.passwordTextBox.Text = "1234"
+            Assert.Equal("Account Activation Failure!", ClickAnswering(activation.OK))
+            Assert.True(activation.Visible)
+            Assert.Empty(Application.OpenForms.OfType(Of frmSitePicker))
+            Assert.Equal("False", SharedFunctions.ReadSetting("A"))
+        Finally
+            activation.Dispose()
+            frmActivation.allowshowdisplay = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StartWhenActivatedShowsTheSitePickerWhoseOkStoresTheSiteAndOpensTheMap()
+        TestApp.Start()
+        Dim activation As Form = StartProgram()
+        Dim picker As frmSitePicker = Application.OpenForms.OfType(Of frmSitePicker).Single
+        Assert.False(activation.Visible)
+        Assert.True(picker.Visible)
+        Assert.Equal(1, picker.ListSites.Items.Count)
+        Assert.Equal("Sample Village", picker.ListSites.GetItemText(picker.ListSites.Items(0)))
+
+        picker.OK.PerformClick()
+        Dim map As frmStatusMap = Global.LanvoZo.My.MyProject.Forms.frmStatusMap
+        Try
+            Assert.True(picker.IsDisposed)
+            Assert.True(activation.IsDisposed)
+            Assert.True(map.Visible)
+            Assert.Contains("Sample Village", map.Text)
+            Assert.Equal(40.0015, map.GMapControl1.Position.Lat, 6)
+        Finally
+            map.Dispose()
+        End Try
+        Dim expected As New Dictionary(Of String, String) From {
+            {"SiteCenterLat", "40.0015"}, {"SiteCenterLong", "-75.0025"}, {"SiteZoomLevel", "17"}, {"GeoFenceLatitude", "40.005"},
+            {"GeoFenceLongitude", "-75.006"}, {"GeoFenceWidthLongitude", "0.007"}, {"GeoFenceHeightLatitude", "0.006"}, {"TimeZone", "-4"},
+            {"DispatchLatitude", "40.0015"}, {"DispatchLongitude", "-75.0025"}, {"DispatchDescription", "Sample Village"}}
+        For Each pair In expected
+            Assert.Equal(pair.Key & "=" & pair.Value, pair.Key & "=" & TestApp.INI(pair.Key))
+        Next
+        Assert.Equal("10", SharedFunctions.ReadSetting("S"))
+    End Sub
+
+    ''' <summary>Starts the program as the framework does: My.Application creates its main form, which is then shown.</summary>
+    Private Function StartProgram() As Form
+        Dim app As Object = Global.LanvoZo.My.MyProject.Application
+        frmActivation.allowshowdisplay = False
+        app.GetType.GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, Nothing)
+        Dim mainForm As Form = app.GetType.GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(app)
+        mainForm.Show()
+        TestApp.Pump()
+        Return mainForm
+    End Function
+
+    ''' <summary>Clicks the button, answers the message box it shows from a timer, and gives that message's text.</summary>
+    Private Function ClickAnswering(ByVal button As Button) As String
+        Dim text As String = Nothing
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       Dim box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm")
+                                       If box Is Nothing Then Return
+                                       text = box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
+                                       box.Close()
+                                   End Sub
+            timer.Start()
+            button.PerformClick()
+        End Using
+        Return text
+    End Function
 
 End Class

@@ -17,6 +17,10 @@ Public Module TestApp
     Public Property DatabaseFile As String
     Public Property ServiceUrl As String
 
+    Sub New()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() [Stop]()
+    End Sub
+
     Public ReadOnly CacheFiles As String() = {"LanvoZo.ini", "reportbinaries.xml", "users.xml", "codes.xml", "mapcodes.xml", "geozones.xml", "dwellings.xml", "dwellings.xmlE", "inspections.xml", "milestones.xml", "reportcreation.xml", "userrights.xml", "outdoormarkers.xml", "callers.xml", "recentcalls.xml", "recentcallsstatus.xml"}
 
     Public ReadOnly Property INI As IniSettings
@@ -43,6 +47,7 @@ Public Module TestApp
     Public Sub [Stop]()
         If _service IsNot Nothing AndAlso Not _service.HasExited Then _service.Kill()
         _service = Nothing
+        If DatabaseFile IsNot Nothing Then File.Delete(DatabaseFile)
     End Sub
 
     ''' <summary>
@@ -50,9 +55,10 @@ Public Module TestApp
     ''' tables, and writes the settings a successful activation of the sample account leaves.
     ''' </summary>
     Public Sub ResetProgram()
-        For Each name In CacheFiles
+        For Each name In CacheFiles.Concat(Directory.GetFiles(Application.StartupPath, "pending*.xml").Select(AddressOf Path.GetFileName))
             File.Delete(Path.Combine(Application.StartupPath, name))
         Next
+        If Global.LanvoZo.My.MyProject.Application._raygunClient Is Nothing Then Global.LanvoZo.My.MyProject.Application._raygunClient = New Mindscape.Raygun4Net.RaygunClient
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LanvoZo.defaults.ini"), Path.Combine(Application.StartupPath, "LanvoZo.defaults.ini"), True)
         GetType(IniSettings).GetField("_values", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(INI, Nothing)
         For Each field In GetType(frmStatusMap).GetFields(BindingFlags.Public Or BindingFlags.Static)
