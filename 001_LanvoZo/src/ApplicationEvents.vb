@@ -6,7 +6,7 @@ Namespace My
 
         Public Property ServerClock As Date
 
-        Public ReadOnly Property INI As New IniSettings(IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "LanvoZo.ini"), IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "LanvoZo.defaults.ini"))
+        Public Shared ReadOnly Property INI As New IniSettings(IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "LanvoZo.ini"), IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "LanvoZo.defaults.ini"))
 
         ''' <summary>
         ''' frmActivation is the main form and stays hidden unless allowshowdisplay is set: it shows

@@ -95,13 +95,13 @@ Partial Public Class frmStatusMap
                             If lastcacheMarkers.Rows.Find(row("UserID"))("Latitude") <> row("Latitude") And lastcacheMarkers.Rows.Find(row("UserID"))("Longitude") <> row("Longitude") Then
                                 usrMovement = CDbl(row("SpeedMPH")).ToString("0") & "MPH"
                                 userMovementColour = Color.Lime
-                                If row("SpeedMPH") >= My.Application.INI("SpeedYellow", "") Then
+                                If row("SpeedMPH") >= My.Application.INI("SpeedYellow", "17") Then
                                     userMovementColour = Color.Yellow
                                 End If
                                 ' Red is tested after yellow so it wins when both thresholds are
                                 ' met. SpeedRed needs to be at least SpeedYellow for yellow to
                                 ' appear.
-                                If row("SpeedMPH") >= My.Application.INI("SpeedRed", "") Then
+                                If row("SpeedMPH") >= My.Application.INI("SpeedRed", "27") Then
                                     userMovementColour = Color.Pink
                                 End If
                             End If
@@ -318,6 +318,7 @@ Partial Public Class frmStatusMap
             xmlReader.XmlResolver = Nothing
             Dim ds As New DataSet
             ds.ReadXml(xmlReader)
+            xmlReader.Close()
 
             If ds.Tables.Count = 1 Then
                 If cacheMarkers IsNot Nothing Then
@@ -349,6 +350,7 @@ Partial Public Class frmStatusMap
             xmlReader.XmlResolver = Nothing
             Dim ds As New DataSet
             ds.ReadXml(xmlReader)
+            xmlReader.Close()
 
             If ds.Tables.Count = 1 Then
                 ' Any failure leaves the previous hazards in place instead of clearing them.
@@ -447,6 +449,7 @@ Partial Public Class frmStatusMap
             xmlReader.XmlResolver = Nothing
             Dim ds As New DataSet
             ds.ReadXml(xmlReader)
+            xmlReader.Close()
 
             If ds.Tables.Count = 1 Then
                 If ds.Tables(0).Rows.Count > 0 Then
