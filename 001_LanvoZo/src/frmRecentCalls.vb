@@ -107,7 +107,7 @@ Public Class frmRecentCalls
             End If
 
 
-            If frmStatusMap.cachedRecentCalls IsNot Nothing Then dgvRecentCalls.DataSource = lastDTRecentCalls
+            dgvRecentCalls.AutoGenerateColumns = False
             dgvRecentCalls.Columns.Clear()
 
             Dim textColumn = New DataGridViewTextBoxCell()
@@ -208,9 +208,14 @@ Public Class frmRecentCalls
                 dgvRecentCalls.Columns(9).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCellsExceptHeader
             End If
 
+            ' Mono binds only the columns that exist when the source is set.
+            If frmStatusMap.cachedRecentCalls IsNot Nothing Then dgvRecentCalls.DataSource = lastDTRecentCalls
+
             For ii = 0 To dgvRecentCalls.Columns.Count - 1
                 dgvRecentCalls.Columns(ii).SortMode = DataGridViewColumnSortMode.NotSortable
                 dgvRecentCalls.Columns(ii).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                ' Mono sizes a column to its cells only when the mode is set, here before the rows.
+                If dgvRecentCalls.Columns(ii).AutoSizeMode > DataGridViewAutoSizeColumnMode.None And dgvRecentCalls.Columns(ii).AutoSizeMode <> DataGridViewAutoSizeColumnMode.Fill Then dgvRecentCalls.AutoResizeColumn(ii, dgvRecentCalls.Columns(ii).AutoSizeMode)
             Next
 
             ' The selection is cleared after every rebuild, and lastCellClick is reset only when a
@@ -224,6 +229,9 @@ Public Class frmRecentCalls
             ' columns fits. The RowTemplate height is 40.
             For ii = 0 To dgvRecentCalls.Rows.Count - 1
                 dgvRecentCalls.AutoResizeRow(ii)
+                ' Mono's preferred height is the text's alone; its cells draw a line only when the
+                ' borders and the 3-px text margin fit as well.
+                dgvRecentCalls.Rows(ii).Height += 5
             Next
 
         Catch ex As Exception
@@ -665,7 +673,8 @@ Public Class frmRecentCalls
         End Try
     End Sub
 
-    Private Sub dgvRecentCalls_CellContentDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRecentCalls.CellContentDoubleClick
+    ' Mono never raises CellContentDoubleClick, so a double-click anywhere in a cell edits.
+    Private Sub dgvRecentCalls_CellContentDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRecentCalls.CellDoubleClick
         Try
             Debug.WriteLine("touch")
             My.Application.INI("LastInteraction", "") = Now

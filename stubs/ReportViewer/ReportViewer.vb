@@ -83,7 +83,7 @@ Namespace Microsoft.Reporting.WinForms
             _pageSettings = pageSettings
         End Sub
 
-        ''' <summary>Lists the report file's name, the parameters and each data source's rows, then raises RenderingComplete.</summary>
+        ''' <summary>Lists the report file's name, the parameters and each data source's rows, then raises RenderingComplete (twice in print layout).</summary>
         Public Sub RefreshReport()
             Dim lines As New List(Of String) From {"Report: " & IO.Path.GetFileName(LocalReport.ReportPath), ""}
             For Each p As ReportParameter In LocalReport.Parameters
@@ -100,11 +100,14 @@ Namespace Microsoft.Reporting.WinForms
                 Next
             Next
             _text.Text = String.Join(Environment.NewLine, lines)
-            If IsHandleCreated Then
-                BeginInvoke(New MethodInvoker(Sub() RaiseEvent RenderingComplete(Me, New RenderingCompleteEventArgs)))
-            Else
-                RaiseEvent RenderingComplete(Me, New RenderingCompleteEventArgs)
-            End If
+            ' The report renders once, and in print layout once more for its pages.
+            For render = 1 To If(Me.DisplayMode = Microsoft.Reporting.WinForms.DisplayMode.PrintLayout, 2, 1)
+                If IsHandleCreated Then
+                    BeginInvoke(New MethodInvoker(Sub() RaiseEvent RenderingComplete(Me, New RenderingCompleteEventArgs)))
+                Else
+                    RaiseEvent RenderingComplete(Me, New RenderingCompleteEventArgs)
+                End If
+            Next
         End Sub
 
         Public Function PrintDialog() As DialogResult
