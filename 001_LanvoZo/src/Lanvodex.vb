@@ -597,7 +597,7 @@ Module Lanvodex
                     End If
                     _dataTable = remoteDataSet.Tables(0)
 
-                    _dataTable.WriteXml(Application.StartupPath & "\" & _fileName)
+                    _dataTable.WriteXml(Application.StartupPath & "\" & _fileName, XmlWriteMode.WriteSchema)
 
                     If _encrypt Then
                         Using sw As StreamWriter = New StreamWriter(Application.StartupPath & "\" & _fileName & "E")

@@ -311,9 +311,10 @@ Partial Public Class frmStatusMap
     End Function
 
     ''' <summary>
-    ''' Closing the map closes the activation form and ends the whole application.
+    ''' Closing the map saves the settings, closes the activation form and ends the whole application.
     ''' </summary>
     Private Sub frmStatusMap_Close(sender As Object, e As EventArgs) Handles Me.FormClosed
+        My.Application.INI.Save()
         frmActivation.Close()
         Application.Exit()
     End Sub

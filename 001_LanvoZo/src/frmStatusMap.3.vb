@@ -44,6 +44,7 @@ Partial Public Class frmStatusMap
                 BackgroundWorker1.RunWorkerAsync()
             End If
 
+            Dim myLastData As DataTable = lastcacheMarkers
             ' Exits before Overlays.Clear, so the map keeps its last picture until the first
             ' device fetch lands.
             If cacheMarkers IsNot Nothing Then
@@ -84,15 +85,15 @@ Partial Public Class frmStatusMap
                 For Each row As DataRow In myData.Rows
                     Dim usrMovement As String = "IDLE"
                     Dim userMovementColour As Color = Color.White
-                    If lastcacheMarkers IsNot Nothing Then
+                    If myLastData IsNot Nothing Then
                         Try
-                            Debug.Print(lastcacheMarkers.Rows.Find(row("UserID"))("Username"))
+                            Debug.Print(myLastData.Rows.Find(row("UserID"))("Username"))
                             ' A device counts as moving only when both latitude and longitude
                             ' differ from the previous fetch. Rows.Find relies on the UserID
                             ' primary key set in GetDevices. A user missing from the previous
                             ' fetch makes Find return Nothing, which throws here and leaves the
                             ' row IDLE and white.
-                            If lastcacheMarkers.Rows.Find(row("UserID"))("Latitude") <> row("Latitude") And lastcacheMarkers.Rows.Find(row("UserID"))("Longitude") <> row("Longitude") Then
+                            If myLastData.Rows.Find(row("UserID"))("Latitude") <> row("Latitude") And myLastData.Rows.Find(row("UserID"))("Longitude") <> row("Longitude") Then
                                 usrMovement = CDbl(row("SpeedMPH")).ToString("0") & "MPH"
                                 userMovementColour = Color.Lime
                                 If row("SpeedMPH") >= My.Application.INI("SpeedYellow", "17") Then

@@ -299,7 +299,7 @@ Partial Public Class frmStatusMap
                 For Each r As GMap.NET.WindowsForms.GMapPolygon In topOverlay.Polygons
 
                     ' Array to hold polygon coords
-                    Dim PointFLst(300) As PointF
+                    Dim PointFLst(r.LocalPoints.Count - 1) As PointF
 
                     ' Counter for points
                     Dim x As Integer = 0
