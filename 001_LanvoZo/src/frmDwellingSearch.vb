@@ -232,7 +232,7 @@ Public Class frmDwellingSearch
             If ListDwellingResults.Items.Count < 1 Then
                 Exit Sub
             End If
-            If ListDwellingResults.GetItemText(0) = "No Results" Then
+            If ListDwellingResults.GetItemText(ListDwellingResults.Items(0)) = "No Results Found" Then
                 Exit Sub
             End If
             ' The owner must be a frmNewCall. Any other owner makes this assignment throw, and the
@@ -404,7 +404,7 @@ Public Class frmDwellingSearch
             If ListDwellingResults.Items.Count < 1 Then
                 Exit Sub
             End If
-            If ListDwellingResults.GetItemText(0) = "No Results" Then
+            If ListDwellingResults.GetItemText(ListDwellingResults.Items(0)) = "No Results Found" Then
                 Exit Sub
             End If
             Dim selectedRow As DataRowView = CType(ListDwellingResults.SelectedItem, DataRowView)

@@ -22,6 +22,8 @@ Partial Public Class frmNewCall
         Try
 
             Me.Icon = My.Resources.plus
+            Me.LabelCTime.Text = "Call Created:  " & My.Application.ServerClock.ToShortDateString & " " & My.Application.ServerClock.ToLongTimeString
+            Me.LabelCTime.Tag = My.Application.ServerClock
 
             Me.EditMode = False
             Me.CallID = 0

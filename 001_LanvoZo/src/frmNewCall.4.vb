@@ -237,6 +237,16 @@ Partial Public Class frmNewCall
 						For Each I As String In arr
 							cboList.Items.Add(I)
 						Next
+						If dtCurrentInspection IsNot Nothing Then
+							For Each drcodes1 As DataRow In dtCurrentInspection.Rows
+								If panel.Tag.ToString = drcodes1("QuestionID").ToString Then
+									For Each I As String In drcodes1("ResponseText").ToString.Split(","c)
+										If cboList.Items.Contains(I.Trim) Then cboList.SetItemChecked(cboList.Items.IndexOf(I.Trim), True)
+									Next
+									Exit For
+								End If
+							Next
+						End If
 
 						panel.Size = New System.Drawing.Size(316, 106)
 						panel.Controls.Add(cboList)
@@ -370,8 +380,7 @@ Partial Public Class frmNewCall
 							dpTimeTaken.MinDate = ourLocalTime
 							dpTimeTaken.MaxDate = ourLocalTime
 							dpTimeTaken.Visible = True
-							' This Tag holds the server clock at load time, not the authored time.
-							dpTimeTaken.Tag = ReturnDTAsREALUniversalTime(My.Application.ServerClock)
+							dpTimeTaken.Tag = drcodes1("AuthoredDate")
 							lblTimeStamp.Visible = True
 							' frmStatusMap must be in OpenForms. Otherwise DirectCast yields
 							' Nothing, the call throws, and the refresh stops here.

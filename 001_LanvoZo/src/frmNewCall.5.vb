@@ -57,7 +57,7 @@ Partial Public Class frmNewCall
                             Case GetType(CheckedListBox).Name
                                 ' Each item adds a leading comma, so items A and B give ",A,B";
                                 ' only the empty check uses this.
-                                For Each itm As String In CType(qst.Controls(0), CheckedListBox).SelectedItems
+                                For Each itm As String In CType(qst.Controls(0), CheckedListBox).CheckedItems
                                     result = result + "," + itm
                                 Next
                             Case GetType(Button).Name
@@ -116,7 +116,7 @@ Partial Public Class frmNewCall
                             ' validation treats it as unanswered.
                             result = CType(qst.Controls(0), NumericUpDown).Value.ToString
                         Case GetType(CheckedListBox).Name
-                            For Each itm As String In CType(qst.Controls(0), CheckedListBox).SelectedItems
+                            For Each itm As String In CType(qst.Controls(0), CheckedListBox).CheckedItems
                                 ' Items A and B give ", A, B", with a leading separator.
                                 result = result + ", " + itm
                             Next
@@ -182,7 +182,7 @@ Partial Public Class frmNewCall
                     Dim value As DateTime = DateTime.MinValue
                     ' A disabled Now button is the only sign that a milestone was stamped.
                     If CType(mst.Controls(1), Button).Enabled = False Then
-                        value = CType(mst.Controls(0), DateTimePicker).Value
+                        value = CType(mst.Controls(0), DateTimePicker).Tag
                     End If
                     If value <> DateTime.MinValue Then
                         ' The dispatcher label Tag must hold a Guid string; a blank one throws and

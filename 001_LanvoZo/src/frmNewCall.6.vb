@@ -376,10 +376,10 @@ Partial Public Class frmNewCall
 
                 Else
                     e.DataRepeaterItem.Controls(Me.LabelDistance.Name).Text = "N/A"
+                    If TypeOf Me.DestinationLabel.Tag Is PointLatLng Then e.DataRepeaterItem.Controls(Me.LabelDistance.Name).Text = GetDistance(New Guid(e.DataRepeaterItem.Tag.ToString), Me.DestinationLabel.Tag)
 
 
-                    ' This looks up a dwelling ID. In map-point mode Tag is a point, so no row
-                    ' matches and the label stays "N/A".
+                    ' This looks up a dwelling ID.
                     For Each dr As DataRow In frmStatusMap.cachedDwellings.Rows
                         If dr("ID").ToString = Me.DestinationLabel.Tag.ToString Then
                             e.DataRepeaterItem.Controls(Me.LabelDistance.Name).Text = GetDistance(New Guid(e.DataRepeaterItem.Tag.ToString), New PointLatLng(dr("Latitude"), dr("Longitude")))

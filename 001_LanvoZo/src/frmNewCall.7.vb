@@ -450,6 +450,7 @@ Partial Public Class frmNewCall
 
                 ' The list position lines up with the repeater control index, because distances
                 ' were added in control order.
+                DataRepeaterAvailableOfficers.CurrentItemIndex = indexWithLowest
                 PictureFace_DoubleClick(CType(DataRepeaterAvailableOfficers.Controls(indexWithLowest).Controls("LabelInstructions"), Label), Nothing)
 
 
@@ -482,7 +483,7 @@ Partial Public Class frmNewCall
                 ' The comment box opens with "N/A" filled in.
                 Dim myInputBox As String = InputBox("Closing Comments:", , "N/A")
                 Me.TopMost = True
-                If myInputBox IsNot Nothing Then
+                If myInputBox <> "" Then
                     sqlCMD.Parameters.AddWithValue("@ClosingComments", myInputBox)
                 Else
                     Exit Sub

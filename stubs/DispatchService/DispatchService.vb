@@ -86,7 +86,7 @@ Module DispatchService
             Case "returnclock.aspx"
                 Dim clock As New DataTable("Table")
                 clock.Columns.Add("Status", GetType(Integer))
-                clock.Columns.Add("ServerClock", GetType(DateTime)).DateTimeMode = DataSetDateTime.Unspecified
+                clock.Columns.Add("ServerClock", GetType(DateTime)).DateTimeMode = DataSetDateTime.UnspecifiedLocal
                 clock.Rows.Add(1, DateTime.Now)
                 Return TableXml(clock)
         End Select
@@ -202,7 +202,7 @@ Module DispatchService
                     name = reader.GetName(i) & number
                 End While
                 Dim column As DataColumn = table.Columns.Add(name, columnType)
-                If columnType Is GetType(DateTime) Then column.DateTimeMode = DataSetDateTime.Unspecified
+                If columnType Is GetType(DateTime) Then column.DateTimeMode = DataSetDateTime.Utc
             Next
 
             For Each values As Object() In rows
