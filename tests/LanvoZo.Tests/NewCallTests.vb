@@ -1,66 +1,20 @@
-Imports System.Reflection
 Imports GMap.NET
 
 ''' <summary>
 ''' frmNewCall as the map opens it (site picker, map, Dana Reyes signed on) against the sample data: dwellings 1001 "12
 ''' Oak St" (the Smiths, warning "Beware of dog"), 1002 "14 Oak St" (Ann Jones, out of town), codes 10-33 Alarm
 ''' Activation (seven questions, two milestones), 10-52 Medical Assist (map code) and 10-99 Unlock Door, units 1-3 (3 off).
-''' Modal windows are taken in turn by a timer (see Modal).
 ''' </summary>
 Public Class NewCallTests
-    Implements IDisposable
+    Inherits WindowTests
 
-    Private Const Dana As String = "d1000000-0000-0000-0000-000000000001"
-    Private Const Sam As String = "d1000000-0000-0000-0000-000000000002"
     Private Const Alarm As String = "c0000000-0000-0000-0000-000000000002"
     Private ReadOnly Map As frmStatusMap
 
     Public Sub New()
         TestApp.Start()
-        Dim picker As New frmSitePicker
-        picker.Show()
-        TestApp.Pump()
-        picker.OK.PerformClick()
-        TestApp.Pump()
-        Map = Global.LanvoZo.My.MyProject.Forms.frmStatusMap
-        TestApp.INI("LastDispatcherID") = Dana
-        TestApp.INI("LastDispatcherName") = "Dana Reyes"
-    End Sub
-
-    ''' <summary>
-    ''' Runs act while a timer takes each modal window it opens: a message box has its text noted and gets reply, any
-    ''' other window goes to the next of steps, run after the tick so that the step may open windows of its own.
-    ''' </summary>
-    Private Function Modal(ByVal act As Action, ByVal reply As DialogResult, ByVal ParamArray steps As Action(Of Form)()) As String()
-        Dim texts As New List(Of String)
-        Dim taken As New List(Of Form)
-        Dim queue As New Queue(Of Action(Of Form))(steps)
-        Using timer As New Timer With {.Interval = 100}
-            AddHandler timer.Tick, Sub()
-                                       Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso Not taken.Contains(f))
-                                       If box Is Nothing Then Return
-                                       taken.Add(box)
-                                       Dim message As FieldInfo = box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                       If message IsNot Nothing Then
-                                           texts.Add(CStr(message.GetValue(box)))
-                                           box.DialogResult = reply
-                                       Else
-                                           Dim [step] As Action(Of Form) = queue.Dequeue()
-                                           box.BeginInvoke(Sub() [step](box))
-                                       End If
-                                   End Sub
-            timer.Start()
-            act()
-        End Using
-        Return texts.ToArray
-    End Function
-
-    Private Shared Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
-        target.GetType.GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {e})
-    End Sub
-
-    Private Shared Sub Key(ByVal target As Control, ByVal keyData As Keys)
-        Raise(target, "OnKeyDown", New KeyEventArgs(keyData))
+        Map = TestApp.ShowMap()
+        TestApp.SignOn()
     End Sub
 
     ''' <summary>Types texts into the window's text boxes in order and OKs it.</summary>
@@ -102,7 +56,7 @@ Public Class NewCallTests
 
     ''' <summary>F-key search of the dwelling, then its code, as a dispatcher picks them.</summary>
     Private Sub PickDwelling(ByVal form As frmNewCall, ByVal fKey As Keys, ByVal text As String, ByVal code As String)
-        Modal(Sub() Key(form, fKey), DialogResult.OK, Sub(f) SearchAndSelect(f, text), Sub(f) PickCode(f, code))
+        Answering(Sub() Key(form, fKey), steps:={Sub(f) SearchAndSelect(f, text), Sub(f) PickCode(f, code)})
     End Sub
 
     Private Shared Function Questions(ByVal form As frmNewCall) As Control()
@@ -142,7 +96,7 @@ Public Class NewCallTests
     Public Sub DwellingSearchFindsByEachModeAndOnlyBeepsAtEmptyText()
         Dim form As frmNewCall = NewCall()
         Dim found As New List(Of String)
-        Modal(Sub() Key(form, Keys.F3), DialogResult.OK,
+        Answering(Sub() Key(form, Keys.F3), steps:={
               Sub(f)
                   Dim search As frmDwellingSearch = CType(f, frmDwellingSearch)
                   For Each query In {(Keys.F3, ""), (Keys.F3, "%7"), (Keys.F3, "B"), (Keys.F1, "smi"), (Keys.F2, "1 oa"), (Keys.F4, "A-14"), (Keys.F5, "corner"), (Keys.F4, "zzz")}
@@ -153,7 +107,7 @@ Public Class NewCallTests
                   Next
                   search.ButtonSelect.PerformClick()
                   Key(search, Keys.Escape)
-              End Sub)
+              End Sub})
         Assert.Equal({"", "", "14 Oak St (B)", "Smith, John (12 Oak St (7))", "12 Oak St (7)|14 Oak St (B)", "14 Oak St (B)", "12 Oak St (7)", "No Results Found"}, found)
         Assert.Equal("No Destination Set", form.DestinationLabel.Text)
         Assert.Empty(Application.OpenForms.OfType(Of frmDwellingSearch))
@@ -163,7 +117,7 @@ Public Class NewCallTests
     Public Sub SelectedDwellingFillsTheCallThenItsPickerFindsCodesByDescriptionOrCode()
         Dim form As frmNewCall = NewCall()
         Dim picked As New List(Of String)
-        Modal(Sub() Key(form, Keys.F1), DialogResult.OK,
+        Answering(Sub() Key(form, Keys.F1), steps:={
               Sub(f) SearchAndSelect(f, "smi"),
               Sub(f)
                   Dim picker As frmCodePicker = CType(f, frmCodePicker)
@@ -174,7 +128,7 @@ Public Class NewCallTests
                       picked.Add(picker.ComboBoxCodes.GetItemText(picker.ComboBoxCodes.SelectedItem))
                   Next
                   picker.ButtonSelect.PerformClick()
-              End Sub)
+              End Sub})
         Assert.Equal({"10-99 - Unlock Door", "10-33 - Alarm Activation"}, picked)
         Assert.Equal({"12 Oak St", "1001"}, {form.DestinationLabel.Text, form.DestinationLabel.Tag.ToString})
         Assert.Equal({"Smith, John", "Smith, Mary", "Front Desk", "Security Office"}, form.TextCaller.Items.Cast(Of String))
@@ -189,13 +143,13 @@ Public Class NewCallTests
     Public Sub CodePickerCancelKeepsTheSearchOpenAndLetOfficerDecideSetsNoCode()
         TestApp.INI("DispatchAllowNoCaseTypes") = "True"
         Dim form As frmNewCall = NewCall()
-        Modal(Sub() Key(form, Keys.F1), DialogResult.OK,
+        Answering(Sub() Key(form, Keys.F1), steps:={
               Sub(f)
                   SearchAndSelect(f, "smi")
                   CType(f, frmDwellingSearch).ButtonSelect.PerformClick()
               End Sub,
               Sub(f) CType(f, frmCodePicker).ButtonCancel.PerformClick(),
-              Sub(f) CType(f, frmCodePicker).ButtonLetOfficerDecide.PerformClick())
+              Sub(f) CType(f, frmCodePicker).ButtonLetOfficerDecide.PerformClick()})
         Assert.Equal({"TO BE DETERMINED", "88888888-8888-8888-8888-888888888888"}, {form.LabelCallCode.Text, form.LabelCallCode.Tag.ToString})
         Assert.Equal({"Front Desk", "Security Office"}, form.TextCaller.Items.Cast(Of String))
         Assert.Empty(Application.OpenForms.OfType(Of frmDwellingSearch))
@@ -215,15 +169,15 @@ Public Class NewCallTests
         Assert.Equal({"Arrived On Scene", "Cleared"}, form.FlowLayoutPanelMilestones.Controls.Cast(Of Control).Select(Function(m) m.Controls(2).Text))
 
         Dim save As Action = AddressOf form.ButtonSave.PerformClick
-        Assert.Equal({"Milestone Event:   Arrived On Scene Is REQUIRED before saving Call"}, Modal(save, DialogResult.OK))
+        Assert.Equal({"Milestone Event:   Arrived On Scene Is REQUIRED before saving Call"}, Answering(save))
         CType(Milestone(form, 0).Controls(1), Button).PerformClick()
         Assert.Equal({True, False}, {Milestone(form, 0).Controls(0).Visible, Milestone(form, 0).Controls(1).Enabled})
         Assert.Equal("Dana Reyes / Sample Village", Milestone(form, 0).Controls(3).Text)
-        Assert.Equal({"Question Alarm zone Is REQUIRED before saving Call"}, Modal(save, DialogResult.OK))
+        Assert.Equal({"Question Alarm zone Is REQUIRED before saving Call"}, Answering(save))
         inputs(0).Text = "Zone 4"
-        Assert.Equal({"Question Alarm company notified? Is REQUIRED before saving Call"}, Modal(save, DialogResult.OK))
+        Assert.Equal({"Question Alarm company notified? Is REQUIRED before saving Call"}, Answering(save))
         CType(inputs(1), ComboBox).SelectedIndex = 0
-        Assert.Equal({"You need to select a dwelling/unit"}, Modal(save, DialogResult.OK))
+        Assert.Equal({"You need to select a dwelling/unit"}, Answering(save))
     End Sub
 
     <Fact>
@@ -236,14 +190,14 @@ Public Class NewCallTests
         CType(inputs(2), NumericUpDown).Value = 2
         CType(inputs(4), CheckedListBox).SetItemChecked(0, True)
         CType(inputs(4), CheckedListBox).SetItemChecked(2, True)
-        Modal(AddressOf CType(inputs(5), Button).PerformClick, DialogResult.OK, Sub(f) Answer(f, "Tom Key", "555-0199", "Neighbor"))
-        Modal(AddressOf CType(inputs(6), Button).PerformClick, DialogResult.OK, Sub(f) f.Close())
+        Answering(AddressOf CType(inputs(5), Button).PerformClick, steps:={Sub(f) Answer(f, "Tom Key", "555-0199", "Neighbor")})
+        Answering(AddressOf CType(inputs(6), Button).PerformClick, steps:={Sub(f) f.Close()})
         Assert.Equal({"Tom Key~555-0199~Neighbor", ""}, {inputs(5).AccessibleDescription, inputs(6).AccessibleDescription})
         CType(Milestone(form, 0).Controls(1), Button).PerformClick()
         Dim stamp As String = "Arrived On Scene|" & CDate(Milestone(form, 0).Controls(0).Tag).ToString("yyyy-MM-dd HH:mm:ss") & "|" & Dana
         ClickUnit(form, 1)
         form.TextNotes.Text = "Panel beeping"
-        Assert.Empty(Modal(AddressOf form.ButtonSave.PerformClick, DialogResult.OK))
+        Assert.Empty(Answering(AddressOf form.ButtonSave.PerformClick))
         Assert.True(form.IsDisposed)
 
         Const answers As String = "SELECT group_concat(ResponseText, '|') FROM Logs_InspectionsFromDispatches_Details WHERE InspectionID IN (SELECT ID FROM Logs_InspectionsFromDispatches WHERE LinkID = 3)"
@@ -259,7 +213,7 @@ Public Class NewCallTests
         Assert.Equal({"False", "Dana Reyes/Dispatch"}, {Milestone(edit, 0).Controls(1).Enabled.ToString, Milestone(edit, 0).Controls(3).Text})
         Assert.Equal({"Pat Nguyen"}, Assigned(edit))
         edit.TextNotes.Text = "Panel reset"
-        Assert.Empty(Modal(AddressOf edit.ButtonSave.PerformClick, DialogResult.OK))
+        Assert.Empty(Answering(AddressOf edit.ButtonSave.PerformClick))
         Assert.True(edit.IsDisposed)
         Assert.Equal("Panel reset", TestApp.Scalar("SELECT Notes FROM Sites_Dispatch_Calls WHERE ID = 3"))
         Assert.Equal("Zone 4|Yes|2|, Front, Garage|Tom Key~555-0199~Neighbor", TestApp.Scalar(answers))
@@ -294,36 +248,36 @@ Public Class NewCallTests
     <Fact>
     Public Sub PickNearestTakesTheClosestUnitOnlyWhileNobodyIsAssigned()
         Dim form As frmNewCall = NewCall()
-        Assert.Equal({"Destination must be selected in order to use this function!"}, Modal(AddressOf form.Button8.PerformClick, DialogResult.OK))
+        Assert.Equal({"Destination must be selected in order to use this function!"}, Answering(AddressOf form.Button8.PerformClick))
         PickDwelling(form, Keys.F2, "14", "10-99")
         Key(form, Keys.F9)
         Assert.Equal({"Unit 1"}, Assigned(form))
         Assert.Equal({"Unit 2|PN|625.7ft", "Unit 3||"}, Units(form))
-        Assert.Equal({"Assigned officers must not already be set in order to use this function!"}, Modal(AddressOf form.Button8.PerformClick, DialogResult.OK))
+        Assert.Equal({"Assigned officers must not already be set in order to use this function!"}, Answering(AddressOf form.Button8.PerformClick))
     End Sub
 
     <Fact>
     Public Sub PointOnMapTakesThePickersPlaceAndAMappedCode()
         TestApp.INI("DispatchAllowNoCaseTypes") = "True"
         Dim form As frmNewCall = NewCall()
-        Modal(Sub() Key(form, Keys.F5), DialogResult.OK, Sub(f) CType(f, dialogCoordinatePicker).ButtonCancel.PerformClick())
+        Answering(Sub() Key(form, Keys.F5), steps:={Sub(f) CType(f, dialogCoordinatePicker).ButtonCancel.PerformClick()})
         Assert.Equal("No Destination Set", form.DestinationLabel.Text)
 
         Dim seen As New List(Of String)
-        Modal(Sub() Key(form, Keys.F5), DialogResult.OK,
+        Answering(Sub() Key(form, Keys.F5), steps:={
               Sub(f)
                   Dim picker As dialogCoordinatePicker = CType(f, dialogCoordinatePicker)
                   seen.AddRange(picker.ListBox1.Items.Cast(Of Object).Select(Function(i) picker.ListBox1.GetItemText(i)))
                   picker.ListBox1.SelectedIndex = 1
                   Raise(picker.ListBox1, "OnDoubleClick", EventArgs.Empty)
                   picker.ButtonSetLocation.PerformClick()
-              End Sub)
+              End Sub})
         Assert.Equal({"Kiddie Pool", "North Pool"}, seen)
         Assert.Equal({"Mapped Location", "North Pool"}, {form.DestinationLabel.Text, form.TextNotes.Text})
         Assert.Equal(New PointLatLng(40.0025, -75.0025), form.DestinationLabel.Tag)
 
         seen.Clear()
-        Modal(Sub() Key(form, Keys.F10), DialogResult.OK,
+        Answering(Sub() Key(form, Keys.F10), steps:={
               Sub(f)
                   Dim picker As frmCodePickerForMapped = CType(f, frmCodePickerForMapped)
                   seen.AddRange(picker.ComboBoxCodes.Items.Cast(Of Object).Select(Function(i) picker.ComboBoxCodes.GetItemText(i)))
@@ -331,7 +285,7 @@ Public Class NewCallTests
                   picker.TextBoxSearch.Text = "10-5"
                   Key(picker.TextBoxSearch, Keys.Enter)
                   Key(picker.ComboBoxCodes, Keys.Enter)
-              End Sub)
+              End Sub})
         Assert.Equal({"10-52 - Medical Assist", "True"}, seen)
         Assert.Equal("Medical Assist", form.LabelCallCode.Text)
         Assert.Equal({"Front Desk", "Security Office"}, form.TextCaller.Items.Cast(Of String))
@@ -339,7 +293,7 @@ Public Class NewCallTests
         ClickUnit(form, 0)
         Assert.Equal({"Unit 2|PN|419.2ft", "Unit 3||"}, Units(form))
         CType(Milestone(form, 0).Controls(1), Button).PerformClick()
-        Assert.Empty(Modal(AddressOf form.ButtonSave.PerformClick, DialogResult.OK))
+        Assert.Empty(Answering(AddressOf form.ButtonSave.PerformClick))
         Assert.Equal("22222222-2222-2222-2222-222222222222|40.0025|-75.0025||North Pool", TestApp.Scalar("SELECT CallTypeID || '|' || Latitude || '|' || Longitude || '|' || IFNULL(DwellingID, '') || '|' || Notes FROM Sites_Dispatch_Calls WHERE ID = 3"))
     End Sub
 
@@ -352,7 +306,7 @@ Public Class NewCallTests
         Assert.True(form.InfoLayerMode)
         Assert.Equal({"Mapped Location", "Medical Assist"}, {form.DestinationLabel.Text, form.LabelCallCode.Text})
         CType(Milestone(form, 0).Controls(1), Button).PerformClick()
-        Assert.Empty(Modal(AddressOf form.ButtonSave.PerformClick, DialogResult.OK))
+        Assert.Empty(Answering(AddressOf form.ButtonSave.PerformClick))
         Assert.Equal("e2000000-0000-0000-0000-000000000001|40.0026|-75.0024|" & Now.Year, TestApp.Scalar("SELECT InfoLayerID || '|' || Latitude || '|' || Longitude || '|' || substr(CreationTime, 1, 4) FROM Sites_Dispatch_Calls WHERE ID = 3"))
     End Sub
 
@@ -360,7 +314,7 @@ Public Class NewCallTests
     Public Sub NewCallClosesWithoutCallCodes()
         frmStatusMap.cachedCodes = Nothing
         Dim form As New frmNewCall
-        Assert.Equal({"No available call codes to dispatch!"}, Modal(Sub() form.Show(Map, False, 0, Nothing), DialogResult.OK))
+        Assert.Equal({"No available call codes to dispatch!"}, Answering(Sub() form.Show(Map, False, 0, Nothing)))
         Assert.True(form.IsDisposed)
     End Sub
 
@@ -370,7 +324,7 @@ Public Class NewCallTests
         op("Info1") = "Smith Residence^LB^" & op("Info1").ToString
         Dim form As frmNewCall = NewCall()
         PickDwelling(form, Keys.F4, "A-14", "10-99")
-        Modal(Sub() Raise(form.DestinationLabel, "OnDoubleClick", EventArgs.Empty), DialogResult.OK, Sub(f) SearchAndSelect(f, "smi"))
+        Answering(Sub() Raise(form.DestinationLabel, "OnDoubleClick", EventArgs.Empty), steps:={Sub(f) SearchAndSelect(f, "smi")})
         Assert.Equal({"12 Oak St", "1001", "Unlock Door"}, {form.DestinationLabel.Text, form.DestinationLabel.Tag.ToString, form.LabelCallCode.Text})
         Assert.Empty(Application.OpenForms.OfType(Of frmDwellingSearch))
 
@@ -382,7 +336,7 @@ Public Class NewCallTests
 
         form.CheckBox1.Checked = False
         Assert.False(form.TopMost)
-        Assert.Equal("False", New IniSettings(Path.Combine(Application.StartupPath, "LanvoZo.ini"), "").Item("NewCallAlwaysOnTop"))
+        Assert.Equal("False", TestApp.Saved("NewCallAlwaysOnTop"))
         Key(form, Keys.Escape)
         Assert.True(form.IsDisposed)
     End Sub
@@ -390,27 +344,27 @@ Public Class NewCallTests
     <Fact>
     Public Sub ProximityMapAndAccountHistoryOpenAroundTheDestination()
         Dim form As frmNewCall = NewCall()
-        Assert.Equal({"You must select a destination first!"}, Modal(AddressOf form.ButtonProximity.PerformClick, DialogResult.OK))
+        Assert.Equal({"You must select a destination first!"}, Answering(AddressOf form.ButtonProximity.PerformClick))
         Dim seen As New List(Of String)
         Dim note As Action(Of Form) = Sub(f)
                                           seen.Add(f.Text)
                                           f.Close()
                                       End Sub
-        Modal(Sub() Key(form, Keys.F1), DialogResult.OK,
+        Answering(Sub() Key(form, Keys.F1), steps:={
               Sub(f)
                   CType(f, frmDwellingSearch).TextDwellingSearch.Text = "smi"
                   CType(f, frmDwellingSearch).ButtonDwellingSearch.PerformClick()
                   CType(f, frmDwellingSearch).ButtonAccountHistory.PerformClick()
                   CType(f, frmDwellingSearch).ButtonSelect.PerformClick()
-              End Sub, note, Sub(f) PickCode(f, "10-99"))
-        Modal(AddressOf form.ButtonAccountHistory.PerformClick, DialogResult.OK, note)
-        Modal(Sub() Key(form, Keys.F11), DialogResult.OK,
+              End Sub, note, Sub(f) PickCode(f, "10-99")})
+        Answering(AddressOf form.ButtonAccountHistory.PerformClick, steps:={note})
+        Answering(Sub() Key(form, Keys.F11), steps:={
               Sub(f)
                   Dim proximity As frmProximity = CType(f, frmProximity)
                   seen.Add(proximity.GMapControl1.Position.ToString)
                   seen.Add(String.Join("|", proximity.GMapControl1.Overlays.Select(Function(o) o.Id & o.Markers.Count)))
                   Key(proximity, Keys.Escape)
-              End Sub)
+              End Sub})
         Assert.Equal({"OfficerPulse - Account History", "OfficerPulse - Account History", New PointLatLng(40.0012, -75.0021).ToString, "top1|devices2"}, seen)
     End Sub
 
@@ -418,11 +372,11 @@ Public Class NewCallTests
     Public Sub CloseAsksForCommentsAndCancelLeavesTheCaseOpen()
         Dim edit As frmNewCall = EditCall(1)
         Const closed As String = "SELECT CallClosed || '|' || IFNULL(ClosingComments, '') || '|' || IFNULL(ClosingUserID, '') FROM Sites_Dispatch_Calls WHERE ID = 1"
-        Assert.Equal({"Are you sure you want to mark this case as CLOSED?"}, Modal(AddressOf edit.ButtonCloseCase.PerformClick, DialogResult.Yes, Sub(f) f.DialogResult = DialogResult.Cancel))
+        Assert.Equal({"Are you sure you want to mark this case as CLOSED?"}, Answering(AddressOf edit.ButtonCloseCase.PerformClick, DialogResult.Yes, steps:={Sub(f) f.DialogResult = DialogResult.Cancel}))
         Assert.Equal("0||", TestApp.Scalar(closed))
         Assert.False(edit.IsDisposed)
 
-        Assert.Equal({"Are you sure you want to mark this case as CLOSED?", "This case has been marked as CLOSED"}, Modal(AddressOf edit.ButtonCloseCase.PerformClick, DialogResult.Yes, Sub(f) Answer(f, "Door relocked")))
+        Assert.Equal({"Are you sure you want to mark this case as CLOSED?", "This case has been marked as CLOSED"}, Answering(AddressOf edit.ButtonCloseCase.PerformClick, DialogResult.Yes, steps:={Sub(f) Answer(f, "Door relocked")}))
         Assert.Equal("1|Door relocked|" & Dana, TestApp.Scalar(closed))
         Assert.True(edit.IsDisposed)
     End Sub
@@ -432,20 +386,13 @@ Public Class NewCallTests
         TestApp.INI("LastDispatcherID") = Sam
         Dim edit As frmNewCall = EditCall(1)
         SharedFunctions.WriteSetting("140", "C")
-        Assert.Equal({"Access Denied. You must have approve/delete rights."}, Modal(AddressOf edit.ButtonDeleteCase.PerformClick, DialogResult.Yes))
+        Assert.Equal({"Access Denied. You must have approve/delete rights."}, Answering(AddressOf edit.ButtonDeleteCase.PerformClick, DialogResult.Yes))
         Assert.Equal(1L, TestApp.Scalar("SELECT COUNT(*) FROM Sites_Dispatch_Calls WHERE ID = 1"))
 
         TestApp.INI("LastDispatcherID") = Dana
-        Assert.Equal({"Are you sure you want To DELETE this Case?", "This case has been deleted"}, Modal(AddressOf edit.ButtonDeleteCase.PerformClick, DialogResult.Yes))
+        Assert.Equal({"Are you sure you want To DELETE this Case?", "This case has been deleted"}, Answering(AddressOf edit.ButtonDeleteCase.PerformClick, DialogResult.Yes))
         Assert.Equal(0L, TestApp.Scalar("SELECT COUNT(*) FROM Sites_Dispatch_Calls WHERE ID = 1"))
         Assert.True(edit.IsDisposed)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each form In Application.OpenForms.Cast(Of Form)().ToList()
-            form.Dispose()
-        Next
-        TestApp.Stop()
     End Sub
 
 End Class

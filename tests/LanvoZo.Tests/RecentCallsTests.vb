@@ -1,45 +1,20 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' frmRecentCalls as the map opens it (site picker, map, Recent Cases) against the sample data: call 1 "Unlock Door/12 Oak
 ''' St" open at dwelling 1001 with Lee Carter en route, call 2 "Alarm Activation/14 Oak St" closed with answers and a
-''' milestone. Modal dialogs are answered from a timer and their messages kept in Dialogs.
+''' milestone.
 ''' </summary>
 Public Class RecentCallsTests
-    Implements IDisposable
+    Inherits WindowTests
 
-    Private ReadOnly Dialogs As New List(Of String)
-    Private ReadOnly Answerer As New Timer With {.Interval = 100}
-    Private Answer As String = ""
-    Private Recent As frmRecentCalls
+    Private ReadOnly Map As frmStatusMap
+    Private ReadOnly Recent As frmRecentCalls
 
     Public Sub New()
-        AddHandler Answerer.Tick, AddressOf AnswerDialogs
-        Answerer.Start()
         TestApp.Start()
-        Global.LanvoZo.My.MyProject.Application._raygunClient = New Mindscape.Raygun4Net.RaygunClient
-        Dim picker As New frmSitePicker
-        picker.Show()
-        TestApp.Pump()
-        picker.OK.PerformClick()
-        Global.LanvoZo.My.MyProject.Forms.frmStatusMap.ButtonShowCalls.PerformClick()
+        Map = TestApp.ShowMap()
+        Map.ButtonShowCalls.PerformClick()
         TestApp.Pump()
         Recent = Application.OpenForms.OfType(Of frmRecentCalls)().Single()
-    End Sub
-
-    ''' <summary>
-    ''' OKs each modal dialog that is not one of the program's forms, noting its message (a Mono message box keeps it in
-    ''' msgbox_text, other dialogs in their title) and typing Answer into an input box.
-    ''' </summary>
-    Private Sub AnswerDialogs(sender As Object, e As EventArgs)
-        For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.GetType().Assembly IsNot GetType(frmRecentCalls).Assembly).ToList()
-            Dim message = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-            Dialogs.Add(If(message Is Nothing, dialog.Text, CStr(message.GetValue(dialog))))
-            For Each box In dialog.Controls.OfType(Of TextBox)()
-                box.Text = Answer
-            Next
-            dialog.DialogResult = DialogResult.OK
-        Next
     End Sub
 
     Private Function Row(ByVal id As Integer) As DataGridViewRow
@@ -48,11 +23,6 @@ Public Class RecentCallsTests
 
     Private Sub SelectCall(ByVal id As Integer)
         Recent.dgvRecentCalls.CurrentCell = Row(id).Cells("Description")
-    End Sub
-
-    Private Sub SignOn()
-        TestApp.INI("LastDispatcherID") = "d1000000-0000-0000-0000-000000000001"
-        TestApp.INI("LastDispatcherName") = "Dana Reyes"
     End Sub
 
     Private Shared Function Table(ByVal viewer As Microsoft.Reporting.WinForms.ReportViewer, ByVal name As String) As DataTable
@@ -85,25 +55,24 @@ Public Class RecentCallsTests
 
     <Fact>
     Public Sub FloatAboveIsKeptAndEscapeGivesTheMapItsButtonBack()
-        Assert.False(Global.LanvoZo.My.MyProject.Forms.frmStatusMap.ButtonShowCalls.Enabled)
+        Assert.False(Map.ButtonShowCalls.Enabled)
         Recent.CheckBox2.Checked = False
         Assert.False(Recent.TopMost)
-        Assert.Equal("False", New IniSettings(Path.Combine(Application.StartupPath, "LanvoZo.ini"), "").Item("RecentCallsAlwaysOnTop"))
+        Assert.Equal("False", TestApp.Saved("RecentCallsAlwaysOnTop"))
 
-        GetType(Form).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Recent, {New KeyEventArgs(Keys.Escape)})
+        TestApp.Key(Recent, Keys.Escape)
         Assert.True(Recent.IsDisposed)
-        Assert.True(Global.LanvoZo.My.MyProject.Forms.frmStatusMap.ButtonShowCalls.Enabled)
+        Assert.True(Map.ButtonShowCalls.Enabled)
     End Sub
 
     <Fact>
     Public Sub DoubleClickEditsAnOpenCallOnlyWhenSignedOn()
-        Dim doubleClick = Sub() GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Recent.dgvRecentCalls, {New DataGridViewCellEventArgs(1, Recent.dgvRecentCalls.CurrentCell.RowIndex)})
+        Dim doubleClick As Action = Sub() TestApp.Raise(Recent.dgvRecentCalls, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, Recent.dgvRecentCalls.CurrentCell.RowIndex))
         SelectCall(1)
-        doubleClick()
-        Assert.Equal({"You need to login first to contribute/edit a call!"}, Dialogs)
+        Assert.Equal({"You need to login first to contribute/edit a call!"}, TestApp.Answering(doubleClick))
         Assert.Empty(Application.OpenForms.OfType(Of frmNewCall)())
 
-        SignOn()
+        TestApp.SignOn()
         SelectCall(2)
         doubleClick()
         Assert.Empty(Application.OpenForms.OfType(Of frmNewCall)())
@@ -118,49 +87,46 @@ Public Class RecentCallsTests
     Public Sub NoticeOfEntryChecksTheCallThenReportsTheDwellingAndPrintsOnTheSecondRender()
         TestApp.Sql("INSERT INTO Sites_Dispatch_Calls (ID, SiteID, CreationTime, CodeID, Description, DwellingID) VALUES (3, 10, '2025-01-15 11:00:00', 'c0000000-0000-0000-0000-000000000001', 'Unlock Gate/North Gate', 0)")
         Recent.ButtonRefresh.PerformClick()
+        Dim print As Action = AddressOf Recent.Button2.PerformClick
         SelectCall(1)
-        Recent.Button2.PerformClick()
-        SignOn()
+        Assert.Equal({"You must be logged in to print a receipt!"}, TestApp.Answering(print))
+        TestApp.SignOn()
         SelectCall(3)
-        Recent.Button2.PerformClick()
+        Assert.Equal({"You can only print a receipt for dwelling locations!"}, TestApp.Answering(print))
         SelectCall(2)
-        Recent.Button2.PerformClick()
-        Assert.Equal({"You must be logged in to print a receipt!", "You can only print a receipt for dwelling locations!", "You can only print a receipt for certain types of calls!"}, Dialogs)
+        Assert.Equal({"You can only print a receipt for certain types of calls!"}, TestApp.Answering(print))
         Assert.False(Recent.ContextMenuStrip1.Visible)
 
         SelectCall(1)
         Recent.Button2.PerformClick()
         Assert.True(Recent.ContextMenuStrip1.Visible)
-        Recent.UnlockSheetToolStripMenuItem.PerformClick()
-        Assert.Equal("'Allowing Entry To:' is required!", Dialogs.Last())
+        Assert.Equal("'Allowing Entry To:' is required!", TestApp.Answering(AddressOf Recent.UnlockSheetToolStripMenuItem.PerformClick, typed:="").Last())
         Assert.Empty(Application.OpenForms.OfType(Of frmReportView)())
 
-        Dialogs.Clear()
-        Answer = "Lee Carter"
-        Recent.UnlockSheetToolStripMenuItem.PerformClick()
-        TestApp.Pump()
+        Dim unlock As Action = Sub()
+                                   Recent.UnlockSheetToolStripMenuItem.PerformClick()
+                                   TestApp.Pump(600)
+                               End Sub
+        Assert.Equal({"Requested Information", "Print"}, TestApp.Answering(unlock, typed:="Lee Carter"))
         Dim report = Application.OpenForms.OfType(Of frmReportView)().Single()
         Assert.Equal({"SiteSettings", "UnlockDetails", "UnlockCall"}, report.rv.LocalReport.DataSources.Select(Function(s) s.Name))
         Assert.Equal({"x", "x", "x", "NOTICE OF ENTRY", " ", ""}, Table(report.rv, "SiteSettings").Rows(0).ItemArray.Select(Function(v) v.ToString()))
         Assert.Equal({"Dana Reyes", "0", "Smith", "12 Oak St", "42", "bluebird", "Lee Carter", "1234"}, Table(report.rv, "UnlockDetails").Rows(0).ItemArray.Select(Function(v) v.ToString()))
         Assert.Equal("1", Table(report.rv, "UnlockCall").Rows.Cast(Of DataRow)().Single()("ID").ToString())
-
-        TestApp.Pump()
-        Assert.Equal({"Requested Information", "Print"}, Dialogs)
     End Sub
 
     <Fact>
     Public Sub ViewReportRefusesAdminOnlyAndClosedCallsOnSites60And70ThenShowsTheCase()
         TestApp.Sql("UPDATE Sites_Dispatch_Calls SET AdminOnlyView = 1 WHERE ID = 1")
         Recent.ButtonRefresh.PerformClick()
+        Dim view As Action = AddressOf Recent.ButtonViewReport.PerformClick
         SelectCall(1)
-        Recent.ButtonViewReport.PerformClick()
+        Assert.Equal({"You can only view these type of reports in the Desktop Client"}, TestApp.Answering(view))
         SelectCall(2)
         For Each site In {"60", "70"}
             SharedFunctions.WriteSetting(site, "S")
-            Recent.ButtonViewReport.PerformClick()
+            Assert.Equal({"You can only view these type of reports (closed) on the Desktop Client"}, TestApp.Answering(view))
         Next
-        Assert.Equal({"You can only view these type of reports in the Desktop Client", "You can only view these type of reports (closed) on the Desktop Client", "You can only view these type of reports (closed) on the Desktop Client"}, Dialogs)
         Assert.Empty(Application.OpenForms.OfType(Of frmReportView2)())
 
         SharedFunctions.WriteSetting("10", "S")
@@ -178,14 +144,6 @@ Public Class RecentCallsTests
         Assert.Equal({"SiteSettings", "CaseDetail", "CaseAnswers", "CaseMilestones"}, report.DataSets.Select(Function(d) d.Name))
         Assert.All(report.DataSets, Sub(d) Assert.StartsWith("SELECT ", d.Query.CommandText))
         Assert.Contains("WHERE Logs_ProgressFromDispatches.CallLogID = @MasterID", report.DataSets(3).Query.CommandText)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Answerer.Dispose()
-        For Each form In Application.OpenForms.Cast(Of Form)().ToList()
-            form.Dispose()
-        Next
-        TestApp.Stop()
     End Sub
 
 End Class

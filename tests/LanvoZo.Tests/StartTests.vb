@@ -9,7 +9,7 @@ Public Class StartTests
         Assert.Equal("False", TestApp.INI("EnableCaseNumbers", ""))
         TestApp.INI("Missing") = "x"
         TestApp.INI.Save()
-        Assert.Equal("x", New IniSettings(Path.Combine(Application.StartupPath, "LanvoZo.ini"), "").Item("Missing"))
+        Assert.Equal("x", TestApp.Saved("Missing"))
         Assert.Equal("1234", SharedFunctions.ReadSetting("AT"))
     End Sub
 
@@ -21,11 +21,11 @@ Public Class StartTests
         Try
             Assert.True(activation.Visible)
             Assert.Empty(Application.OpenForms.OfType(Of frmSitePicker))
-            Assert.Equal("Account Name is missing!", ClickAnswering(activation.OK))
+            Assert.Equal({"Account Name is missing!"}, TestApp.Answering(AddressOf activation.OK.PerformClick))
             activation.accountNameTextbox.Text = "Sample Client"
-            Assert.Equal("Account License # is missing!", ClickAnswering(activation.OK))
+            Assert.Equal({"Account License # is missing!"}, TestApp.Answering(AddressOf activation.OK.PerformClick))
             activation.passwordTextBox.Text = "1234"
-            Assert.Equal("Account Activation Failure!", ClickAnswering(activation.OK))
+            Assert.Equal({"Account Activation Failure!"}, TestApp.Answering(AddressOf activation.OK.PerformClick))
             Assert.True(activation.Visible)
             Assert.Empty(Application.OpenForms.OfType(Of frmSitePicker))
             Assert.Equal("False", SharedFunctions.ReadSetting("A"))
@@ -70,27 +70,11 @@ Public Class StartTests
     Private Function StartProgram() As Form
         Dim app As Object = Global.LanvoZo.My.MyProject.Application
         frmActivation.allowshowdisplay = False
-        app.GetType.GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, Nothing)
+        TestApp.Raise(app, "OnCreateMainForm")
         Dim mainForm As Form = app.GetType.GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(app)
         mainForm.Show()
         TestApp.Pump()
         Return mainForm
-    End Function
-
-    ''' <summary>Clicks the button, answers the message box it shows from a timer, and gives that message's text.</summary>
-    Private Function ClickAnswering(ByVal button As Button) As String
-        Dim text As String = Nothing
-        Using timer As New Timer With {.Interval = 100}
-            AddHandler timer.Tick, Sub()
-                                       Dim box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm")
-                                       If box Is Nothing Then Return
-                                       text = box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
-                                       box.Close()
-                                   End Sub
-            timer.Start()
-            button.PerformClick()
-        End Using
-        Return text
     End Function
 
 End Class

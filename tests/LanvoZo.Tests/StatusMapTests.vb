@@ -1,33 +1,25 @@
-Imports System.Reflection
-
 Public Class StatusMapTests
-
-    Private Const Dana As String = "d1000000-0000-0000-0000-000000000001"
-    Private Const Sam As String = "d1000000-0000-0000-0000-000000000002"
+    Inherits WindowTests
 
     <Fact>
     Public Sub RefreshDrawsMarkersStripColoursAndAlertsFromTheDeviceRows()
         TestApp.Start()
         Dim map As frmStatusMap = ShowMap()
-        Try
-            TestApp.Sql("UPDATE Sites_Devices SET Latitude = Latitude + 0.0003, Longitude = Longitude + 0.0003, SpeedMPH = 10, ClientBasedServerTime = '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "' WHERE DeviceDescription = 'Unit 1'")
-            TestApp.Sql("UPDATE Sites_Devices SET Latitude = 40.006, Longitude = -75.0037, SpeedMPH = 30 WHERE DeviceDescription = 'Unit 2'")
-            TestApp.Sql("UPDATE Sites_Devices SET Latitude = 40.001, Longitude = -75.001, SpeedMPH = 20 WHERE DeviceDescription = 'Unit 3'")
-            map.GetDevices(map.cachedURL, map.cachedSiteID)
-            Handler(map, "TimerRefreshMarkers_Tick", Nothing, EventArgs.Empty)
+        TestApp.Sql("UPDATE Sites_Devices SET Latitude = Latitude + 0.0003, Longitude = Longitude + 0.0003, SpeedMPH = 10, ClientBasedServerTime = '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "' WHERE DeviceDescription = 'Unit 1'")
+        TestApp.Sql("UPDATE Sites_Devices SET Latitude = 40.006, Longitude = -75.0037, SpeedMPH = 30 WHERE DeviceDescription = 'Unit 2'")
+        TestApp.Sql("UPDATE Sites_Devices SET Latitude = 40.001, Longitude = -75.001, SpeedMPH = 20 WHERE DeviceDescription = 'Unit 3'")
+        map.GetDevices(map.cachedURL, map.cachedSiteID)
+        Raise(map, "TimerRefreshMarkers_Tick", Nothing, EventArgs.Empty)
 
-            Dim strip As ListViewItem() = map.ListView2.Items.Cast(Of ListViewItem).ToArray
-            Assert.Equal({"UNIT 1 - LEE CARTER", "UNIT 2 - PAT NGUYEN", "UNIT 3 - KIM WALSH"}, strip.Select(Function(i) i.Text.Substring(0, i.Text.IndexOf(" ("))))
-            Assert.Equal({"10MPH", "30MPH", "20MPH"}, strip.Select(Function(i) i.Text.Substring(i.Text.LastIndexOf(" ") + 1)))
-            Assert.Equal({Color.Lime, Color.Pink, Color.Yellow}, strip.Select(Function(i) i.ForeColor))
-            Assert.Equal({"0f000000-0000-0000-0000-000000000001", "0f000000-0000-0000-0000-000000000002"}, frmStatusMap.devicesOverlay.Markers.Select(Function(m) m.Tag.ToString))
-            Dim alerts As String() = map.ListAlerts.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
-            Assert.Equal("PN (Off Property)", alerts(0))
-            Assert.StartsWith("U2 (No Motion (", alerts(1))
-            Assert.Equal(2, alerts.Length)
-        Finally
-            map.Dispose()
-        End Try
+        Dim strip As ListViewItem() = map.ListView2.Items.Cast(Of ListViewItem).ToArray
+        Assert.Equal({"UNIT 1 - LEE CARTER", "UNIT 2 - PAT NGUYEN", "UNIT 3 - KIM WALSH"}, strip.Select(Function(i) i.Text.Substring(0, i.Text.IndexOf(" ("))))
+        Assert.Equal({"10MPH", "30MPH", "20MPH"}, strip.Select(Function(i) i.Text.Substring(i.Text.LastIndexOf(" ") + 1)))
+        Assert.Equal({Color.Lime, Color.Pink, Color.Yellow}, strip.Select(Function(i) i.ForeColor))
+        Assert.Equal({"0f000000-0000-0000-0000-000000000001", "0f000000-0000-0000-0000-000000000002"}, frmStatusMap.devicesOverlay.Markers.Select(Function(m) m.Tag.ToString))
+        Dim alerts As String() = map.ListAlerts.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
+        Assert.Equal("PN (Off Property)", alerts(0))
+        Assert.StartsWith("U2 (No Motion (", alerts(1))
+        Assert.Equal(2, alerts.Length)
     End Sub
 
     <Fact>
@@ -35,54 +27,43 @@ Public Class StatusMapTests
         TestApp.Start()
         Dim map As frmStatusMap = ShowMap()
         Dim login As New coreLogin
-        Try
-            login.Show()
-            TestApp.Pump()
-            login.ComboUsers.SelectedIndex = login.ComboUsers.FindStringExact("Dana Reyes")
-            login.TextPassword.Text = "dispatch2"
-            Assert.Equal({"Wrong user or password!"}, Answering(AddressOf login.OK.PerformClick))
-            Assert.Equal("", TestApp.INI("LastDispatcherID"))
-            Assert.False(map.ButtonNewCall.Enabled)
+        login.Show()
+        TestApp.Pump()
+        login.ComboUsers.SelectedIndex = login.ComboUsers.FindStringExact("Dana Reyes")
+        login.TextPassword.Text = "dispatch2"
+        Assert.Equal({"Wrong user or password!"}, Answering(AddressOf login.OK.PerformClick))
+        Assert.Equal("", TestApp.INI("LastDispatcherID"))
+        Assert.False(map.ButtonNewCall.Enabled)
 
-            login.TextPassword.Text = "dispatch1"
-            login.OK.PerformClick()
-            Assert.Equal(Dana, TestApp.INI("LastDispatcherID"))
-            Assert.Equal("Dana Reyes", map.LabelDispatcherName.Text)
-            Assert.True(map.ButtonNewCall.Enabled AndAlso map.ButtonShowCalls.Enabled AndAlso map.ButtonSS.Enabled AndAlso map.ButtonBB.Enabled)
+        login.TextPassword.Text = "dispatch1"
+        login.OK.PerformClick()
+        Assert.Equal(Dana, TestApp.INI("LastDispatcherID"))
+        Assert.Equal("Dana Reyes", map.LabelDispatcherName.Text)
+        Assert.True(map.ButtonNewCall.Enabled AndAlso map.ButtonShowCalls.Enabled AndAlso map.ButtonSS.Enabled AndAlso map.ButtonBB.Enabled)
 
-            Assert.Equal({"SeldaVelPulse - Sign On"}, Answering(AddressOf map.ButtonSignOut.PerformClick))
-            Assert.Equal("", TestApp.INI("LastDispatcherID"))
-            Assert.Equal("", TestApp.INI("LastDispatcherName"))
-            Assert.Equal("Not Signed On", map.LabelDispatcherName.Text)
-            Assert.Equal("Sign On (ESC)", map.ButtonSignOut.Text)
-            Assert.False(map.ButtonNewCall.Enabled OrElse map.ButtonShowCalls.Enabled)
-        Finally
-            login.Dispose()
-            map.Dispose()
-        End Try
+        Assert.Equal({"SeldaVelPulse - Sign On"}, Answering(AddressOf map.ButtonSignOut.PerformClick))
+        Assert.Equal("", TestApp.INI("LastDispatcherID"))
+        Assert.Equal("", TestApp.INI("LastDispatcherName"))
+        Assert.Equal("Not Signed On", map.LabelDispatcherName.Text)
+        Assert.Equal("Sign On (ESC)", map.ButtonSignOut.Text)
+        Assert.False(map.ButtonNewCall.Enabled OrElse map.ButtonShowCalls.Enabled)
     End Sub
 
     <Fact>
     Public Sub LayerWindowAfterARestartDrawsTheChosenLayerAndNoLayersClearsIt()
         TestApp.Start()
         ShowMap().Dispose()
-        For Each field In GetType(frmStatusMap).GetFields(BindingFlags.Public Or BindingFlags.Static)
-            If field.FieldType Is GetType(DataTable) Then field.SetValue(Nothing, Nothing)
-        Next
+        ForgetTables()
         Dim map As frmStatusMap = ShowMap()
-        Try
-            ShowLayer(map, "Pools")
-            Assert.Equal({"No Layers", "Pools"}, map.FlowLayoutPanelLayers.Controls.OfType(Of RadioButton).Select(Function(r) r.Text))
-            Assert.Equal("e2000000-0000-0000-0000-000000000001", map.topOverlay.Polygons.Single.Tag)
-            Assert.IsType(Of CustomMarkers.GMapMarkerOrangeBox)(map.topOverlay.Markers.Single)
-            Assert.Equal("e2000000-0000-0000-0000-000000000002", map.topOverlay.Markers.Single.Tag)
+        ShowLayer(map, "Pools")
+        Assert.Equal({"No Layers", "Pools"}, map.FlowLayoutPanelLayers.Controls.OfType(Of RadioButton).Select(Function(r) r.Text))
+        Assert.Equal("e2000000-0000-0000-0000-000000000001", map.topOverlay.Polygons.Single.Tag)
+        Assert.IsType(Of CustomMarkers.GMapMarkerOrangeBox)(map.topOverlay.Markers.Single)
+        Assert.Equal("e2000000-0000-0000-0000-000000000002", map.topOverlay.Markers.Single.Tag)
 
-            map.RadioButton1.PerformClick()
-            Assert.Empty(map.topOverlay.Polygons)
-            Assert.Empty(map.topOverlay.Markers)
-        Finally
-            map.Dispose()
-        End Try
+        map.RadioButton1.PerformClick()
+        Assert.Empty(map.topOverlay.Polygons)
+        Assert.Empty(map.topOverlay.Markers)
     End Sub
 
     <Fact>
@@ -99,81 +80,58 @@ Public Class StatusMapTests
         Assert.Equal({"3", "180", "16", "40.002", "-75.003"}, {"CustomMapType", "CustomMapRotation", "CustomMapZoomLevel", "CustomMapPositionLatitude", "CustomMapPositionLongitude"}.Select(Function(k) TestApp.INI(k)))
 
         map = ShowMap()
-        Try
-            Assert.Same(GMap.NET.MapProviders.BingHybridMapProvider.Instance, map.GMapControl1.MapProvider)
-            Assert.Equal(180.0F, map.GMapControl1.Bearing)
-            Assert.Equal(16.0, map.GMapControl1.Zoom)
-            Assert.Equal(40.002, map.GMapControl1.Position.Lat, 6)
+        Assert.Same(GMap.NET.MapProviders.BingHybridMapProvider.Instance, map.GMapControl1.MapProvider)
+        Assert.Equal(180.0F, map.GMapControl1.Bearing)
+        Assert.Equal(16.0, map.GMapControl1.Zoom)
+        Assert.Equal(40.002, map.GMapControl1.Position.Lat, 6)
 
-            map.ButtonMapOptions.PerformClick()
-            Assert.Equal("Hybrid View", map.ComboBoxMapType.Text)
-            Assert.Equal("180 degrees", map.ComboBoxMapRotation.Text)
-            map.ButtonResetPosition.PerformClick()
-            Assert.Equal("0", TestApp.INI("CustomMapZoomLevel"))
-            Assert.Equal(17.0, map.GMapControl1.Zoom)
-            Assert.Equal(40.0015, map.GMapControl1.Position.Lat, 6)
-        Finally
-            map.Dispose()
-        End Try
+        map.ButtonMapOptions.PerformClick()
+        Assert.Equal("Hybrid View", map.ComboBoxMapType.Text)
+        Assert.Equal("180 degrees", map.ComboBoxMapRotation.Text)
+        map.ButtonResetPosition.PerformClick()
+        Assert.Equal("0", TestApp.INI("CustomMapZoomLevel"))
+        Assert.Equal(17.0, map.GMapControl1.Zoom)
+        Assert.Equal(40.0015, map.GMapControl1.Position.Lat, 6)
     End Sub
 
     <Fact>
     Public Sub StatusBoxClickOpensTheBreadcrumbsOnlyWithTheRightWhereTheClientHasRights()
         TestApp.Start()
         Dim map As frmStatusMap = ShowMap()
-        Try
-            Dim click As Action = Sub()
-                                      map.ListView2.Items(0).Selected = True
-                                      Handler(map, "ListView2_Click", map.ListView2, EventArgs.Empty)
-                                  End Sub
-            Assert.Empty(Answering(click))
+        Dim click As Action = Sub()
+                                  map.ListView2.Items(0).Selected = True
+                                  Raise(map, "ListView2_Click", map.ListView2, EventArgs.Empty)
+                              End Sub
+        Assert.Empty(Answering(click))
 
-            SharedFunctions.WriteSetting("140", "C")
-            TestApp.INI("LastDispatcherID") = Sam
-            Assert.Equal({"Access Denied. You must have approve/delete rights."}, Answering(click))
+        SharedFunctions.WriteSetting("140", "C")
+        TestApp.INI("LastDispatcherID") = Sam
+        Assert.Equal({"Access Denied. You must have approve/delete rights."}, Answering(click))
 
-            TestApp.INI("LastDispatcherID") = Dana
-            Assert.Equal({"Breadcrumbs - Unit 1 - Lee Carter"}, Answering(click))
-        Finally
-            map.Dispose()
-        End Try
+        TestApp.INI("LastDispatcherID") = Dana
+        Assert.Equal({"Breadcrumbs - Unit 1 - Lee Carter"}, Answering(click))
     End Sub
 
     <Fact>
     Public Sub PolygonClickAsksAndOpensACallOfTheLayersCodeInInfoLayerMode()
         TestApp.Start()
         Dim map As frmStatusMap = ShowMap()
-        Try
-            ShowLayer(map, "Pools")
-            Dim corners As List(Of GMap.NET.GPoint) = map.topOverlay.Polygons.Single.LocalPoints
-            Dim inside As New Point(CInt(corners.Average(Function(p) p.X)), CInt(corners.Average(Function(p) p.Y)))
-            Dim beside As New Point(CInt(corners.Min(Function(p) p.X) * 2 \ 3), CInt(inside.Y * 2 \ 3))
-            Dim question As String = "Would you like to open a new ""MEDICAL ASSIST"" call type at NORTH POOL?"
+        ShowLayer(map, "Pools")
+        Dim corners As List(Of GMap.NET.GPoint) = map.topOverlay.Polygons.Single.LocalPoints
+        Dim inside As New Point(CInt(corners.Average(Function(p) p.X)), CInt(corners.Average(Function(p) p.Y)))
+        Dim beside As New Point(CInt(corners.Min(Function(p) p.X) * 2 \ 3), CInt(inside.Y * 2 \ 3))
+        Dim question As String = "Would you like to open a new ""MEDICAL ASSIST"" call type at NORTH POOL?"
 
-            Assert.Empty(Answering(Sub() ClickMap(map, beside)))
-            Assert.Equal({question, "You need to login first to contribute/edit a call!"}, Answering(Sub() ClickMap(map, inside), DialogResult.Yes))
-            Assert.Empty(Application.OpenForms.OfType(Of frmNewCall))
+        Assert.Empty(Answering(Sub() ClickMap(map, beside)))
+        Assert.Equal({question, "You need to login first to contribute/edit a call!"}, Answering(Sub() ClickMap(map, inside), DialogResult.Yes))
+        Assert.Empty(Application.OpenForms.OfType(Of frmNewCall))
 
-            TestApp.INI("LastDispatcherID") = Dana
-            Assert.Equal({question}, Answering(Sub() ClickMap(map, inside), DialogResult.Yes))
-            Using newCall As frmNewCall = Application.OpenForms.OfType(Of frmNewCall).Single
-                Assert.True(newCall.InfoLayerMode)
-                Assert.Equal(Guid.Parse("e2000000-0000-0000-0000-000000000001"), newCall.InfoLayerID)
-            End Using
-        Finally
-            map.Dispose()
-        End Try
+        TestApp.INI("LastDispatcherID") = Dana
+        Assert.Equal({question}, Answering(Sub() ClickMap(map, inside), DialogResult.Yes))
+        Dim newCall As frmNewCall = Application.OpenForms.OfType(Of frmNewCall).Single
+        Assert.True(newCall.InfoLayerMode)
+        Assert.Equal(Guid.Parse("e2000000-0000-0000-0000-000000000001"), newCall.InfoLayerID)
     End Sub
-
-    ''' <summary>Opens the map as the site picker's OK does; its load syncs the caches.</summary>
-    Private Function ShowMap() As frmStatusMap
-        Dim picker As New frmSitePicker
-        picker.Show()
-        TestApp.Pump()
-        picker.OK.PerformClick()
-        TestApp.Pump()
-        Return Global.LanvoZo.My.MyProject.Forms.frmStatusMap
-    End Function
 
     Private Sub ShowLayer(ByVal map As frmStatusMap, ByVal layer As String)
         map.ShowLayersToolStripMenuItem.PerformClick()
@@ -181,37 +139,7 @@ Public Class StatusMapTests
     End Sub
 
     Private Sub ClickMap(ByVal map As frmStatusMap, ByVal at As Point)
-        GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(map.GMapControl1, {New MouseEventArgs(MouseButtons.Left, 1, at.X, at.Y, 0)})
+        Raise(map.GMapControl1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, at.X, at.Y, 0))
     End Sub
-
-    Private Sub Handler(ByVal map As frmStatusMap, ByVal name As String, ByVal sender As Object, ByVal e As EventArgs)
-        GetType(frmStatusMap).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(map, {sender, e})
-    End Sub
-
-    ''' <summary>
-    ''' Runs the action while a timer answers each modal window it opens, a message box with the reply and any other
-    ''' window by closing it, and gives the messages and window titles in order.
-    ''' </summary>
-    Private Function Answering(ByVal act As Action, Optional ByVal reply As DialogResult = DialogResult.OK) As String()
-        Dim texts As New List(Of String)
-        Dim answered As New List(Of Form)
-        Using timer As New Timer With {.Interval = 100}
-            AddHandler timer.Tick, Sub()
-                                       Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso Not answered.Contains(f))
-                                       If box Is Nothing Then Return
-                                       answered.Add(box)
-                                       If box.GetType.Name = "MessageBoxForm" Then
-                                           texts.Add(box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-                                           box.DialogResult = reply
-                                       Else
-                                           texts.Add(box.Text)
-                                           box.Close()
-                                       End If
-                                   End Sub
-            timer.Start()
-            act()
-        End Using
-        Return texts.ToArray
-    End Function
 
 End Class

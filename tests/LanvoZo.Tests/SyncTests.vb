@@ -1,6 +1,5 @@
-Imports System.Reflection
-
 Public Class SyncTests
+    Inherits WindowTests
 
     Private Shared ReadOnly Lists As String() = {"reportbinaries.xml", "users.xml", "codes.xml", "mapcodes.xml", "geozones.xml", "dwellings.xmlE", "inspections.xml", "milestones.xml", "reportcreation.xml", "userrights.xml", "outdoormarkers.xml", "callers.xml"}
     Private Shared ReadOnly Old As New Date(2000, 1, 1, 0, 0, 0, DateTimeKind.Utc)
@@ -8,26 +7,21 @@ Public Class SyncTests
     <Fact>
     Public Sub MapLoadWithoutCachesSyncsTheSiteSettingsAndTheTwelveLists()
         TestApp.Start()
-        Dim map As frmStatusMap = ShowMap()
-        Try
-            Assert.Equal(1, Application.OpenForms.Count)
-            For Each name In Lists
-                Assert.True(File.Exists(CachePath(name)), name)
-            Next
-            Assert.False(File.Exists(CachePath("dwellings.xml")))
-            For Each table In {frmStatusMap.cachedReportBinaries, frmStatusMap.cachedUsers, frmStatusMap.cachedCodes, frmStatusMap.cachedMapCodes, frmStatusMap.cacheGeoZones, frmStatusMap.cachedDwellings, frmStatusMap.cachedInspections, frmStatusMap.cachedMilestones, frmStatusMap.cachedReportCreation, frmStatusMap.cachedUserRights, frmStatusMap.cachedOutdoorMarkers}
-                Assert.NotEmpty(table.Rows)
-            Next
-            Assert.Equal({"Front Desk", "Security Office"}, frmStatusMap.cachedCallers.Rows.Cast(Of DataRow).Select(Function(r) r("Description").ToString))
-            Assert.Equal("40.0015", TestApp.INI("SiteCenterLat"))
-            Assert.Equal("Sample Village", TestApp.INI("SN"))
-            Assert.Equal("10", SharedFunctions.ReadSetting("S"))
-            Dim saved As New IniSettings(CachePath("LanvoZo.ini"), "")
-            Assert.NotEqual("", saved("LastCRCDwellings"))
-            Assert.InRange(CDate(saved("LastSyncDate")), Now.AddMinutes(-1), Now)
-        Finally
-            map.Dispose()
-        End Try
+        ShowMap()
+        Assert.Equal(1, Application.OpenForms.Count)
+        For Each name In Lists
+            Assert.True(File.Exists(CachePath(name)), name)
+        Next
+        Assert.False(File.Exists(CachePath("dwellings.xml")))
+        For Each table In {frmStatusMap.cachedReportBinaries, frmStatusMap.cachedUsers, frmStatusMap.cachedCodes, frmStatusMap.cachedMapCodes, frmStatusMap.cacheGeoZones, frmStatusMap.cachedDwellings, frmStatusMap.cachedInspections, frmStatusMap.cachedMilestones, frmStatusMap.cachedReportCreation, frmStatusMap.cachedUserRights, frmStatusMap.cachedOutdoorMarkers}
+            Assert.NotEmpty(table.Rows)
+        Next
+        Assert.Equal({"Front Desk", "Security Office"}, frmStatusMap.cachedCallers.Rows.Cast(Of DataRow).Select(Function(r) r("Description").ToString))
+        Assert.Equal("40.0015", TestApp.INI("SiteCenterLat"))
+        Assert.Equal("Sample Village", TestApp.INI("SN"))
+        Assert.Equal("10", SharedFunctions.ReadSetting("S"))
+        Assert.NotEqual("", TestApp.Saved("LastCRCDwellings"))
+        Assert.InRange(CDate(TestApp.Saved("LastSyncDate")), Now.AddMinutes(-1), Now)
     End Sub
 
     <Fact>
@@ -38,60 +32,46 @@ Public Class SyncTests
         For Each name In Lists
             File.SetLastWriteTimeUtc(CachePath(name), Old)
         Next
-        For Each field In GetType(frmStatusMap).GetFields(BindingFlags.Public Or BindingFlags.Static)
-            If field.FieldType Is GetType(DataTable) Then field.SetValue(Nothing, Nothing)
-        Next
+        TestApp.ForgetTables()
 
-        Dim map As frmStatusMap = ShowMap()
-        Try
-            Assert.Equal(dwellings, frmStatusMap.cachedDwellings.Rows.Count)
-            Assert.Equal(2, frmStatusMap.cachedCallers.Rows.Count)
-            ' The load never reads reportcreation.xml, so its empty table is fetched again.
-            For Each name In Lists.Except({"reportcreation.xml"})
-                Assert.True(Old = File.GetLastWriteTimeUtc(CachePath(name)), name)
-            Next
-        Finally
-            map.Dispose()
-        End Try
+        ShowMap()
+        Assert.Equal(dwellings, frmStatusMap.cachedDwellings.Rows.Count)
+        Assert.Equal(2, frmStatusMap.cachedCallers.Rows.Count)
+        ' The load never reads reportcreation.xml, so its empty table is fetched again.
+        For Each name In Lists.Except({"reportcreation.xml"})
+            Assert.True(Old = File.GetLastWriteTimeUtc(CachePath(name)), name)
+        Next
     End Sub
 
     <Fact>
     Public Sub PeriodicSyncCheckDownloadsAListChangedOnTheService()
         TestApp.Start()
         Dim map As frmStatusMap = ShowMap()
-        Try
-            File.SetLastWriteTimeUtc(CachePath("users.xml"), Old)
-            TestApp.Sql("UPDATE Clients_Dispatch_Callers SET Description = 'Lobby' WHERE Description = 'Front Desk'")
-            GetType(frmStatusMap).GetMethod("TimerSyncCheck_Tick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(map, {Nothing, EventArgs.Empty})
+        File.SetLastWriteTimeUtc(CachePath("users.xml"), Old)
+        TestApp.Sql("UPDATE Clients_Dispatch_Callers SET Description = 'Lobby' WHERE Description = 'Front Desk'")
+        TestApp.Raise(map, "TimerSyncCheck_Tick", Nothing, EventArgs.Empty)
 
-            Assert.Equal("Lobby", frmStatusMap.cachedCallers.Rows(0)("Description"))
-            Assert.Contains("Lobby", File.ReadAllText(CachePath("callers.xml")))
-            Assert.Equal(Old, File.GetLastWriteTimeUtc(CachePath("users.xml")))
-        Finally
-            map.Dispose()
-        End Try
+        Assert.Equal("Lobby", frmStatusMap.cachedCallers.Rows(0)("Description"))
+        Assert.Contains("Lobby", File.ReadAllText(CachePath("callers.xml")))
+        Assert.Equal(Old, File.GetLastWriteTimeUtc(CachePath("users.xml")))
     End Sub
 
     <Fact>
     Public Sub RefreshLiveEmptiesTheCrcKeysSyncsAgainAndReloadsTheGeozones()
         TestApp.Start()
         Dim map As frmStatusMap = ShowMap()
-        Try
-            Dim refreshed As String() = {"users.xml", "codes.xml", "mapcodes.xml", "geozones.xml", "dwellings.xmlE", "inspections.xml", "milestones.xml", "reportcreation.xml", "outdoormarkers.xml"}
-            For Each name In refreshed
-                File.SetLastWriteTimeUtc(CachePath(name), Old)
-            Next
-            TestApp.Sql("INSERT INTO Sites_PatrolPoints (SiteID, Description, Latitude, Longitude, LastCheckDate) VALUES (10, 'Back Lot', 40.003, -75.001, '2025-01-15 08:30:00')")
-            map.ButtonRefreshLive.PerformClick()
+        Dim refreshed As String() = {"users.xml", "codes.xml", "mapcodes.xml", "geozones.xml", "dwellings.xmlE", "inspections.xml", "milestones.xml", "reportcreation.xml", "outdoormarkers.xml"}
+        For Each name In refreshed
+            File.SetLastWriteTimeUtc(CachePath(name), Old)
+        Next
+        TestApp.Sql("INSERT INTO Sites_PatrolPoints (SiteID, Description, Latitude, Longitude, LastCheckDate) VALUES (10, 'Back Lot', 40.003, -75.001, '2025-01-15 08:30:00')")
+        map.ButtonRefreshLive.PerformClick()
 
-            Assert.Equal(2, frmStatusMap.cacheGeoZones.Rows.Count)
-            For Each name In refreshed
-                Assert.True(Old < File.GetLastWriteTimeUtc(CachePath(name)), name)
-            Next
-            Assert.NotEqual("", TestApp.INI("LastCRCCodes"))
-        Finally
-            map.Dispose()
-        End Try
+        Assert.Equal(2, frmStatusMap.cacheGeoZones.Rows.Count)
+        For Each name In refreshed
+            Assert.True(Old < File.GetLastWriteTimeUtc(CachePath(name)), name)
+        Next
+        Assert.NotEqual("", TestApp.INI("LastCRCCodes"))
     End Sub
 
     <Fact>

@@ -13,6 +13,8 @@ Imports Mono.Data.Sqlite
 ''' </summary>
 Public Module TestApp
 
+    Public Const Dana As String = "d1000000-0000-0000-0000-000000000001"
+    Public Const Sam As String = "d1000000-0000-0000-0000-000000000002"
     Private _service As Process
     Public Property DatabaseFile As String
     Public Property ServiceUrl As String
@@ -61,15 +63,20 @@ Public Module TestApp
         If Global.LanvoZo.My.MyProject.Application._raygunClient Is Nothing Then Global.LanvoZo.My.MyProject.Application._raygunClient = New Mindscape.Raygun4Net.RaygunClient
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LanvoZo.defaults.ini"), Path.Combine(Application.StartupPath, "LanvoZo.defaults.ini"), True)
         GetType(IniSettings).GetField("_values", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(INI, Nothing)
-        For Each field In GetType(frmStatusMap).GetFields(BindingFlags.Public Or BindingFlags.Static)
-            If field.FieldType Is GetType(DataTable) Then field.SetValue(Nothing, Nothing)
-        Next
+        ForgetTables()
         SharedFunctions.WriteSetting("True", "A")
         SharedFunctions.WriteSetting(ServiceUrl, "U")
         SharedFunctions.WriteSetting("Sample Client", "CN")
         SharedFunctions.WriteSetting("1", "C")
         SharedFunctions.WriteSetting("1234", "AT")
         INI.Save()
+    End Sub
+
+    ''' <summary>Forgets the map's Shared tables, as a new start of the program has none.</summary>
+    Public Sub ForgetTables()
+        For Each field In GetType(frmStatusMap).GetFields(BindingFlags.Public Or BindingFlags.Static)
+            If field.FieldType Is GetType(DataTable) Then field.SetValue(Nothing, Nothing)
+        Next
     End Sub
 
     ''' <summary>Runs SQL straight on the service's database (test data).</summary>
@@ -101,4 +108,79 @@ Public Module TestApp
         Loop While Now < until
     End Sub
 
+    ''' <summary>Reads a setting from the settings file as saved.</summary>
+    Public Function Saved(ByVal key As String) As String
+        Return New IniSettings(Path.Combine(Application.StartupPath, "LanvoZo.ini"), "").Item(key)
+    End Function
+
+    Public Sub SignOn()
+        INI("LastDispatcherID") = Dana
+        INI("LastDispatcherName") = "Dana Reyes"
+    End Sub
+
+    ''' <summary>Opens the map as the site picker's OK does; its load syncs the caches.</summary>
+    Public Function ShowMap() As frmStatusMap
+        Dim picker As New frmSitePicker
+        picker.Show()
+        Pump()
+        picker.OK.PerformClick()
+        Pump()
+        Return Global.LanvoZo.My.MyProject.Forms.frmStatusMap
+    End Function
+
+    ''' <summary>Calls a non-public method of target: a handler or On... method its controls give no public way to.</summary>
+    Public Sub Raise(ByVal target As Object, ByVal method As String, ByVal ParamArray args As Object())
+        target.GetType.GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
+    End Sub
+
+    Public Sub Key(ByVal target As Control, ByVal keyData As Keys)
+        Raise(target, "OnKeyDown", New KeyEventArgs(keyData))
+    End Sub
+
+    ''' <summary>
+    ''' Runs act while a timer takes each modal window it opens in turn: a message box has its text noted and gets reply;
+    ''' any other window goes to the next of steps, run after the tick so that the step may open windows of its own, or
+    ''' without steps has its title noted, typed put in its text boxes when given, and is OKed. Gives the noted texts.
+    ''' </summary>
+    Public Function Answering(ByVal act As Action, Optional ByVal reply As DialogResult = DialogResult.OK, Optional ByVal typed As String = Nothing, Optional ByVal steps As Action(Of Form)() = Nothing) As String()
+        Dim texts As New List(Of String)
+        Dim taken As New List(Of Form)
+        Dim queue As New Queue(Of Action(Of Form))(If(steps, {}))
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       Dim box As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso Not taken.Contains(f))
+                                       If box Is Nothing Then Return
+                                       taken.Add(box)
+                                       Dim message As FieldInfo = box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                       If message IsNot Nothing Then
+                                           texts.Add(CStr(message.GetValue(box)))
+                                           box.DialogResult = reply
+                                       ElseIf steps IsNot Nothing Then
+                                           Dim [step] As Action(Of Form) = queue.Dequeue()
+                                           box.BeginInvoke(Sub() [step](box))
+                                       Else
+                                           texts.Add(box.Text)
+                                           If typed IsNot Nothing Then box.Controls.OfType(Of TextBox).ToList.ForEach(Sub(t) t.Text = typed)
+                                           box.DialogResult = DialogResult.OK
+                                       End If
+                                   End Sub
+            timer.Start()
+            act()
+        End Using
+        Return texts.ToArray
+    End Function
+
 End Module
+
+''' <summary>Tests that open the program's windows: after each, every open window is closed and the service stopped.</summary>
+Public MustInherit Class WindowTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each form In Application.OpenForms.Cast(Of Form).ToList
+            form.Dispose()
+        Next
+        TestApp.Stop()
+    End Sub
+
+End Class
