@@ -4,12 +4,6 @@ Namespace Mindscape.Raygun4Net
 
     Public Class RaygunClient
         Public Property User As String
-
-        Public Sub New()
-        End Sub
-
-        Public Sub New(apiKey As String)
-        End Sub
     End Class
 
 End Namespace
