@@ -24,26 +24,7 @@ Public Class frmSitePicker
             Return
         End If
         Dim row As DataRow = CType(ListSites.SelectedItem, DataRowView).Row
-        My.Application.INI("SiteCenterLong") = row("SiteCenterLong").ToString
-        My.Application.INI("SiteCenterLat") = row("SiteCenterLat").ToString
-        My.Application.INI("GeoFenceLatitude") = row("GeoFenceLatitude").ToString
-        My.Application.INI("GeoFenceLongitude") = row("GeoFenceLongitude").ToString
-        My.Application.INI("GeoFenceWidthLongitude") = row("GeoFenceWidthLongitude").ToString
-        My.Application.INI("GeoFenceHeightLatitude") = row("GeoFenceHeightLatitude").ToString
-        My.Application.INI("SiteZoomLevel") = row("SiteZoomLevel").ToString
-        My.Application.INI("JoinedName") = row("JoinedName").ToString
-        My.Application.INI("DisableDST") = row("DisableDST").ToString
-        My.Application.INI("TimeZone") = row("TimeZone").ToString
-        My.Application.INI("EnableDispatcher") = CStr(IIf(row("EnableDispatching") = "0", False, True))
-        My.Application.INI("SiteCity") = row("Site_City").ToString
-        My.Application.INI("SiteState") = row("Site_State").ToString
-        My.Application.INI("SiteZip") = row("Site_Zip").ToString
-        My.Application.INI("SiteAddress1") = row("Site_Address1").ToString
-        My.Application.INI("SiteDescription") = row("SiteDescription").ToString
-        My.Application.INI("BaseMap") = row("BaseMap").ToString
-        SharedFunctions.WriteSetting(row("id").ToString(), "S")
-        My.Application.INI("SN") = row("SiteDescription").ToString
-        My.Application.INI("AllowCustomerGeocoding") = row("AllowCustomerGeocoding").ToString
+        frmSyncProgress.StoreSite(row)
         My.Application.INI("DispatchLatitude") = row("SiteCenterLat").ToString
         My.Application.INI("DispatchLongitude") = row("SiteCenterLong").ToString
         My.Application.INI("DispatchDescription") = row("SiteDescription").ToString

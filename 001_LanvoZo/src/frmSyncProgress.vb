@@ -31,6 +31,37 @@ Public Class frmSyncProgress
 
 
     ''' <summary>
+    ''' Stores a row of sqlSites as the current site's settings.
+    ''' </summary>
+    Friend Shared Sub StoreSite(row As DataRow)
+        My.Application.INI("SiteCenterLong") = CStr(row("SiteCenterLong"))
+        My.Application.INI("SiteCenterLat") = CStr(row("SiteCenterLat"))
+        My.Application.INI("GeoFenceLatitude") = CStr(row("GeoFenceLatitude"))
+        My.Application.INI("GeoFenceLongitude") = CStr(row("GeoFenceLongitude"))
+        My.Application.INI("GeoFenceWidthLongitude") = CStr(row("GeoFenceWidthLongitude"))
+        My.Application.INI("GeoFenceHeightLatitude") = CStr(row("GeoFenceHeightLatitude"))
+        My.Application.INI("SiteZoomLevel") = CStr(row("SiteZoomLevel"))
+        My.Application.INI("SiteZoomLevel") = CStr(row("SiteZoomLevel"))
+        My.Application.INI("JoinedName") = CStr(row("JoinedName"))
+        My.Application.INI("DisableDST") = CStr(row("DisableDST"))
+        My.Application.INI("TimeZone") = CStr(row("TimeZone"))
+        ' This stores the text True or False, and only the value "0" counts as
+        ' disabled.
+        My.Application.INI("EnableDispatcher") = CStr(IIf(row("EnableDispatching") = "0", False, True))
+        My.Application.INI("SiteCity") = CStr(row("Site_City"))
+        My.Application.INI("SiteState") = CStr(row("Site_State"))
+        My.Application.INI("SiteZip") = CStr(row("Site_Zip"))
+        My.Application.INI("SiteAddress1") = CStr(row("Site_Address1"))
+        My.Application.INI("SiteDescription") = CStr(row("SiteDescription"))
+        My.Application.INI("BaseMap") = CStr(row("BaseMap"))
+        ' The site id is saved through WriteSetting under "S", not in the INI
+        ' file.
+        SharedFunctions.WriteSetting(row("id").ToString(), "S")
+        My.Application.INI("SN") = CStr(row("SiteDescription"))
+        My.Application.INI("AllowCustomerGeocoding") = CStr(row("AllowCustomerGeocoding"))
+    End Sub
+
+    ''' <summary>
     ''' This runs on a worker thread. The progress values are fixed steps from 10 to 100, so adding
     ''' or reordering downloads means renumbering them to keep the bar moving forward.
     ''' </summary>
@@ -54,31 +85,7 @@ Public Class frmSyncProgress
                 ' one wins. With no rows, the previous site values stay in place.
                 If ds.Tables(0).Rows.Count <> 0 Then
                     For Each row As DataRow In ds.Tables(0).Rows
-                        My.Application.INI("SiteCenterLong") = CStr(row("SiteCenterLong"))
-                        My.Application.INI("SiteCenterLat") = CStr(row("SiteCenterLat"))
-                        My.Application.INI("GeoFenceLatitude") = CStr(row("GeoFenceLatitude"))
-                        My.Application.INI("GeoFenceLongitude") = CStr(row("GeoFenceLongitude"))
-                        My.Application.INI("GeoFenceWidthLongitude") = CStr(row("GeoFenceWidthLongitude"))
-                        My.Application.INI("GeoFenceHeightLatitude") = CStr(row("GeoFenceHeightLatitude"))
-                        My.Application.INI("SiteZoomLevel") = CStr(row("SiteZoomLevel"))
-                        My.Application.INI("SiteZoomLevel") = CStr(row("SiteZoomLevel"))
-                        My.Application.INI("JoinedName") = CStr(row("JoinedName"))
-                        My.Application.INI("DisableDST") = CStr(row("DisableDST"))
-                        My.Application.INI("TimeZone") = CStr(row("TimeZone"))
-                        ' This stores the text True or False, and only the value "0" counts as
-                        ' disabled.
-                        My.Application.INI("EnableDispatcher") = CStr(IIf(row("EnableDispatching") = "0", False, True))
-                        My.Application.INI("SiteCity") = CStr(row("Site_City"))
-                        My.Application.INI("SiteState") = CStr(row("Site_State"))
-                        My.Application.INI("SiteZip") = CStr(row("Site_Zip"))
-                        My.Application.INI("SiteAddress1") = CStr(row("Site_Address1"))
-                        My.Application.INI("SiteDescription") = CStr(row("SiteDescription"))
-                        My.Application.INI("BaseMap") = CStr(row("BaseMap"))
-                        ' The site id is saved through WriteSetting under "S", not in the INI
-                        ' file.
-                        SharedFunctions.WriteSetting(row("id").ToString(), "S")
-                        My.Application.INI("SN") = CStr(row("SiteDescription"))
-                        My.Application.INI("AllowCustomerGeocoding") = CStr(row("AllowCustomerGeocoding"))
+                        StoreSite(row)
 
                     Next
                 End If

@@ -11,9 +11,6 @@ Public Class StringEncryption
 
     Private Shared ReadOnly _key As Byte() = New SHA256Managed().ComputeHash(Encoding.UTF8.GetBytes("LanvoZo|LogicFunctions|Settings"))
 
-    Public Sub New()
-    End Sub
-
     Public Function Encrypt(ByVal plainText As String) As String
         Using aes As Aes = Aes.Create()
             aes.Key = _key

@@ -28,24 +28,6 @@ Namespace DevExpress.XtraEditors
 
         Public ReadOnly Property Properties As New Repository.RepositoryItemDateEdit
 
-        Public Property EditValue As Object
-            Get
-                Return Value
-            End Get
-            Set(value As Object)
-                Me.Value = CDate(value)
-            End Set
-        End Property
-
-        Public Property DateTime As Date
-            Get
-                Return Value
-            End Get
-            Set(value As Date)
-                Me.Value = value
-            End Set
-        End Property
-
         ''' <summary>Applies the mask, and shows up-down buttons instead of a calendar when QueryPopUp refuses the popup.</summary>
         Protected Overrides Sub OnCreateControl()
             MyBase.OnCreateControl()
@@ -78,7 +60,7 @@ Namespace DevExpress.XtraEditors
         ''' <summary>Shows a modal box with the prompt, the editor, OK and Cancel; returns the editor's value, or Nothing on Cancel.</summary>
         Public Shared Function Show(args As XtraInputBoxArgs) As Object
             Dim editor As DateEdit = If(args.Editor, New DateEdit)
-            If args.DefaultResponse IsNot Nothing Then editor.EditValue = args.DefaultResponse
+            If args.DefaultResponse IsNot Nothing Then editor.Value = CDate(args.DefaultResponse)
             Using form As New XtraForm With {.Text = args.Caption, .FormBorderStyle = FormBorderStyle.FixedDialog, .MinimizeBox = False, .MaximizeBox = False, .StartPosition = FormStartPosition.CenterScreen, .ClientSize = New Size(300, 110)}
                 Dim ok As New Button With {.Text = "OK", .DialogResult = DialogResult.OK, .Location = New Point(130, 75)}
                 Dim cancel As New Button With {.Text = "Cancel", .DialogResult = DialogResult.Cancel, .Location = New Point(212, 75)}
@@ -88,7 +70,7 @@ Namespace DevExpress.XtraEditors
                 form.CancelButton = cancel
                 args.RaiseShowing(form)
                 If form.ShowDialog() <> DialogResult.OK Then Return Nothing
-                Return editor.EditValue
+                Return editor.Value
             End Using
         End Function
     End Class

@@ -5,7 +5,6 @@ Namespace GMap.NET.WindowsForms
     Public Enum MarkerTooltipMode
         Always
         OnMouseOver
-        Never
     End Enum
 
     Public Class GMapOverlay

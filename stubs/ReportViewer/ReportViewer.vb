@@ -10,7 +10,6 @@ Namespace Microsoft.Reporting.WinForms
 
     Public Enum ProcessingMode
         Local
-        Remote
     End Enum
 
     Public Enum DisplayMode

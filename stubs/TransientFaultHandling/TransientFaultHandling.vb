@@ -86,16 +86,11 @@ Namespace Microsoft.Practices.EnterpriseLibrary.TransientFaultHandling
             _default = retryManager
         End Sub
 
-        Public Shared ReadOnly Property Instance As RetryManager
-            Get
-                Return _default
-            End Get
-        End Property
-
-        Public Function GetRetryStrategy() As RetryStrategy
+        ''' <summary>The default manager's default strategy, or Nothing.</summary>
+        Friend Shared Function DefaultStrategy() As RetryStrategy
             Dim s As RetryStrategy = Nothing
-            If _defaultName IsNot Nothing AndAlso _strategies.TryGetValue(_defaultName, s) Then Return s
-            Return Nothing
+            If _default IsNot Nothing AndAlso _default._defaultName IsNot Nothing Then _default._strategies.TryGetValue(_default._defaultName, s)
+            Return s
         End Function
     End Class
 
@@ -128,15 +123,13 @@ Namespace Microsoft.Practices.EnterpriseLibrary.TransientFaultHandling
         End Sub
 
         Private Shared Function CurrentInterval(ByVal attempt As Integer) As TimeSpan
-            Dim manager = RetryManager.Instance
-            Dim s = If(manager Is Nothing, Nothing, manager.GetRetryStrategy())
+            Dim s = RetryManager.DefaultStrategy()
             Return If(s Is Nothing, TimeSpan.FromSeconds(1), s.GetInterval(attempt))
         End Function
 
         Friend Shared ReadOnly Property DefaultPolicy As RetryPolicy
             Get
-                Dim manager = RetryManager.Instance
-                Dim s = If(manager Is Nothing, Nothing, manager.GetRetryStrategy())
+                Dim s = RetryManager.DefaultStrategy()
                 Return New RetryPolicy(New SqlDatabaseTransientErrorDetectionStrategy(), If(s Is Nothing, 0, s.RetryCount))
             End Get
         End Property
