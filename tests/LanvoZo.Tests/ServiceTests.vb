@@ -1,4 +1,5 @@
 Public Class ServiceTests
+    Inherits WindowTests
 
     <Fact>
     Public Sub GetRemoteDatasetGivesTheRowsOfTheQueryTyped()

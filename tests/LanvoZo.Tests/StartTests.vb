@@ -1,6 +1,7 @@
 Imports System.Reflection
 
 Public Class StartTests
+    Inherits WindowTests
 
     <Fact>
     Public Sub SettingsStoreKeepsValuesAcrossRunsAndGivesDefaults()

@@ -21,6 +21,7 @@ Public Module TestApp
 
     Sub New()
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() [Stop]()
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() [Stop]()
     End Sub
 
     Public ReadOnly CacheFiles As String() = {"LanvoZo.ini", "reportbinaries.xml", "users.xml", "codes.xml", "mapcodes.xml", "geozones.xml", "dwellings.xml", "dwellings.xmlE", "inspections.xml", "milestones.xml", "reportcreation.xml", "userrights.xml", "outdoormarkers.xml", "callers.xml", "recentcalls.xml", "recentcallsstatus.xml"}
@@ -40,7 +41,7 @@ Public Module TestApp
         Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
         listener.Stop()
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DispatchService.exe")
-        _service = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}""{3}", exe, port, DatabaseFile, If(sample, " --sample", ""))) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        _service = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}""{3}", exe, port, DatabaseFile, If(sample, " --sample", ""))) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         _service.StandardOutput.ReadLine()
         ServiceUrl = String.Format("http://127.0.0.1:{0}/gTour/", port)
         ResetProgram()
@@ -172,7 +173,7 @@ Public Module TestApp
 
 End Module
 
-''' <summary>Tests that open the program's windows: after each, every open window is closed and the service stopped.</summary>
+''' <summary>Tests that start the service or open the program's windows: after each, every open window is closed and the service stopped.</summary>
 Public MustInherit Class WindowTests
     Implements IDisposable
 
