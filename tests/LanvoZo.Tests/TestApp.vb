@@ -19,11 +19,6 @@ Public Module TestApp
     Public Property DatabaseFile As String
     Public Property ServiceUrl As String
 
-    Sub New()
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() [Stop]()
-        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() [Stop]()
-    End Sub
-
     Public ReadOnly CacheFiles As String() = {"LanvoZo.ini", "reportbinaries.xml", "users.xml", "codes.xml", "mapcodes.xml", "geozones.xml", "dwellings.xml", "dwellings.xmlE", "inspections.xml", "milestones.xml", "reportcreation.xml", "userrights.xml", "outdoormarkers.xml", "callers.xml", "recentcalls.xml", "recentcallsstatus.xml"}
 
     Public ReadOnly Property INI As IniSettings
