@@ -34,8 +34,11 @@ Public Class frmSitePicker
         My.Application.ShowStatusMap()
     End Sub
 
+    ''' <summary>
+    ''' End, as the hidden main form has no window for Application.Exit to end the program through.
+    ''' </summary>
     Private Sub Cancel_Click(sender As Object, e As EventArgs) Handles Cancel.Click
-        Application.Exit()
+        End
     End Sub
 
 End Class

@@ -380,22 +380,22 @@ Partial Public Class frmStatusMap
 
     ''' <summary>
     ''' Shortcuts map to toolbar buttons: F1 new call, F2 show calls, F9 and F10 their buttons, Esc
-    ''' sign out. F11 is taken but does nothing.
+    ''' sign out; a disabled button's key does nothing. F11 is taken but does nothing.
     ''' </summary>
     Private Sub frmStatusMap_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         Try
             Select Case e.KeyCode
                 Case Keys.F1
-                    ButtonNewCall.PerformClick()
+                    If ButtonNewCall.Enabled Then ButtonNewCall.PerformClick()
                 Case Keys.F2
-                    ButtonShowCalls.PerformClick()
+                    If ButtonShowCalls.Enabled Then ButtonShowCalls.PerformClick()
                 Case Keys.F9
-                    ButtonSS.PerformClick()
+                    If ButtonSS.Enabled Then ButtonSS.PerformClick()
                 Case Keys.F10
-                    ButtonBB.PerformClick()
+                    If ButtonBB.Enabled Then ButtonBB.PerformClick()
                 Case Keys.F11
                 Case Keys.Escape
-                    ButtonSignOut.PerformClick()
+                    If ButtonSignOut.Enabled Then ButtonSignOut.PerformClick()
 
             End Select
         Catch ex As Exception

@@ -170,13 +170,14 @@ Partial Public Class frmStatusMap
                 If myGeoZoneBoxes IsNot Nothing Then
                     For Each row As DataRow In myGeoZoneBoxes.Rows
                         Dim tempMarker As New CustomMarkers.GMapMarkerDeviceHazard(New PointLatLng(row("Latitude"), row("Longitude")), My.Resources._40_circle_no)
-                        Dim authDate As String = row("AuthoredDate").ToString
+                        ' The row's own value, so that a time read as UTC stays UTC into the conversion.
+                        Dim authDate As Object = row("AuthoredDate")
                         If row("AuthoredDate").ToString.Contains("T") Then
                             authDate = Microsoft.VisualBasic.Left(row("AuthoredDate"), InStrRev(row("AuthoredDate"), "-") - 1)
                             authDate = CDate(row("AuthoredDate"))
                         End If
 
-                        Dim myDate As Date = ReturnDTAsREALUniversalTime(CDate(authDate))
+                        Dim myDate As Date = ReturnDTAsREALLocalTime(CDate(authDate))
 
                         Dim gap = DateDiff(DateInterval.Minute, myDate, My.Application.ServerClock)
 

@@ -81,11 +81,11 @@ Public Class frmSyncProgress
                 Dim ds As DataSet = Lanvodex.GetRemoteDataset(command)
                 command.Dispose()
 
-                ' Every returned row overwrites the same INI keys, so with several rows the last
-                ' one wins. With no rows, the previous site values stay in place.
+                ' Only the row of the site the picker stored (S) is stored again. With no such
+                ' row, the previous site values stay in place.
                 If ds.Tables(0).Rows.Count <> 0 Then
                     For Each row As DataRow In ds.Tables(0).Rows
-                        StoreSite(row)
+                        If row("id").ToString() = SharedFunctions.ReadSetting("S") Then StoreSite(row)
 
                     Next
                 End If

@@ -47,7 +47,44 @@ Public Class StatusMapTests
         Assert.Equal("Not Signed On", map.LabelDispatcherName.Text)
         Assert.Equal("Sign On (ESC)", map.ButtonSignOut.Text)
         Assert.False(map.ButtonNewCall.Enabled OrElse map.ButtonShowCalls.Enabled)
+        Key(map, Keys.F1)
+        Assert.Empty(Application.OpenForms.OfType(Of frmNewCall))
     End Sub
+
+    <Fact>
+    Public Sub PatrolPointsShowTheirLastCheckInTheSiteTimeGreenMinutesAfterItAndRedHoursAfter()
+        TestApp.Start()
+        Dim checkedAt As Date = Date.UtcNow.AddMinutes(-5)
+        TestApp.Sql("UPDATE Sites_PatrolPoints SET LastCheckDate = '" & checkedAt.ToString("yyyy-MM-dd HH:mm:ss") & "'")
+        TestApp.Sql("INSERT INTO Sites_PatrolPoints (SiteID, Description, Latitude, Longitude, GeoZone, LastCheckDate) VALUES (10, 'Back Fence', 40.0005, -75.0005, 'N/A', '" & Date.UtcNow.AddHours(-6).ToString("yyyy-MM-dd HH:mm:ss") & "')")
+        Dim resources As Reflection.FieldInfo = GetType(Global.LanvoZo.My.Resources.Resources).GetField("resourceMan", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        resources.SetValue(Nothing, New NamedImages)
+        Try
+            Dim map As frmStatusMap = ShowMap()
+            Raise(map, "TimerRefreshMarkers_Tick", Nothing, EventArgs.Empty)
+            Dim points = frmStatusMap.patrolstatusOverlay.Markers.Cast(Of CustomMarkers.GMapMarkerDeviceHazard).ToArray
+            Assert.Equal({"greenattention", "redattention"}, points.Select(Function(p) p.faceImage.Tag))
+            Dim siteTime As Date = checkedAt.ToLocalTime
+            Assert.Equal("Main Gate Last Check: " & siteTime.ToShortDateString & " " & siteTime.ToShortTimeString, points(0).ToolTipText)
+        Finally
+            resources.SetValue(Nothing, Nothing)
+        End Try
+    End Sub
+
+    ''' <summary>The program's resources with each image tagged by its name, so that the map's blank placeholders tell apart.</summary>
+    Private Class NamedImages
+        Inherits System.Resources.ResourceManager
+
+        Public Sub New()
+            MyBase.New("LanvoZo.Resources", GetType(frmStatusMap).Assembly)
+        End Sub
+
+        Public Overrides Function GetObject(ByVal name As String) As Object
+            Dim value As Object = MyBase.GetObject(name)
+            If TypeOf value Is Bitmap Then CType(value, Bitmap).Tag = name
+            Return value
+        End Function
+    End Class
 
     <Fact>
     Public Sub LayerWindowAfterARestartDrawsTheChosenLayerAndNoLayersClearsIt()

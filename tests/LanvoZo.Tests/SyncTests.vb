@@ -25,6 +25,16 @@ Public Class SyncTests
     End Sub
 
     <Fact>
+    Public Sub SyncAndRefreshLiveKeepTheSiteThePickerChoseOfTheAccountsSites()
+        TestApp.Start()
+        TestApp.Sql("INSERT INTO Sites (ID, ClientID, SiteDescription, SiteCenterLat, SiteCenterLong) VALUES (20, 1, 'Another Park', 41.5, -76.5)")
+        Dim map As frmStatusMap = TestApp.ShowMap("Another Park")
+        Assert.Equal({"20", "Another Park", "41.5"}, {SharedFunctions.ReadSetting("S"), TestApp.INI("SN"), TestApp.INI("SiteCenterLat")})
+        map.ButtonRefreshLive.PerformClick()
+        Assert.Equal({"20", "Another Park", "41.5"}, {SharedFunctions.ReadSetting("S"), TestApp.INI("SN"), TestApp.INI("SiteCenterLat")})
+    End Sub
+
+    <Fact>
     Public Sub RestartReadsTheCachesBackAndItsSyncDownloadsNothingUnchanged()
         TestApp.Start()
         ShowMap().Dispose()
@@ -95,10 +105,11 @@ Public Class SyncTests
     End Sub
 
     ''' <summary>
-    ''' Shows the map as the site picker leaves the program, with a site centre the sync must replace; its load syncs
-    ''' when a cache file is missing.
+    ''' Shows the map as the site picker leaves the program, with its site stored and a site centre the sync must replace;
+    ''' its load syncs when a cache file is missing.
     ''' </summary>
     Private Function ShowMap() As frmStatusMap
+        SharedFunctions.WriteSetting("10", "S")
         TestApp.INI("SiteCenterLat") = "0"
         TestApp.INI("SiteCenterLong") = "0"
         TestApp.INI("SiteZoomLevel") = "10"

@@ -27,16 +27,23 @@ Public Module TestApp
         End Get
     End Property
 
-    ''' <summary>Starts a new service over a new database (with the shipped sample data when asked) and resets the program.</summary>
+    ''' <summary>
+    ''' Starts a new service over a new database (with the shipped sample data when asked) and resets the program. The
+    ''' program runs in its site's zone, as the README starts it, and the service in another (UTC).
+    ''' </summary>
     Public Sub Start(Optional ByVal sample As Boolean = True)
         [Stop]()
+        Environment.SetEnvironmentVariable("TZ", "America/Indiana/Indianapolis")
+        TimeZoneInfo.ClearCachedData()
         DatabaseFile = Path.Combine(Path.GetTempPath(), "lanvozo-" & Guid.NewGuid.ToString("N") & ".db")
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
         listener.Start()
         Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
         listener.Stop()
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DispatchService.exe")
-        _service = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}""{3}", exe, port, DatabaseFile, If(sample, " --sample", ""))) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        Dim info As New ProcessStartInfo("mono", String.Format("""{0}"" {1} ""{2}""{3}", exe, port, DatabaseFile, If(sample, " --sample", ""))) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        info.EnvironmentVariables("TZ") = "UTC"
+        _service = Process.Start(info)
         _service.StandardOutput.ReadLine()
         ServiceUrl = String.Format("http://127.0.0.1:{0}/gTour/", port)
         ResetProgram()
@@ -114,11 +121,12 @@ Public Module TestApp
         INI("LastDispatcherName") = "Dana Reyes"
     End Sub
 
-    ''' <summary>Opens the map as the site picker's OK does; its load syncs the caches.</summary>
-    Public Function ShowMap() As frmStatusMap
+    ''' <summary>Opens the map as the site picker's OK does, with the site given or else the first listed; its load syncs the caches.</summary>
+    Public Function ShowMap(Optional ByVal site As String = Nothing) As frmStatusMap
         Dim picker As New frmSitePicker
         picker.Show()
         Pump()
+        If site IsNot Nothing Then picker.ListSites.SelectedIndex = picker.ListSites.FindStringExact(site)
         picker.OK.PerformClick()
         Pump()
         Return Global.LanvoZo.My.MyProject.Forms.frmStatusMap
