@@ -121,7 +121,7 @@ Public Class frmCodePicker
 
     End Sub
 
-    Private Sub ComboBoxCodes_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ComboBoxCodes_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBoxCodes.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
                 ButtonSelect.PerformClick()

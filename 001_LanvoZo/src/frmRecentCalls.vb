@@ -108,6 +108,9 @@ Public Class frmRecentCalls
 
 
             dgvRecentCalls.AutoGenerateColumns = False
+            ' Unbound first: Mono rebinds a bound grid on every column added and paints it then, from
+            ' the first column it showed before the clear, which the new columns may not reach yet.
+            dgvRecentCalls.DataSource = Nothing
             dgvRecentCalls.Columns.Clear()
 
             Dim textColumn = New DataGridViewTextBoxCell()

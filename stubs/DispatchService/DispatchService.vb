@@ -235,7 +235,8 @@ Module DispatchService
 
     ''' <summary>
     ''' A new call runs the client's INSERT; an edit turns the same column and parameter lists into an UPDATE of the call @CallLogID.
-    ''' Either way the call's milestones (ProgressDetails) and answers (InspectionDetails) are stored anew.
+    ''' Either way the call's milestones (ProgressDetails) and answers (InspectionDetails) are stored anew; a milestone keeps
+    ''' the time the client wrote (UTC), whatever offset the client's DataSet put beside it.
     ''' </summary>
     Private Function SaveCall(posted As DataSet, edit As Boolean) As Integer
         Dim sql As String = SqlText(posted)
@@ -263,7 +264,7 @@ Module DispatchService
                             New Dictionary(Of String, Object) From {
                                 {"@CallLogID", parameters("@CallLogID")}, {"@SiteID", parameters("@SiteID")},
                                 {"@ProgressID", Cell(options, "ProgressTypeID")}, {"@StageName", Cell(row, "StageName")},
-                                {"@AuthoredDate", DateTime.Parse(row("AuthoredDate").ToString, CultureInfo.InvariantCulture).ToString("yyyy-MM-dd HH:mm:ss")},
+                                {"@AuthoredDate", DateTimeOffset.Parse(row("AuthoredDate").ToString, CultureInfo.InvariantCulture).DateTime.ToString("yyyy-MM-dd HH:mm:ss")},
                                 {"@AuthorID", Guid.Parse(row("AuthorID").ToString).ToString}})
                 Next
             End If

@@ -114,7 +114,7 @@ Public Class NewCallTests
     End Sub
 
     <Fact>
-    Public Sub SelectedDwellingFillsTheCallThenItsPickerFindsCodesByDescriptionOrCode()
+    Public Sub SelectedDwellingFillsTheCallThenItsPickerFindsCodesByDescriptionOrCodeAndEnterInItsListTakesIt()
         Dim form As frmNewCall = NewCall()
         Dim picked As New List(Of String)
         Answering(Sub() Key(form, Keys.F1), steps:={
@@ -127,9 +127,11 @@ Public Class NewCallTests
                       Key(picker.TextBoxSearch, Keys.Enter)
                       picked.Add(picker.ComboBoxCodes.GetItemText(picker.ComboBoxCodes.SelectedItem))
                   Next
-                  picker.ButtonSelect.PerformClick()
+                  Key(picker.ComboBoxCodes, Keys.Enter)
+                  picked.Add("open: " & picker.Visible)
+                  If picker.Visible Then picker.ButtonSelect.PerformClick()
               End Sub})
-        Assert.Equal({"10-99 - Unlock Door", "10-33 - Alarm Activation"}, picked)
+        Assert.Equal({"10-99 - Unlock Door", "10-33 - Alarm Activation", "open: False"}, picked)
         Assert.Equal({"12 Oak St", "1001"}, {form.DestinationLabel.Text, form.DestinationLabel.Tag.ToString})
         Assert.Equal({"Smith, John", "Smith, Mary", "Front Desk", "Security Office"}, form.TextCaller.Items.Cast(Of String))
         Assert.Equal("Smith, John", form.TextCaller.Text)
@@ -195,6 +197,7 @@ Public Class NewCallTests
         Assert.Equal({"Tom Key~555-0199~Neighbor", ""}, {inputs(5).AccessibleDescription, inputs(6).AccessibleDescription})
         CType(Milestone(form, 0).Controls(1), Button).PerformClick()
         Dim stamp As String = "Arrived On Scene|" & CDate(Milestone(form, 0).Controls(0).Tag).ToString("yyyy-MM-dd HH:mm:ss") & "|" & Dana
+        Dim shown As String = CType(Milestone(form, 0).Controls(0), DateTimePicker).Value.ToString("yyyy-MM-dd HH:mm:ss")
         ClickUnit(form, 1)
         form.TextNotes.Text = "Panel beeping"
         Assert.Empty(Answering(AddressOf form.ButtonSave.PerformClick))
@@ -210,7 +213,7 @@ Public Class NewCallTests
         inputs = Questions(edit)
         Assert.Equal({"Zone 4", "Yes", "2", "Tom Key~555-0199~Neighbor"}, {inputs(0).Text, inputs(1).Text, CType(inputs(2), NumericUpDown).Value.ToString, inputs(5).AccessibleDescription})
         Assert.Equal({"Front", "Garage"}, CType(inputs(4), CheckedListBox).CheckedItems.Cast(Of String))
-        Assert.Equal({"False", "Dana Reyes/Dispatch"}, {Milestone(edit, 0).Controls(1).Enabled.ToString, Milestone(edit, 0).Controls(3).Text})
+        Assert.Equal({"False", "Dana Reyes/Dispatch", shown}, {Milestone(edit, 0).Controls(1).Enabled.ToString, Milestone(edit, 0).Controls(3).Text, CType(Milestone(edit, 0).Controls(0), DateTimePicker).Value.ToString("yyyy-MM-dd HH:mm:ss")})
         Assert.Equal({"Pat Nguyen"}, Assigned(edit))
         edit.TextNotes.Text = "Panel reset"
         Assert.Empty(Answering(AddressOf edit.ButtonSave.PerformClick))

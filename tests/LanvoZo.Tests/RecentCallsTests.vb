@@ -54,6 +54,30 @@ Public Class RecentCallsTests
     End Sub
 
     <Fact>
+    Public Sub RefreshScrolledToTheLastColumnBuildsTheSameColumnsAndRows()
+        Recent.Width = 400
+        TestApp.Pump()
+        Dim grid = Recent.dgvRecentCalls
+        Dim columns As String() = grid.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.Name).ToArray()
+        Dim bar As ScrollBar = grid.GetType().GetProperty("HorizontalScrollBar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(grid)
+        bar.Value = bar.Maximum - bar.LargeChange + 1
+        TestApp.Raise(bar, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbPosition, bar.Value))
+        TestApp.Pump()
+        Dim faults As New List(Of Exception)
+        Dim fault As New Threading.ThreadExceptionEventHandler(Sub(s, e) faults.Add(e.Exception))
+        AddHandler Application.ThreadException, fault
+        Try
+            TestApp.Key(Recent, Keys.F5)
+            TestApp.Pump()
+        Finally
+            RemoveHandler Application.ThreadException, fault
+        End Try
+        Assert.Empty(faults)
+        Assert.Equal(columns, grid.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.Name))
+        Assert.Equal({1, 2}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CInt(r.DataBoundItem("ID"))))
+    End Sub
+
+    <Fact>
     Public Sub FloatAboveIsKeptAndEscapeGivesTheMapItsButtonBack()
         Assert.False(Map.ButtonShowCalls.Enabled)
         Recent.CheckBox2.Checked = False
