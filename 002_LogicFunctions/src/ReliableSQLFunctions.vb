@@ -42,10 +42,11 @@ Public Class ReliableSQLFunctions
             ' WithRetry calls take their policies from this default manager.
             RetryManager.SetDefault(fixedRetryManager, False)
 
-            ' On a transient error the whole lambda runs again, with a fresh connection and a
-            ' fresh copy of the command.
+            ' On a transient error the whole lambda runs again, with a fresh connection, a fresh
+            ' copy of the command and a fresh DataSet.
             _RetryPolicy.ExecuteAction(
             Function()
+                _ds = New DataSet
                 ' Only the connection string is taken from the caller. The caller's open state,
                 ' transaction, CommandType and timeout are not carried over, so the text runs as
                 ' plain SQL on a new connection.
@@ -129,6 +130,8 @@ Public Class ReliableSQLFunctions
 
             _RetryPolicy.ExecuteAction(
             Function()
+                ' A retry starts the text again, so fragments read before the error are not doubled.
+                i_xml = ""
                 Using sqlConnection As New ReliableSqlConnection(i_SqlCmd.Connection.ConnectionString)
 
                     'Open the connection With a custom retry policy ().
@@ -144,7 +147,10 @@ Public Class ReliableSQLFunctions
                         Next
 
                         Using reader As XmlReader = cmd.ExecuteXmlReader()
-                            While reader.Read()
+                            ' ReadOuterXml already moves on to the next fragment, so Read is called
+                            ' only once, before the first.
+                            reader.Read()
+                            While Not reader.EOF
                                 ' Each fragment is prefixed with a CRLF, so two rows give
                                 ' CRLF<a/>CRLF<b/>.
                                 i_xml = i_xml & vbCrLf & reader.ReadOuterXml()
@@ -244,8 +250,8 @@ Public Class ReliableSQLFunctions
     ''' </summary>
     Public Shared Function RunNonQueryWithTransaction(ByRef i_SqlCmd As SqlCommand, Optional ByVal _TransactionMode As Boolean = False) As Integer
 
+        Dim oCmd As SqlCommand = Nothing
         Try
-            Dim oCmd As SqlCommand
 
             'If transactionmode, then create command using the connection managed by caller
             If _TransactionMode = True Then
@@ -282,6 +288,8 @@ Public Class ReliableSQLFunctions
 
 
         Catch ex As Exception
+            If _TransactionMode = False Then i_SqlCmd.Connection.Close()
+            If oCmd IsNot Nothing Then oCmd.Dispose()
             Trace.TraceError(ex.Message & "ReliablRunNonQueryWithTransaction")
             WriteToEventLog(i_SqlCmd.CommandText & "|" & ex.Message, "ReliablRunNonQueryWithTransaction", EventLogEntryType.Error)
             Return Nothing
@@ -292,9 +300,8 @@ Public Class ReliableSQLFunctions
     Public Shared Function RunNonQueryReturnIDWithTransaction(ByRef i_SqlCmd As SqlCommand, Optional ByVal _TransactionMode As Boolean = False) As Integer
 
 
+        Dim oCmd As SqlCommand = Nothing
         Try
-
-            Dim oCmd As SqlCommand
 
             'If transactionmode, then create command using the connection managed by caller
             If _TransactionMode = True Then
@@ -315,11 +322,9 @@ Public Class ReliableSQLFunctions
                 oCmd.Connection.Open()
             End If
 
-            oCmd.ExecuteNonQuery()
-
-            ' @@Identity is scoped to the session, so it must run on the same connection as the
-            ' insert and before that connection closes.
-            oCmd.CommandText = "Select @@Identity"
+            ' SCOPE_IDENTITY gives the key of this insert, not one an insert trigger makes in
+            ' another table, but only within the insert's own batch, so it runs in the same one.
+            oCmd.CommandText = oCmd.CommandText & vbCrLf & "Select SCOPE_IDENTITY()"
 
             ' The scalar is numeric and is converted implicitly to Integer. A NULL or an
             ' out-of-range value throws and ends up in the Catch.
@@ -336,6 +341,8 @@ Public Class ReliableSQLFunctions
 
         Catch ex As Exception
             ' On error the function falls through and returns 0.
+            If _TransactionMode = False Then i_SqlCmd.Connection.Close()
+            If oCmd IsNot Nothing Then oCmd.Dispose()
             Trace.TraceError(ex.Message & "ReliableRunNonQueryReturnIDWithTransaction")
             WriteToEventLog(i_SqlCmd.CommandText & "|" & ex.Message, "ReliableRunNonQueryReturnIDWithTransaction", EventLogEntryType.Error)
         End Try
@@ -587,8 +594,11 @@ Public Class ReliableSQLFunctions
             sqlCon.Open()
             SqlCmd.ExecuteNonQuery()
             sqlCon.Close()
+            Return True
         Catch Ex As Exception
+            sqlCon.Close()
             MessageBox.Show(Ex.Message.ToString, "Data Error")
+            Return False
         End Try
 
     End Function
@@ -638,9 +648,9 @@ Public Class ReliableSQLFunctions
     'http://www.codeproject.com/Articles/1407/Saving-Bitmap-to-sql-server
 
     ''' Save an image to a database table.SQL Server is used.
-    Public Shared Sub SaveThisImageToSQL(ByVal image As Bitmap, ByVal sConnstring As String, ByVal sSQL As String)
+    Public Shared Function SaveThisImageToSQL(ByVal image As Bitmap, ByVal sConnstring As String, ByVal sSQL As String) As Boolean
 
-        ' sSQL must reference @pic. Errors are only shown in a message box.
+        ' sSQL must reference @pic. Errors are shown in a message box and give False.
         Dim sqlCon As New SqlConnection
         sqlCon.ConnectionString = sConnstring
 
@@ -658,11 +668,14 @@ Public Class ReliableSQLFunctions
             sqlCon.Open()
             SqlCmd.ExecuteNonQuery()
             sqlCon.Close()
+            Return True
         Catch Ex As Exception
+            sqlCon.Close()
             MessageBox.Show(Ex.Message.ToString, "Data Error")
+            Return False
         End Try
 
-    End Sub
+    End Function
 
     Public Shared Function StreamToFile(_byte As Byte(), _path As String) As Object
 

@@ -4,12 +4,16 @@ Imports System.Text
 
 ''' <summary>
 ''' Reversible encryption of the settings the program keeps (service URL, site, client, licence):
-''' AES with a key derived from the project's own pass phrase and a fresh IV in front of each value.
-''' Nothing and "" decrypt to "".
+''' AES with a key derived from the caller's key, or without one from the project's own pass phrase,
+''' and a fresh IV in front of each value. Nothing and "" decrypt to "".
 ''' </summary>
 Public Class StringEncryption
 
-    Private Shared ReadOnly _key As Byte() = New SHA256Managed().ComputeHash(Encoding.UTF8.GetBytes("LanvoZo|LogicFunctions|Settings"))
+    Private ReadOnly _key As Byte()
+
+    Public Sub New(Optional ByVal key As String = Nothing)
+        _key = New SHA256Managed().ComputeHash(Encoding.UTF8.GetBytes(If(String.IsNullOrEmpty(key), "LanvoZo|LogicFunctions|Settings", key)))
+    End Sub
 
     Public Function Encrypt(ByVal plainText As String) As String
         Using aes As Aes = Aes.Create()

@@ -44,9 +44,11 @@ Public Class StringFunctions
         End If
 
         ' Expects ten digits with area code and exchange not starting with 0, with any non-digits
-        ' between groups. Example: "555.123.4567" gives "(555) 123-4567".
+        ' between groups. Example: "555.123.4567" gives "(555) 123-4567". Any other number is
+        ' returned as given.
         Dim regexPattern = "^\(?([1-9]\d{2})\)?\D*?([1-9]\d{2})\D*?(\d{4})$"
         Dim TheMatch As Match = Regex.Match(number, regexPattern.ToString())
+        If Not TheMatch.Success Then Return number
         Dim result = "(" & TheMatch.Groups(1).ToString() & ") " & TheMatch.Groups(2).ToString() & "-" & TheMatch.Groups(3).ToString()
         Return result
     End Function

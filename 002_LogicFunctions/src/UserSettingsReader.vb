@@ -76,7 +76,7 @@ Public Class UserSettingsReader
         Dim value As String = ReadNodeValue(key)
         ' Only a stored value is decrypted; the default is returned as given.
         If value IsNot Nothing Then
-            Dim encryption As New StringEncryption()
+            Dim encryption As New StringEncryption(_encryptionKey)
             Return encryption.Decrypt(value)
         Else
             Return defaultValue

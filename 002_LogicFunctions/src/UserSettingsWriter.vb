@@ -45,7 +45,7 @@ Public Class UserSettingsWriter
     End Sub
 
     Public Sub WriteEncrypted(ByVal key As String, ByVal value As String)
-        Dim encryption As New StringEncryption()
+        Dim encryption As New StringEncryption(_encryptionKey)
         WriteNodeValue(key, encryption.Encrypt(value))
     End Sub
 

@@ -50,6 +50,18 @@ Public Class SettingsFilesTests
     End Sub
 
     <Fact>
+    Public Sub EncryptedSettingsReadBackOnlyWithTheKeyTheyWereSavedWith()
+        Dim saved As New TestSettings With {.SettingsPath = _path, .EncryptionKey = "Unit 7 key", .Password = "s3cret"}
+        saved.Save()
+
+        Dim loaded As New TestSettings With {.SettingsPath = _path, .EncryptionKey = "Unit 7 key"}
+        loaded.Load()
+        Assert.Equal("s3cret", loaded.Password)
+        Dim other As New TestSettings With {.SettingsPath = _path, .EncryptionKey = "Unit 9 key"}
+        Assert.True(Record.Exception(AddressOf other.Load) IsNot Nothing OrElse other.Password <> "s3cret")
+    End Sub
+
+    <Fact>
     Public Sub MissingOrUnparsableKeysGiveTheDefaults()
         File.WriteAllText(_path, "<Settings><Name></Name><Count>many</Count><Ratio>half</Ratio><Enabled>yes</Enabled><LastSync>soon</LastSync></Settings>")
         Dim reader As New UserSettingsReader(Nothing)

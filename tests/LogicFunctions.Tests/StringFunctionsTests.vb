@@ -17,6 +17,7 @@ Public Class StringFunctionsTests
     <InlineData("5551234567", "(555) 123-4567")>
     <InlineData("555.123.4567", "(555) 123-4567")>
     <InlineData("(555) 123-4567", "(555) 123-4567")>
+    <InlineData("123-4567", "123-4567")>
     <InlineData("", "N/A")>
     <InlineData(Nothing, "N/A")>
     Public Sub PhoneNumbersAreFormatted(number As String, formatted As String)
