@@ -102,11 +102,13 @@ Public Class ImageFunctions
 
         ' For a 64 pixel tall image, the band covers rows 44 to 63.
         Dim stringRectangle As New Rectangle(0, _imagesize.Height - 20, _imagesize.Width, 20)
-        _graphcs.FillRectangle(New SolidBrush(Drawing.Color.Black), New RectangleF(0, _imagesize.Height - 20, _imagesize.Width, 20))
+        _graphcs.FillRectangle(Brushes.Black, New RectangleF(0, _imagesize.Height - 20, _imagesize.Width, 20))
 
 
         _graphcs.DrawString(Text, Font, _brushes, stringRectangle, StrF)
-
+        _graphcs.Dispose()
+        _brushes.Dispose()
+        StrF.Dispose()
 
         Return _bmp
     End Function

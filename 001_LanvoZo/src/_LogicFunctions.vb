@@ -96,7 +96,7 @@ Public Class SharedFunctions
     Public Shared Function getRDLCbinary(ByVal _fn As String) As String
         For Each rep As DataRow In frmStatusMap.cachedReportBinaries.Rows
             If rep("Filename") = _fn Then
-                Dim filename As String = System.IO.Path.GetTempFileName + ".rdl"
+                Dim filename As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, System.IO.Path.GetRandomFileName + ".rdl")
 
                 ' load it
                 Dim fileBinary() As Byte = TryCast(rep("RDLC"), Byte())
@@ -126,9 +126,11 @@ Public Class SharedFunctions
         stringFormat.LineAlignment = StringAlignment.Center
 
         Dim rect As Rectangle = New Rectangle(0, _Size.Height - 20, _Size.Width, 20)
-        grp.FillRectangle(New SolidBrush(System.Drawing.Color.Black), New RectangleF(0, _Size.Height - 20, _Size.Width, 20))
+        grp.FillRectangle(Brushes.Black, New RectangleF(0, _Size.Height - 20, _Size.Width, 20))
         grp.DrawString(Text, Font, _SB, rect, stringFormat)
         grp.Dispose()
+        _SB.Dispose()
+        stringFormat.Dispose()
         Return bmp
     End Function
 
@@ -143,12 +145,15 @@ Public Class SharedFunctions
         stringFormat.LineAlignment = StringAlignment.Center
 
         Dim rect As Rectangle = New Rectangle(0, 0, bmp.Width, bmp.Height)
-        grp.FillRectangle(New SolidBrush(_BGColor), New RectangleF(0, 0, bmp.Width, bmp.Height))
+        Dim _BG As SolidBrush = New SolidBrush(_BGColor)
+        grp.FillRectangle(_BG, New RectangleF(0, 0, bmp.Width, bmp.Height))
         Dim fmdl As Font = New Font("Arial", 8, FontStyle.Bold)
         grp.DrawString(Text, fmdl, _SB, rect, stringFormat)
         grp.Dispose()
         fmdl.Dispose()
         stringFormat.Dispose()
+        _SB.Dispose()
+        _BG.Dispose()
         Return bmp
     End Function
 
@@ -248,7 +253,7 @@ Public Class CryptoZ
         DES.Key = MD5Hash(key)
         DES.Mode = System.Security.Cryptography.CipherMode.ECB
 
-        Dim Buffer As Byte() = System.Text.ASCIIEncoding.ASCII.GetBytes(stringToEncrypt)
+        Dim Buffer As Byte() = System.Text.Encoding.UTF8.GetBytes(stringToEncrypt)
         Return Convert.ToBase64String(DES.CreateEncryptor().TransformFinalBlock(Buffer, 0, Buffer.Length))
     End Function
 
@@ -260,7 +265,7 @@ Public Class CryptoZ
 
             Dim Buffer As Byte() = Convert.FromBase64String(encryptedString)
 
-            Return System.Text.ASCIIEncoding.ASCII.GetString(DES.CreateDecryptor().TransformFinalBlock(Buffer, 0, Buffer.Length))
+            Return System.Text.Encoding.UTF8.GetString(DES.CreateDecryptor().TransformFinalBlock(Buffer, 0, Buffer.Length))
         Catch
             MessageBox.Show("Settings were downloaded incorrectly, the software will shutdown in attempt to repair them.", "Dispatcher", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Dim folder As New DirectoryInfo(My.Application.Info.DirectoryPath)

@@ -1,4 +1,7 @@
 Public Class frmActions
+    ' One blank picture serves every cell, so formatting makes no new bitmap each time.
+    Private ReadOnly BlankCellImage As New Bitmap(1, 1)
+
     ''' <summary>
     ''' Sets WS_EX_COMPOSITED so the whole window and its children paint double-buffered together,
     ''' which cuts flicker when the clock relabels or the detail panes collapse.
@@ -97,7 +100,7 @@ Public Class frmActions
         End If
     End Sub
     Private Sub DataGridView1_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs)
-        CellImageLookupForUserPicture("UserID", "Picture", e, New Bitmap(1, 1), False, True)
+        CellImageLookupForUserPicture("UserID", "Picture", e, BlankCellImage, False, True)
         SetWholeRowColor("lastEventID", e)
     End Sub
     Public Sub CellImageLookupForUserPicture(FieldName As String, ImageColumnName As String, e As DataGridViewCellFormattingEventArgs, BlankImage As Bitmap, isDispatcher As Boolean,
@@ -123,7 +126,8 @@ Public Class frmActions
                 Dim TheCallID As Integer = DataGridView2("CallID", e.RowIndex).Value
                 Dim AssignedID As Integer
 
-                AssignedID = DataGridView2("AssignedID", e.RowIndex).Value
+                ' A call not yet assigned has no AssignedID and keeps 0.
+                If Not DataGridView2("AssignedID", e.RowIndex).Value Is DBNull.Value Then AssignedID = DataGridView2("AssignedID", e.RowIndex).Value
 
             End If
         End If

@@ -19,6 +19,8 @@ Public Class frmRecentCalls
     Public lastCellClick As DateTime = Nothing
     Public lastDTRecentCalls As DataTable
     Public lastDTUsers As DataTable
+    ' One blank picture serves every empty check cell, so formatting makes no new bitmap each time.
+    Private ReadOnly BlankCellImage As New Bitmap(1, 1)
 
     ''' <summary>
     ''' Re-enables ButtonShowCalls on frmStatusMap when this list closes. Any error doing so is
@@ -480,7 +482,7 @@ Public Class frmRecentCalls
                     If Guid.Parse(dgvRecentCalls.Rows(e.RowIndex).Cells("Assigned1").Value.ToString()) <> Nothing Then
                         e.CellStyle.BackColor = Color.Yellow
                     End If
-                    e.Value = New Bitmap(1, 1)
+                    e.Value = BlankCellImage
 
                 Else
                     e.Value = My.Resources._19_check
@@ -494,7 +496,7 @@ Public Class frmRecentCalls
                     If Guid.Parse(dgvRecentCalls.Rows(e.RowIndex).Cells("Assigned2").Value.ToString()) <> Nothing Then
                         e.CellStyle.BackColor = Color.Yellow
                     End If
-                    e.Value = New Bitmap(1, 1)
+                    e.Value = BlankCellImage
 
                 Else
                     e.Value = My.Resources._19_check
@@ -509,7 +511,7 @@ Public Class frmRecentCalls
                     If Guid.Parse(dgvRecentCalls.Rows(e.RowIndex).Cells("Assigned3").Value.ToString()) <> Nothing Then
                         e.CellStyle.BackColor = Color.Yellow
                     End If
-                    e.Value = New Bitmap(1, 1)
+                    e.Value = BlankCellImage
 
                 Else
                     e.Value = My.Resources._19_check
@@ -886,10 +888,10 @@ Public Class frmRecentCalls
                             If ds.Tables(0).Columns.Contains("ThumbLink") Then
                                 For Each row As DataRow In ds.Tables(0).Rows
                                     If Not IsDBNull(row("Thumblink")) Then
-                                        Dim mwc As New MyWebClient
-                                        Dim tempLocation As String = System.IO.Path.GetTempFileName & ".jpg"
-                                        mwc.DownloadFile(row("Thumblink"), tempLocation)
-                                        mwc.Dispose()
+                                        Dim tempLocation As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, System.IO.Path.GetRandomFileName & ".jpg")
+                                        Using mwc As New MyWebClient
+                                            mwc.DownloadFile(row("Thumblink"), tempLocation)
+                                        End Using
 
                                         row("ThumbLink") = "file:////" & tempLocation.ToString.Replace(" ", "%20")
                                     End If
@@ -1032,10 +1034,10 @@ Public Class frmRecentCalls
                                 If ds.Tables(0).Columns.Contains("ThumbLink") Then
                                     For Each row As DataRow In ds.Tables(0).Rows
                                         If Not IsDBNull(row("Thumblink")) Then
-                                            Dim mwc As New MyWebClient
-                                            Dim tempLocation As String = System.IO.Path.GetTempFileName & ".jpg"
-                                            mwc.DownloadFile(row("Thumblink"), tempLocation)
-                                            mwc.Dispose()
+                                            Dim tempLocation As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, System.IO.Path.GetRandomFileName & ".jpg")
+                                            Using mwc As New MyWebClient
+                                                mwc.DownloadFile(row("Thumblink"), tempLocation)
+                                            End Using
 
                                             row("ThumbLink") = "file:////" & tempLocation.ToString.Replace(" ", "%20")
                                         End If

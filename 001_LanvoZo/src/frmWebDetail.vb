@@ -81,7 +81,7 @@ Public Class frmWebDetail
     End Sub
 
 
-    Private Sub WebBrowser1_LocationChanged(sender As Object, e As EventArgs) Handles WebBrowser1.LocationChanged
+    Private Sub WebBrowser1_LocationChanged(sender As Object, e As EventArgs) Handles WebBrowser1.Navigated
         Try
             If WebBrowser1.Url Is Nothing Then Return
             If Not WebBrowser1.Url.ToString.Contains("gTour2") And Not WebBrowser1.Url.ToString.Contains("messenger.example") Then
@@ -116,7 +116,7 @@ Public Class frmWebDetail
             ' 40 s idle gives 40 > 30, so it reloads. With no stamp, the 1900 default makes the
             ' first tick reload.
             If DateDiff(DateInterval.Second, CDate(My.Application.INI("LastSSInteraction", "01/01/1900")), Now()) > 30 Then
-                System.Diagnostics.Debug.Print("last inter: " & DateDiff(DateInterval.Second, CDate(My.Application.INI("LastSSInteraction", "")), Now()))
+                System.Diagnostics.Debug.Print("last inter: " & DateDiff(DateInterval.Second, CDate(My.Application.INI("LastSSInteraction", "01/01/1900")), Now()))
                 RefreshToolStripMenuItem.PerformClick()
             End If
         Catch ex As Exception
@@ -134,9 +134,11 @@ Public Class frmWebDetail
 
     Private Sub frmWebDetail_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            ' Setting Checked raises CheckedChanged, which saves the value and applies TopMost.
+            ' Setting Checked raises CheckedChanged, which saves the value and applies TopMost. A
+            ' saved False leaves Checked unchanged and raises nothing, so TopMost is applied here too.
             ' The "True" default matches the designer's TopMost.
             CheckBox1.Checked = My.Application.INI("WebAlwaysOnTop", "True")
+            Me.TopMost = CheckBox1.Checked
         Catch ex As Exception
         End Try
     End Sub

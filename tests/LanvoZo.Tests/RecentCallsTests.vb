@@ -90,6 +90,15 @@ Public Class RecentCallsTests
     End Sub
 
     <Fact>
+    Public Sub SiteCentralFromTheMapDoesNotFloatAboveWhenSavedOff()
+        TestApp.INI("WebAlwaysOnTop") = "False"
+        Map.ButtonSS.PerformClick()
+        Dim web = Application.OpenForms.OfType(Of frmWebDetail)().Single()
+        Assert.False(web.CheckBox1.Checked)
+        Assert.False(web.TopMost)
+    End Sub
+
+    <Fact>
     Public Sub DoubleClickEditsAnOpenCallOnlyWhenSignedOn()
         Dim doubleClick As Action = Sub() TestApp.Raise(Recent.dgvRecentCalls, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, Recent.dgvRecentCalls.CurrentCell.RowIndex))
         SelectCall(1)
