@@ -68,7 +68,7 @@ Module Lanvodex
         cmdDataset.Tables.Add(parametersTable)
 
         Using webCl As New WebClient
-            Dim url As String = String.Format("{0}ReturnDataSet2.aspx", ReadSetting("U").ToString.Replace("pulse.", "pulse2.").Replace("gTour", "gTourTEST2"))
+            Dim url As String = String.Format("{0}ReturnDataSet2.aspx", ReadSetting("U").ToString.Replace("pulse.", "pulse2."))
 
             webCl.Headers.Add("User-Agent", "Mozilla/4.0 (compatible; MSIE 8.0)")
             webCl.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
@@ -91,6 +91,7 @@ Module Lanvodex
 
                 Return remoteDs
             Catch ex As Exception
+                File.Delete(tempFile)
                 Return Nothing
             End Try
         End Using
@@ -141,7 +142,7 @@ Module Lanvodex
         cmdDataset.Tables.Add(parametersTable)
 
         Using webCl As New WebClient
-            Dim url As String = String.Format("{0}ReturnDataSet.aspx", ReadSetting("U").ToString.Replace("pulse.", "pulse2.").Replace("gTour", "gTourTEST2"))
+            Dim url As String = String.Format("{0}ReturnDataSet.aspx", ReadSetting("U").ToString.Replace("pulse.", "pulse2."))
 
             webCl.Headers.Add("User-Agent", "Mozilla/4.0 (compatible; MSIE 8.0)")
             webCl.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
@@ -164,6 +165,7 @@ Module Lanvodex
 
                 Return remoteDs
             Catch ex As Exception
+                File.Delete(tempFile)
                 Return Nothing
             End Try
         End Using
@@ -227,7 +229,7 @@ Module Lanvodex
             Try
                 Dim rtnString As String = System.Text.Encoding.UTF8.GetString(webCl.UploadFile(New Uri(url), "POST", tempFile))
 
-                If My.Application.INI("debugResponses", "") Then
+                If My.Application.INI("debugResponses", "False") Then
                     MsgBox(rtnString)
                 End If
 
@@ -255,6 +257,7 @@ Module Lanvodex
                 End If
 
             Catch ex As Exception
+                File.Delete(tempFile)
                 Return 0
             End Try
         End Using
@@ -425,6 +428,9 @@ Module Lanvodex
 
         Catch ex As Exception
             Return 0
+        Finally
+            File.Delete(tempFile)
+            webCl.Dispose()
         End Try
 
     End Function
@@ -482,6 +488,8 @@ Module Lanvodex
 
             Catch ex As Exception
                 Return 0
+            Finally
+                File.Delete(tempFile)
             End Try
         End Using
     End Function
@@ -607,7 +615,9 @@ Module Lanvodex
                     End If
                 End If
 
-                My.Application.INI(_settingName, "") = remoteCRC
+                If Not remoteDataSet Is Nothing And remoteCRC <> "0" Then
+                    My.Application.INI(_settingName, "") = remoteCRC
+                End If
             End If
 
         Catch ex As Exception

@@ -142,7 +142,7 @@ Public Class frmSyncProgress
 
 
             Else
-                Me.Close()
+                Me.Invoke(New MethodInvoker(AddressOf Me.Close))
             End If
         Catch ex As Exception
 
@@ -155,7 +155,7 @@ Public Class frmSyncProgress
 
         ' Both the success and failure paths reach this point, so the date is stamped and the INI
         ' file saved after every attempt.
-        My.Application.INI("LastSyncOK") = "False"
+        My.Application.INI("LastSyncOK") = CStr(Not e.Cancel)
         My.Application.INI("LastSyncDate") = Now.ToString
         My.Application.INI.Save()
     End Sub

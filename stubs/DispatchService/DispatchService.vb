@@ -53,6 +53,8 @@ Module DispatchService
 
     Private Function Answer(request As HttpListenerRequest) As Byte()
         Dim site As New Dictionary(Of String, Object) From {{"@SiteID", request.QueryString("s")}}
+        ' Only the pages of the service's folder gTour, the one an activation stores in U, are served.
+        If request.Url.Segments.Length <> 3 OrElse Not request.Url.Segments(1).Equals("gTour/", StringComparison.OrdinalIgnoreCase) Then Throw New FileNotFoundException("No such page")
 
         Select Case request.Url.Segments.Last.ToLowerInvariant
             Case "returndataset2.aspx", "returndataset.aspx"

@@ -35,7 +35,6 @@ Public Class ServiceTests
     <Fact>
     Public Sub GetRemoteCommandResultAnswersTheNumberOfChangedRows()
         TestApp.Start(sample:=False)
-        TestApp.INI("debugResponses") = "False"
         TestApp.Sql("INSERT INTO Sites_Dispatch_Calls (ID, SiteID, CreationTime, CodeID, Description) VALUES (5, 10, '2024-05-01 08:30:00', 'c1', 'Alarm')")
         Dim command As New SqlCommand("UPDATE [PulseDB].[dbo].Sites_Dispatch_Calls SET CallClosed = 1, ClosingComments = @Comments WHERE ID = @CallID", Nothing)
         command.Parameters.AddWithValue("@Comments", "All clear")
@@ -102,6 +101,21 @@ Public Class ServiceTests
         TestApp.Sql("INSERT INTO Clients_Dispatch_Callers (ClientID, Description) VALUES (1, 'Lobby')")
         Lanvodex.Download_If_Different(query, "LastCRCCallers", callers, "callers.xml")
         Assert.Equal(2, callers.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub DownloadIfDifferentKeepsTheStoredCrcWhenTheServiceCannotBeReached()
+        TestApp.Start(sample:=False)
+        SharedFunctions.WriteSetting("10", "S")
+        TestApp.Sql("INSERT INTO Clients_Dispatch_Callers (ClientID, Description) VALUES (1, 'Front Desk')")
+        Const query As String = "SELECT Description FROM Clients_Dispatch_Callers WHERE ClientID = @ClientID"
+        Dim callers As DataTable = Nothing
+        Lanvodex.Download_If_Different(query, "LastCRCCallers", callers, "callers.xml")
+        Dim crc As String = TestApp.INI("LastCRCCallers")
+
+        TestApp.Stop()
+        Lanvodex.Download_If_Different(query, "LastCRCCallers", callers, "callers.xml")
+        Assert.Equal(crc, TestApp.INI("LastCRCCallers"))
     End Sub
 
 End Class

@@ -22,6 +22,7 @@ Public Class SyncTests
         Assert.Equal("10", SharedFunctions.ReadSetting("S"))
         Assert.NotEqual("", TestApp.Saved("LastCRCDwellings"))
         Assert.InRange(CDate(TestApp.Saved("LastSyncDate")), Now.AddMinutes(-1), Now)
+        Assert.Equal("True", TestApp.Saved("LastSyncOK"))
     End Sub
 
     <Fact>
