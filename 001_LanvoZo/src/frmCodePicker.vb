@@ -11,7 +11,7 @@ Public Class frmCodePicker
         ChangeMode = _ChangeMode
         TextBoxSearch.Focus()
         ' Load repeats this check, so the button is shown whichever path runs first.
-        If My.Application.INI("DispatchAllowNoCaseTypes", "") Then
+        If My.Application.INI("DispatchAllowNoCaseTypes", "False") Then
             ButtonLetOfficerDecide.Visible = True
         End If
         MyBase.ShowDialog(owner)
@@ -144,7 +144,7 @@ Public Class frmCodePicker
     End Sub
 
     Private Sub frmCodePicker_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        If My.Application.INI("DispatchAllowNoCaseTypes", "") Then
+        If My.Application.INI("DispatchAllowNoCaseTypes", "False") Then
             ButtonLetOfficerDecide.Visible = True
         End If
         _myCache = frmStatusMap.cachedCodes.Copy

@@ -236,7 +236,7 @@ Public Class frmDwellingSearch
                 Exit Sub
             End If
             ' The owner must be a frmNewCall. Any other owner makes this assignment throw, and the
-            ' outer Catch then ends the select without filling anything.
+            ' outer Catch then shows the error and ends the select without filling anything.
             Dim NewCallOwner As frmNewCall = Owner
             NewCallOwner.ListBoxProfile.Items.Clear()
             NewCallOwner.TextCaller.Items.Clear()
@@ -359,13 +359,13 @@ Public Class frmDwellingSearch
             If Me.ChangeMode = True Then
                 Me.Close()
             Else
-                If My.Application.INI("debugMode", "") Then
+                If My.Application.INI("debugMode", "False") Then
                 End If
                 Dim PickCodeForm As New frmCodePicker
                 ' The classification ID is handed to the picker through AccessibleDescription.
                 PickCodeForm.AccessibleDescription = rowCopy("ClassificationID").ToString
                 PickCodeForm.TopMost = True
-                If My.Application.INI("debugMode", "") Then
+                If My.Application.INI("debugMode", "False") Then
                     PickCodeForm.TopMost = False
                 End If
                 ' This dialog closes only when the picker returns a result. Otherwise it stays
@@ -380,7 +380,7 @@ Public Class frmDwellingSearch
 
             NewCallOwner = Nothing
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -413,7 +413,7 @@ Public Class frmDwellingSearch
             iform.Text = "OfficerPulse - Account History"
             Dim dispid As String
             ' Without a stored dispatcher ID, a default Guid is sent as uid.
-            If My.Application.INI("LastDispatcherID", "") Is Nothing Then
+            If My.Application.INI("LastDispatcherID", "") = "" Then
                 Dim g As Guid
                 g = Nothing
                 dispid = g.ToString
@@ -432,6 +432,7 @@ Public Class frmDwellingSearch
             iform.MenuStrip1.Visible = False
             iform.CheckBox1.Visible = False
             iform.ShowDialog()
+            iform.Dispose()
         Catch ex As Exception
         End Try
     End Sub
