@@ -17,7 +17,7 @@ Public Class frmCodePickerForMapped
         TextBoxSearch.Focus()
 
         'If needed add, "LET OFFICER DECIDE" button that emulates action of Enter bypass button
-        If My.Application.INI.Item("DispatchAllowNoCaseTypes", "") Then
+        If My.Application.INI.Item("DispatchAllowNoCaseTypes", "False") Then
             ButtonLetOfficerDecide.Visible = True
         End If
 
@@ -173,7 +173,7 @@ Public Class frmCodePickerForMapped
 
     Private Sub frmCodePicker_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'If needed add, "LET OFFICER DECIDE" button that emulates action of Enter bypass button
-        If My.Application.INI.Item("DispatchAllowNoCaseTypes", "") Then
+        If My.Application.INI.Item("DispatchAllowNoCaseTypes", "False") Then
             ButtonLetOfficerDecide.Visible = True
         End If
         'Whenever this form is loaded up we need to grab current Cache of dispatch codes in case they updated.

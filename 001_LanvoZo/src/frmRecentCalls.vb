@@ -690,7 +690,7 @@ Public Class frmRecentCalls
                     Dim nnc = New frmNewCall
                     nnc.EditMode = True
                     nnc.CallID = CInt(nnc.TopMost)
-                    If CBool(My.Application.INI("debugMode", "")) Then
+                    If CBool(My.Application.INI("debugMode", "False")) Then
                     End If
                     nnc.Show(Me, True, CInt(dgvRecentCalls.Rows(dgvRecentCalls.SelectedCells(0).RowIndex).DataBoundItem("ID")), dgvRecentCalls.Rows(dgvRecentCalls.SelectedCells(0).RowIndex))
                 End If
