@@ -29,7 +29,7 @@ Partial Public Class frmNewCall
                                     DataRepeaterAvailableOfficers.CurrentItemIndex = dri.ItemIndex
                                     ' Selects the row, then runs the same handler as a
                                     ' double-click on it. Only the first matching row is used.
-                                    PictureFace_DoubleClick(DirectCast(DataRepeaterAvailableOfficers.Controls(dri.ItemIndex).Controls("LabelInstructions"), Label), Nothing)
+                                    PictureFace_DoubleClick(DirectCast(dri.Controls("LabelInstructions"), Label), Nothing)
                                     Exit For
                                 End If
                             Next
@@ -132,7 +132,7 @@ Partial Public Class frmNewCall
             CallID = _CallID
 
             ' Work on copies, so removing assigned officers from the available list does not alter
-            ' frmStatusMap's caches. If there is no marker cache, snapshotDevices stays Nothing.
+            ' frmStatusMap's caches. If there is no marker cache, snapshotDevices keeps its empty table.
             If frmStatusMap.cacheMarkers IsNot Nothing Then
                 snapshotDevices = frmStatusMap.cacheMarkers.Copy
                 snapshotDevicesTemp = snapshotDevices.Copy
@@ -301,7 +301,7 @@ Partial Public Class frmNewCall
             Me.Show(owner)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 

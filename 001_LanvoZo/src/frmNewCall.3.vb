@@ -32,8 +32,7 @@ Partial Public Class frmNewCall
             ' IF THE MARKER ID IS NOT A GUID, PARSE THROWS AND THE FORM IS NEVER SHOWN.
             Me.InfoLayerID = Guid.Parse(_markerDr("ID").ToString)
 
-            ' CACHEMARKERS MAY BE NOTHING. THEN SNAPSHOTDEVICES STAYS NOTHING AND THE AVAILABLE
-            ' LIST GETS AN EMPTY TABLE.
+            ' CACHEMARKERS MAY BE NOTHING. THEN SNAPSHOTDEVICES KEEPS ITS EMPTY TABLE.
             If Not frmStatusMap.cacheMarkers Is Nothing Then
                 Me.snapshotDevices = frmStatusMap.cacheMarkers.Copy
                 Me.snapshotDevicesTemp = snapshotDevices.Copy
@@ -131,7 +130,7 @@ Partial Public Class frmNewCall
             ' WITH ONE ARGUMENT THIS CALLS THE INHERITED FORM.SHOW, NOT THIS OVERLOAD.
             Me.Show(CType(owner, IWin32Window))
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub RefreshDwellingCallerChoices(ByVal _dwellingID As Integer)
@@ -268,7 +267,7 @@ Partial Public Class frmNewCall
                 Exit Sub
             End If
 
-            If My.Application.INI.Item("debugMode", "") Then
+            If My.Application.INI.Item("debugMode", "False") Then
             End If
 
 
@@ -278,7 +277,7 @@ Partial Public Class frmNewCall
 
             ' THE DEBUGMODE VALUE MUST CONVERT TO A BOOLEAN. IF IT DOES NOT, THE SEARCH IS NOT
             ' SHOWN.
-            If My.Application.INI.Item("debugMode", "") Then
+            If My.Application.INI.Item("debugMode", "False") Then
                 myS.TopMost = False
             End If
 

@@ -4,8 +4,8 @@ Partial Public Class frmNewCall
 	Inherits System.Windows.Forms.Form
 
 	''' <summary>
-	''' Rebuilds the question and milestone panels for one call type. Any exception is swallowed,
-	''' and it then skips enabling the four panels at the end.
+	''' Rebuilds the question and milestone panels for one call type. Any exception is shown, and
+	''' it then skips enabling the four panels at the end.
 	''' </summary>
 	Public Sub refreshinfo(ByVal _CodeType As Guid, ByVal _CallRow As DataGridViewRow)
 		Try
@@ -26,7 +26,7 @@ Partial Public Class frmNewCall
 						dtCurrentInspection = _dsInactive.Tables(0)
 					End If
 				Catch ex As Exception
-
+					MsgBox(ex.Message)
 				End Try
 
 				Try
@@ -44,12 +44,15 @@ Partial Public Class frmNewCall
 						End If
 					End If
 				Catch ex As Exception
-
+					MsgBox(ex.Message)
 				End Try
 			End If
 
 
-			' Old panels are removed so that a repeat refresh does not stack a second set.
+			' Old panels are disposed and removed so that a repeat refresh does not stack a second set.
+			For Each oldPanel As Control In FlowLayoutPanelMilestones.Controls.Cast(Of Control).Concat(FlowLayoutPanelQuestions.Controls.Cast(Of Control)).ToArray
+				oldPanel.Dispose()
+			Next
 			FlowLayoutPanelMilestones.Controls.Clear()
 			FlowLayoutPanelQuestions.Controls.Clear()
 
@@ -216,9 +219,10 @@ Partial Public Class frmNewCall
 							For Each drcodes1 As DataRow In dtCurrentInspection.Rows
 								If panel.Tag.ToString = drcodes1("QuestionID").ToString Then
 									' Value is set only after Minimum and Maximum. A saved
-									' response outside that range, or text that is not a number,
-									' throws and ends the whole refresh.
-									numbox.Value = CType(drcodes1("ResponseText"), Decimal)
+									' response outside that range is brought to its nearer bound;
+									' text that is not a number leaves the box at its minimum.
+									Dim savedNumber As Decimal
+									If Decimal.TryParse(drcodes1("ResponseText").ToString, savedNumber) Then numbox.Value = Math.Min(Math.Max(savedNumber, numbox.Minimum), numbox.Maximum)
 									Exit For
 								End If
 							Next
@@ -415,7 +419,7 @@ Partial Public Class frmNewCall
 			PanelNotes.Enabled = True
 
 		Catch ex As Exception
-
+			MsgBox(ex.Message)
 		End Try
 
 	End Sub

@@ -79,7 +79,8 @@ Partial Public Class frmNewCall
             End If
             Return found
         Catch ex As Exception
-            Return False
+            MsgBox(ex.Message)
+            Return True
         End Try
     End Function
 
@@ -117,8 +118,8 @@ Partial Public Class frmNewCall
                             result = CType(qst.Controls(0), NumericUpDown).Value.ToString
                         Case GetType(CheckedListBox).Name
                             For Each itm As String In CType(qst.Controls(0), CheckedListBox).CheckedItems
-                                ' Items A and B give ", A, B", with a leading separator.
-                                result = result + ", " + itm
+                                ' Items A and B give "A, B".
+                                result = If(result = "", itm, result + ", " + itm)
                             Next
                         Case GetType(Button).Name
                             result = CType(qst.Controls(0), Button).AccessibleDescription

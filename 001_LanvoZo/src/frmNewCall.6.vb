@@ -23,7 +23,7 @@ Partial Public Class frmNewCall
 
 
             ' String.Format fills {0} and {1} below: with the CaseNumber column and parameter when
-            ' EnableCaseNumbers reads "True", and with nothing when it reads "False".
+            ' EnableCaseNumbers reads as True, and with nothing otherwise.
             strNewCall = "INSERT INTO [PulseDB].[dbo].Sites_Dispatch_Calls(SiteID, Caller, Notes, CreationTime, CallClosed" &
                 ", DontAutoClose, DispatcherID, CallTypeID, CodeID, Priority, Description, Assigned1, Assigned2, Assigned3" &
                 ", Assigned4, Assigned5, Assigned6, Priority1, Priority2, Priority3, Priority4, Priority5, Priority6, Latitude" &
@@ -35,11 +35,11 @@ Partial Public Class frmNewCall
 
 
 
-            Dim strEnableCaseNumbers As String = My.Application.INI.Read("EnableCaseNumbers", "")
-            If (strEnableCaseNumbers = CStr(True)) Then
+            Dim strEnableCaseNumbers As String = My.Application.INI.Read("EnableCaseNumbers", "False")
+            If (CBool(strEnableCaseNumbers)) Then
 
                 strNewCall = String.Format(strNewCall, ", CaseNumber", ",@CaseNumber")
-            ElseIf (strEnableCaseNumbers = CStr(False)) Then
+            Else
                 strNewCall = String.Format(strNewCall, "", "")
             End If
 
@@ -63,7 +63,7 @@ Partial Public Class frmNewCall
 
             sqlNewCall.Parameters.AddWithValue("@SiteID", SharedFunctions.ReadSetting("S"))
             ' LastDispatcherID must parse as a Guid. If it doesn't, Guid.Parse throws and the save
-            ' ends in the Catch with no message.
+            ' ends in the Catch, which shows the error.
             sqlNewCall.Parameters.AddWithValue("@DispatcherID", Guid.Parse(My.Application.INI.Read("LastDispatcherID", "")))
             sqlNewCall.Parameters.AddWithValue("@DispatchLocationDescription", My.Application.INI.Read("DispatchDescription", ""))
 
@@ -74,7 +74,7 @@ Partial Public Class frmNewCall
 
             ' @CaseNumber has to exist exactly when the CaseNumber column was added to the
             ' statement above.
-            If My.Application.INI.Read("EnableCaseNumbers", "") Then
+            If My.Application.INI.Read("EnableCaseNumbers", "False") Then
                 sqlNewCall.Parameters.AddWithValue("@CaseNumber", "0")
             End If
 
@@ -243,7 +243,7 @@ Partial Public Class frmNewCall
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -317,12 +317,13 @@ Partial Public Class frmNewCall
         End Try
     End Function
     ''' <summary>
-    ''' Same lookup as GetDistance, but returns the distance unformatted.
+    ''' Same lookup as GetDistance, but returns the distance unformatted, or Double.MaxValue where
+    ''' GetDistance has no distance to show.
     ''' </summary>
     Public Function GetDistanceRaw(ByVal _UserID As Guid, ByVal _ToWhere As PointLatLng) As Double
         Try
             If _ToWhere = Nothing Then
-                Return "No Geocoding"
+                Return Double.MaxValue
             End If
 
             Try
@@ -339,9 +340,9 @@ Partial Public Class frmNewCall
             Catch ex As Exception
 
             End Try
-            Return "N/A"
+            Return Double.MaxValue
         Catch ex As Exception
-            Return "N/A"
+            Return Double.MaxValue
         End Try
     End Function
 

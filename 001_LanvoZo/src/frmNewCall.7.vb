@@ -113,12 +113,12 @@ Partial Public Class frmNewCall
 
     Private Sub ButtonNewSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            If My.Application.INI("debugMode", "") Then
+            If My.Application.INI("debugMode", "False") Then
             End If
             Dim myFrmDwell As New frmDwellingSearch
             myFrmDwell.TopMost = True
             ' In debug mode the search window is not kept on top.
-            If My.Application.INI("debugMode", "") Then
+            If My.Application.INI("debugMode", "False") Then
                 myFrmDwell.TopMost = False
             End If
             myFrmDwell.ShowDialog(Me)
@@ -137,6 +137,9 @@ Partial Public Class frmNewCall
                     DataRepeaterAvailableOfficers.DataSource = New DataTable
                 Else
 
+                    ' Same rebuild as in unit mode: make a fresh copy of the full user list, bind
+                    ' to it, then drop every user who is already assigned.
+                    snapshotUsers = snapshotUsersTemp.Copy
                     LabelInitials.DataBindings.Clear()
                     LabelInitials.DataBindings.Add("Text", snapshotUsers, "Username")
                     ' Users carry no status, so the tag is set to 0 here. In unit mode it is bound
@@ -151,9 +154,6 @@ Partial Public Class frmNewCall
 
                     LabelInstructions.DataBindings.Clear()
 
-                    ' Same rebuild as in unit mode: make a fresh copy of the full user list, then
-                    ' drop every user who is already assigned.
-                    snapshotUsers = snapshotUsersTemp.Copy
                     DataRepeaterAvailableOfficers.DataSource = snapshotUsers
 
                     Dim placeHolder As New ArrayList
@@ -187,6 +187,9 @@ Partial Public Class frmNewCall
                     Me.DataRepeaterAvailableOfficers.DataSource = New DataTable
                 Else
 
+                    ' Rebuild from the full device list, then remove the units of officers already
+                    ' assigned. The labels and the template are bound to this same copy.
+                    snapshotDevices = snapshotDevicesTemp.Copy
                     LabelInitials.DataBindings.Clear()
                     LabelInitials.DataBindings.Add("Text", snapshotDevices, "DeviceDescription")
                     LabelInitials.DataBindings.Add("Tag", snapshotDevices, "Status")
@@ -199,9 +202,6 @@ Partial Public Class frmNewCall
                     LabelInstructions.DataBindings.Clear()
                     LabelInstructions.DataBindings.Add("Text", snapshotDevices, "RowNumber")
 
-                    ' Rebuild from the full device list, then remove the units of officers already
-                    ' assigned.
-                    snapshotDevices = snapshotDevicesTemp.Copy
                     Me.DataRepeaterAvailableOfficers.DataSource = snapshotDevices
 
                     Dim placeHolder As New ArrayList
@@ -239,14 +239,14 @@ Partial Public Class frmNewCall
                 ' The first row is painted as a yellow header. Rows that start with "Security
                 ' Code:" are painted red with white text.
                 If e.Index = 0 Then
-                    g.FillRectangle(New SolidBrush(Color.Yellow), e.Bounds)
-                    g.DrawString(lsender.Items(e.Index).ToString(), e.Font, New SolidBrush(Color.Black), New PointF(e.Bounds.X, e.Bounds.Y))
+                    g.FillRectangle(Brushes.Yellow, e.Bounds)
+                    g.DrawString(lsender.Items(e.Index).ToString(), e.Font, Brushes.Black, New PointF(e.Bounds.X, e.Bounds.Y))
                 ElseIf lsender.Items(e.Index).ToString.StartsWith("Security Code:") Then
-                    g.FillRectangle(New SolidBrush(Color.Red), e.Bounds)
-                    g.DrawString(lsender.Items(e.Index).ToString(), e.Font, New SolidBrush(Color.White), New PointF(e.Bounds.X, e.Bounds.Y))
+                    g.FillRectangle(Brushes.Red, e.Bounds)
+                    g.DrawString(lsender.Items(e.Index).ToString(), e.Font, Brushes.White, New PointF(e.Bounds.X, e.Bounds.Y))
                 Else
-                    g.FillRectangle(New SolidBrush(Color.White), e.Bounds)
-                    g.DrawString(lsender.Items(e.Index).ToString(), e.Font, New SolidBrush(Color.Black), New PointF(e.Bounds.X, e.Bounds.Y))
+                    g.FillRectangle(Brushes.White, e.Bounds)
+                    g.DrawString(lsender.Items(e.Index).ToString(), e.Font, Brushes.Black, New PointF(e.Bounds.X, e.Bounds.Y))
                 End If
             End If
 
@@ -474,7 +474,7 @@ Partial Public Class frmNewCall
                 sqlCMD.Parameters.AddWithValue("@ID", CallID)
                 sqlCMD.Parameters.AddWithValue("@ClosingTime", My.Application.ServerClock)
                 ' Guid.Parse throws if LastDispatcherID is missing or malformed. The catch then
-                ' ends the close silently.
+                ' ends the close and shows the error.
                 sqlCMD.Parameters.AddWithValue("@ClosingUserID", Guid.Parse(My.Application.INI("LastDispatcherID", "")))
 
                 ' Top-most is dropped while the comment box is open so the box is not hidden
@@ -505,7 +505,7 @@ Partial Public Class frmNewCall
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -539,7 +539,7 @@ Partial Public Class frmNewCall
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 

@@ -206,7 +206,7 @@ Public Class NewCallTests
         Const answers As String = "SELECT group_concat(ResponseText, '|') FROM Logs_InspectionsFromDispatches_Details WHERE InspectionID IN (SELECT ID FROM Logs_InspectionsFromDispatches WHERE LinkID = 3)"
         Const milestones As String = "SELECT group_concat(StageName || '|' || AuthoredDate || '|' || AuthorID) FROM Logs_ProgressFromDispatches WHERE CallLogID = 3"
         Assert.Equal("Smith, John|Panel beeping|" & Alarm & "|1001|0f000000-0000-0000-0000-000000000002", TestApp.Scalar("SELECT Caller || '|' || Notes || '|' || CodeID || '|' || DwellingID || '|' || Assigned1 FROM Sites_Dispatch_Calls WHERE ID = 3"))
-        Assert.Equal("Zone 4|Yes|2|, Front, Garage|Tom Key~555-0199~Neighbor", TestApp.Scalar(answers))
+        Assert.Equal("Zone 4|Yes|2|Front, Garage|Tom Key~555-0199~Neighbor", TestApp.Scalar(answers))
         Assert.Equal(stamp, TestApp.Scalar(milestones))
 
         Dim edit As frmNewCall = EditCall(3)
@@ -219,8 +219,35 @@ Public Class NewCallTests
         Assert.Empty(Answering(AddressOf edit.ButtonSave.PerformClick))
         Assert.True(edit.IsDisposed)
         Assert.Equal("Panel reset", TestApp.Scalar("SELECT Notes FROM Sites_Dispatch_Calls WHERE ID = 3"))
-        Assert.Equal("Zone 4|Yes|2|, Front, Garage|Tom Key~555-0199~Neighbor", TestApp.Scalar(answers))
+        Assert.Equal("Zone 4|Yes|2|Front, Garage|Tom Key~555-0199~Neighbor", TestApp.Scalar(answers))
         Assert.Equal(stamp, TestApp.Scalar(milestones))
+    End Sub
+
+    <Fact>
+    Public Sub EditShowsANumberSavedOutsideItsQuestionsBoundsAndSaysWhyAnAnswerCannotShow()
+        TestApp.Sql("UPDATE Sites_Dispatch_Calls SET CallClosed = 0 WHERE ID = 2")
+        TestApp.Sql("INSERT INTO Logs_InspectionsFromDispatches_Details (InspectionID, QuestionID, QuestionDescription, ResponseType, ResponseText) VALUES (1, 'a2000000-0000-0000-0000-000000000003', 'Officers on scene', 8, '12')")
+        Dim edit As frmNewCall = Nothing
+        Assert.Empty(Answering(Sub() edit = EditCall(2)))
+        Assert.Equal(10D, CType(Questions(edit)(2), NumericUpDown).Value)
+        Assert.Equal({"Arrived On Scene", "Cleared"}, edit.FlowLayoutPanelMilestones.Controls.Cast(Of Control).Select(Function(m) m.Controls(2).Text))
+        Key(edit, Keys.Escape)
+        Application.OpenForms.OfType(Of frmRecentCalls).Single.Close()
+
+        TestApp.Sql("UPDATE Logs_InspectionsFromDispatches_Details SET ResponseText = NULL WHERE QuestionID = 'a2000000-0000-0000-0000-000000000001'")
+        Assert.Equal({"Conversion from type 'DBNull' to type 'String' is not valid."}, Answering(Sub() EditCall(2)))
+    End Sub
+
+    <Fact>
+    Public Sub SaveSaysWhyItCannotAfterSignOffAndTakesCaseNumbersSetInLowerCase()
+        Dim form As frmNewCall = NewCall()
+        PickDwelling(form, Keys.F1, "smi", "10-99")
+        TestApp.INI("LastDispatcherID") = ""
+        Assert.Equal({"Unrecognized Guid format."}, Answering(AddressOf form.ButtonSave.PerformClick))
+        TestApp.SignOn()
+        TestApp.INI("EnableCaseNumbers") = "true"
+        Assert.Empty(Answering(AddressOf form.ButtonSave.PerformClick))
+        Assert.Equal("0", TestApp.Scalar("SELECT CaseNumber FROM Sites_Dispatch_Calls WHERE ID = 3"))
     End Sub
 
     <Fact>
@@ -257,6 +284,15 @@ Public Class NewCallTests
         Assert.Equal({"Unit 1"}, Assigned(form))
         Assert.Equal({"Unit 2|PN|625.7ft", "Unit 3||"}, Units(form))
         Assert.Equal({"Assigned officers must not already be set in order to use this function!"}, Answering(AddressOf form.Button8.PerformClick))
+    End Sub
+
+    <Fact>
+    Public Sub PickNearestAmongEveryonePassesOverThoseWithoutAUnit()
+        Dim form As frmNewCall = NewCall()
+        PickDwelling(form, Keys.F2, "14", "10-99")
+        Key(form, Keys.F7)
+        Key(form, Keys.F9)
+        Assert.Equal({"Lee Carter"}, Assigned(form))
     End Sub
 
     <Fact>
@@ -319,6 +355,17 @@ Public Class NewCallTests
         Dim form As New frmNewCall
         Assert.Equal({"No available call codes to dispatch!"}, Answering(Sub() form.Show(Map, False, 0, Nothing)))
         Assert.True(form.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub NewAndInfoLayerCallsSayWhyTheyCannotOpenWithoutTheUsers()
+        frmStatusMap.cachedUsers = Nothing
+        Const noUsers As String = "Object reference not set to an instance of an object"
+        Dim form As New frmNewCall
+        Assert.Equal({noUsers}, Answering(Sub() form.Show(Map, False, 0, Nothing)))
+        Dim pool As DataRow = frmStatusMap.cachedOutdoorMarkers.Rows.Cast(Of DataRow).Single(Function(r) r("Description").ToString = "North Pool")
+        Dim infoLayer As New frmNewCall
+        Assert.Equal({noUsers}, Answering(Sub() infoLayer.Show(Map, pool, New PointLatLng(40.0026, -75.0024))))
     End Sub
 
     <Fact>
