@@ -550,7 +550,7 @@ Partial Public Class frmNewCall
 
             Dim tempLastDispatcherID As String
             ' A missing dispatcher id falls back to the all-zero Guid text.
-            If My.Application.INI("LastDispatcherID", "") Is Nothing Then
+            If My.Application.INI("LastDispatcherID", "") = "" Then
                 tempLastDispatcherID = New Guid().ToString
             Else
                 tempLastDispatcherID = My.Application.INI("LastDispatcherID", "")
@@ -565,6 +565,7 @@ Partial Public Class frmNewCall
             myWebPopup.MenuStrip1.Visible = False
             myWebPopup.CheckBox1.Visible = False
             myWebPopup.ShowDialog()
+            myWebPopup.Dispose()
         Catch ex As Exception
 
         End Try
