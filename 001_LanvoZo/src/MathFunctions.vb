@@ -27,9 +27,10 @@ Public Class MathFunctions
 
 
     Public Shared Function acos(ByVal rad) As Object
-        ' Arccosine through the arctangent identity, with -1 mapped to pi.
-        If Math.Abs(rad) <> 1 Then acos = pi / 2 - Math.Atan(rad / Math.Sqrt(1 - rad * rad)) _
-        Else If rad = -1 Then acos = pi
+        ' Arccosine through the arctangent identity. A cosine of 1 or -1, or one that rounding pushes
+        ' just past it, gives zero (Nothing) or pi.
+        If Math.Abs(rad) < 1 Then acos = pi / 2 - Math.Atan(rad / Math.Sqrt(1 - rad * rad)) _
+        Else If rad <= -1 Then acos = pi
     End Function
 
     Public Shared Function deg2rad(ByVal Deg)
@@ -41,6 +42,6 @@ Public Class MathFunctions
     End Function
 
     Public Shared Function IsOdd(paramId As Long)
-        Return Not (paramId And 1)
+        Return (paramId And 1) <> 0
     End Function
 End Class

@@ -14,6 +14,7 @@ Public Class dialogCoordinatePicker
     ''' </summary>
     Public Overloads Function ShowDialog(owner As Form, int As Integer, Optional InitLocation As PointLatLng = Nothing) As PointLatLng
 
+        m_ReturnPoint = New PointLatLng(0.0, 0.0)
         GMapControl1.MapProvider = BingHybridMapProvider.Instance
         GMapControl1.Zoom = My.Application.INI("SiteZoomLevel", "")
         GMapControl1.Manager.Mode = AccessMode.ServerAndCache
@@ -21,7 +22,7 @@ Public Class dialogCoordinatePicker
         If InitLocation <> Nothing Then
             GMapControl1.Position = InitLocation
         Else
-            GMapControl1.Position = New PointLatLng(My.Application.INI("SiteCenterLat", ""), My.Application.INI("SiteCenterLat", ""))
+            GMapControl1.Position = New PointLatLng(My.Application.INI("SiteCenterLat", ""), My.Application.INI("SiteCenterLong", ""))
         End If
 
         Me.center = New GMap.NET.WindowsForms.Markers.GMarkerCross(GMapControl1.Position)
@@ -40,9 +41,9 @@ Public Class dialogCoordinatePicker
         ' Distinct TypeID/TypeDescription pairs give one combo entry per site type.
         Dim varCopy As DataTable = dv.ToTable(True, "TypeID", "TypeDescription")
         varCopy.DefaultView.Sort = "TypeDescription"
-        ComboBox1.DataSource = varCopy
         ComboBox1.DisplayMember = "TypeDescription"
         ComboBox1.ValueMember = "TypeID"
+        ComboBox1.DataSource = varCopy
 
         ' Fills the site list for the first type; skipped with no types because the handler reads
         ' SelectedValue.

@@ -41,15 +41,16 @@ Public Class frmProximity
         'OverlayBackGround
         Dim maOverlayBackGround As GMapOverlay = New GMapOverlay("devices")
 
-        ' Each marker's pixel position is recomputed for this control's zoom and offset before it
-        ' joins this overlay.
+        ' Each device gets its own marker here, placed for this control's zoom and offset, so the
+        ' status map's markers keep their positions and overlay.
         For Each v As GMapMarker In frmStatusMap.devicesOverlay.Markers
-            Me.GMapControl1.UpdateMarkerLocalPosition(v)
-            maOverlayBackGround.Markers().Add(v)
+            Dim copy As New CustomMarkers.GMapMarkerDeviceFace(v.Position, CType(v, CustomMarkers.GMapMarkerDeviceFace).faceImage) With {.ToolTipText = v.ToolTipText, .Tag = v.Tag}
+            Me.GMapControl1.UpdateMarkerLocalPosition(copy)
+            maOverlayBackGround.Markers().Add(copy)
 
         Next
 
-        center = New GMarkerCross(InitLocation)
+        center = New GMarkerCross(GMapControl1.Position)
         Dim top As New GMapOverlay("top")
         Me.GMapControl1.Overlays.Clear()
         Me.GMapControl1.Overlays.Add(top)

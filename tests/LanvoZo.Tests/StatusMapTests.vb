@@ -23,6 +23,37 @@ Public Class StatusMapTests
     End Sub
 
     <Fact>
+    Public Sub AUnitStandingOnTheDispatchPointIsNoDistanceAway()
+        TestApp.Start()
+        TestApp.Sql("UPDATE Sites SET SiteCenterLat = 40.0032")
+        TestApp.Sql("UPDATE Sites_Devices SET Latitude = 40.0032, Longitude = -75.0025 WHERE DeviceDescription = 'Unit 1'")
+        Dim map As frmStatusMap = ShowMap()
+        Assert.StartsWith("UNIT 1 - LEE CARTER (0.0FT)", map.ListView2.Items(0).Text)
+    End Sub
+
+    <Fact>
+    Public Sub ProximityMapFromANewCallLeavesTheMapsDeviceMarkersInPlace()
+        TestApp.Start()
+        Dim map As frmStatusMap = ShowMap()
+        SignOn()
+        Dim marker As GMap.NET.WindowsForms.GMapMarker = frmStatusMap.devicesOverlay.Markers(0)
+        Dim at As Point = marker.LocalPosition
+        Dim newCall As New frmNewCall
+        newCall.Show(map, False, 0, Nothing)
+        TestApp.Pump()
+        Answering(Sub() Key(newCall, Keys.F5), steps:={Sub(f) CType(f, dialogCoordinatePicker).ButtonSetLocation.PerformClick()})
+        Dim seen As Integer = 0
+        Answering(Sub() Key(newCall, Keys.F11), steps:={
+              Sub(f)
+                  seen = CType(f, frmProximity).GMapControl1.Overlays.Single(Function(o) o.Id = "devices").Markers.Count
+                  Key(f, Keys.Escape)
+              End Sub})
+        Assert.Equal(2, seen)
+        Assert.Same(frmStatusMap.devicesOverlay, marker.Overlay)
+        Assert.Equal(at, marker.LocalPosition)
+    End Sub
+
+    <Fact>
     Public Sub SignOnRefusesAWrongPasswordTakesTheRightOneAndSignOffUndoesIt()
         TestApp.Start()
         Dim map As frmStatusMap = ShowMap()
