@@ -65,8 +65,6 @@ Partial Public Class frmStatusMap
                 myGeoZoneBoxes = cacheGeoZones
             End If
 
-            GMapControl1.Overlays.Clear()
-
             ' The fence is built from INI strings as top-left latitude and longitude plus a width
             ' in longitude and a height in latitude. A missing key makes the conversion throw and
             ' skips the whole refresh.
@@ -220,8 +218,10 @@ Partial Public Class frmStatusMap
                 Next
             End If
 
-            ' Overlays are added in this order and later ones draw over earlier ones, so open
-            ' calls sit on top and hazards near the bottom.
+            ' The old overlays are cleared only now, so a failure above keeps the map's last
+            ' picture. Overlays are added in this order and later ones draw over earlier ones, so
+            ' open calls sit on top and hazards near the bottom.
+            GMapControl1.Overlays.Clear()
             GMapControl1.Overlays.Add(topOverlay)
             GMapControl1.Overlays.Add(hazardsOverlay)
 
@@ -378,12 +378,12 @@ Partial Public Class frmStatusMap
 
     Private Sub ButtonNewCall_Click(sender As Object, e As EventArgs) Handles ButtonNewCall.Click
         Try
-            If My.Application.INI("debugMode", "") = True Then
+            If My.Application.INI("debugMode", "False") = True Then
 
             End If
 
             Dim tempFrm As New frmNewCall
-            If My.Application.INI("debugMode", "") = True Then
+            If My.Application.INI("debugMode", "False") = True Then
                 tempFrm.TopMost = False
             End If
             tempFrm.Show(Me, False, 0, Nothing)
@@ -468,6 +468,7 @@ Partial Public Class frmStatusMap
                                 ' ahead stores 30.
                                 My.Application.INI("ServerClockDiff") = DateDiff(DateInterval.Second, Now(), My.Application.ServerClock)
                                 My.Application.INI.Save()
+                                Return True
                             Catch ex As Exception
 
                             End Try

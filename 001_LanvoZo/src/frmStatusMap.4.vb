@@ -331,12 +331,12 @@ Partial Public Class frmStatusMap
                                         Exit Sub
                                     End If
 
-                                    If CBool(My.Application.INI("debugMode", "")) = True Then 'developer debugger
+                                    If CBool(My.Application.INI("debugMode", "False")) = True Then 'developer debugger
                                     End If
 
                                     Dim frmNewCall As New frmNewCall
 
-                                    If CBool(My.Application.INI("debugMode", "")) = True Then
+                                    If CBool(My.Application.INI("debugMode", "False")) = True Then
                                         ' In debug mode, the new call form is kept from staying
                                         ' above other windows.
                                         frmNewCall.TopMost = False
@@ -385,12 +385,12 @@ Partial Public Class frmStatusMap
                                 Exit Sub
                             End If
                             If MsgBox("Would you like to open a new """ & row("CodeDescription").ToString.ToUpper & """ call type at  " & row("Description").ToString.ToUpper & "?", vbYesNo) = MsgBoxResult.Yes Then
-                                If CBool(My.Application.INI("debugMode", "")) = True Then 'developer debugger
+                                If CBool(My.Application.INI("debugMode", "False")) = True Then 'developer debugger
                                 End If
 
                                 Dim frmNewCall As New frmNewCall
 
-                                If CBool(My.Application.INI("debugMode", "")) = True Then
+                                If CBool(My.Application.INI("debugMode", "False")) = True Then
                                 End If
 
                                 ' The new call uses the clicked point rather than the marker's
