@@ -126,7 +126,8 @@ Partial Public Class frmStatusMap
             Catch ex As Exception
                 mustSync = True
             End Try
-
+        Else
+            mustSync = True
         End If
 
         ' Each cache below follows the same rule. A missing or unreadable file forces a sync. A
@@ -368,12 +369,13 @@ Partial Public Class frmStatusMap
     ''' </summary>
     Public Sub ShowHazardDetail(sender As Object, e As EventArgs)
         AllowTransparency = True
-        Opacity = 50
+        Opacity = 0.5
 
         Dim DeviceMessage As New frmDeviceDetail
 
         DeviceMessage.TextBoxTitle.Text = sender.Tag
         DeviceMessage.ShowDialog()
+        Opacity = 1
 
     End Sub
 

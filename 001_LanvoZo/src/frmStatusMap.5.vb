@@ -56,18 +56,22 @@ Partial Public Class frmStatusMap
 
                             ' GeoZone holds "lat,lon" pairs joined by ";", e.g. "1.5,2.5;3.0,4.0"
                             ' gives two points. Each part converts to Double with the current
-                            ' culture. A malformed pair throws, and the outer Catch ends the whole
-                            ' loop, so later rows are not drawn.
+                            ' culture. A malformed pair throws, and only that row's zone is
+                            ' skipped; later rows are still drawn.
                             Dim pnts As String() = dr("GeoZone").ToString.Split(";")
                             Dim markers As New List(Of PointLatLng)
 
-                            For co = 0 To pnts.Length - 1
-                                Dim lat As Double = pnts(co).Split(",")(0)
-                                Dim lon As Double = pnts(co).Split(",")(1)
+                            Try
+                                For co = 0 To pnts.Length - 1
+                                    Dim lat As Double = pnts(co).Split(",")(0)
+                                    Dim lon As Double = pnts(co).Split(",")(1)
 
-                                Dim pnt As New PointLatLng(lat, lon)
-                                markers.Add(pnt)
-                            Next
+                                    Dim pnt As New PointLatLng(lat, lon)
+                                    markers.Add(pnt)
+                                Next
+                            Catch
+                                Continue For
+                            End Try
                             ' True keeps the zones already added for earlier rows. The polygon Tag
                             ' is the row ID.
                             ShowPolygon(markers, True, dr("ID"))
@@ -217,13 +221,19 @@ Partial Public Class frmStatusMap
                         Dim pnts As String() = dr("GeoZone").ToString.Split(";")
                         Dim markers As New List(Of PointLatLng)
 
-                        For co = 0 To pnts.Length - 1
-                            Dim lat As Double = pnts(co).Split(",")(0)
-                            Dim lon As Double = pnts(co).Split(",")(1)
+                        ' A malformed zone skips only its own row, so the reset and sync below
+                        ' still run.
+                        Try
+                            For co = 0 To pnts.Length - 1
+                                Dim lat As Double = pnts(co).Split(",")(0)
+                                Dim lon As Double = pnts(co).Split(",")(1)
 
-                            Dim pnt As New PointLatLng(lat, lon)
-                            markers.Add(pnt)
-                        Next
+                                Dim pnt As New PointLatLng(lat, lon)
+                                markers.Add(pnt)
+                            Next
+                        Catch
+                            Continue For
+                        End Try
                         ' DontClear is True so every zone builds up after the single clear above.
                         ShowPolygon(markers, dr, True)
 
@@ -255,11 +265,11 @@ Partial Public Class frmStatusMap
         Try
             If _DontClear = False Then topOverlay.Polygons.Clear()
             Dim polygon As New GMapPolygon(PointsList, "polyShape")
-            ' AuthoredDate is converted before the difference with ServerClock. A row whose date
-            ' fails conversion throws, and its polygon is not added.
-            Dim timeSinceUpdate As Integer = DateDiff(DateInterval.Second, TimeFunctions.ReturnDTAsREALUniversalTime(_dr("AuthoredDate")), My.Application.ServerClock)
             If _DontClear = False Then topOverlay.Polygons.Clear()
             topOverlay.Polygons.Add(polygon)
+            ' AuthoredDate is converted before the difference with ServerClock. This comes after
+            ' the add, so a row whose date fails conversion still gets its polygon.
+            Dim timeSinceUpdate As Integer = DateDiff(DateInterval.Second, TimeFunctions.ReturnDTAsREALUniversalTime(_dr("AuthoredDate")), My.Application.ServerClock)
         Catch ex As Exception
         End Try
 
