@@ -411,11 +411,11 @@ Public Class NewCallTests
         Answering(Sub() Key(form, Keys.F11), steps:={
               Sub(f)
                   Dim proximity As frmProximity = CType(f, frmProximity)
-                  seen.Add(proximity.GMapControl1.Position.ToString)
+                  seen.Add(proximity.GMapControl1.Position.Lat & "," & proximity.GMapControl1.Position.Lng)
                   seen.Add(String.Join("|", proximity.GMapControl1.Overlays.Select(Function(o) o.Id & o.Markers.Count)))
                   Key(proximity, Keys.Escape)
               End Sub})
-        Assert.Equal({"OfficerPulse - Account History", "OfficerPulse - Account History", New PointLatLng(40.0012, -75.0021).ToString, "top1|devices2"}, seen)
+        Assert.Equal({"OfficerPulse - Account History", "OfficerPulse - Account History", "40.0012,-75.0021", "top1|devices2"}, seen)
     End Sub
 
     <Fact>
