@@ -101,18 +101,9 @@ Public Class ServiceTests
         TestApp.Sql("INSERT INTO Clients_Dispatch_Callers (ClientID, Description) VALUES (1, 'Lobby')")
         Lanvodex.Download_If_Different(query, "LastCRCCallers", callers, "callers.xml")
         Assert.Equal(2, callers.Rows.Count)
-    End Sub
 
-    <Fact>
-    Public Sub DownloadIfDifferentKeepsTheStoredCrcWhenTheServiceCannotBeReached()
-        TestApp.Start(sample:=False)
-        SharedFunctions.WriteSetting("10", "S")
-        TestApp.Sql("INSERT INTO Clients_Dispatch_Callers (ClientID, Description) VALUES (1, 'Front Desk')")
-        Const query As String = "SELECT Description FROM Clients_Dispatch_Callers WHERE ClientID = @ClientID"
-        Dim callers As DataTable = Nothing
-        Lanvodex.Download_If_Different(query, "LastCRCCallers", callers, "callers.xml")
+        ' With the service gone the download fails, and the stored checksum stays that of the data held.
         Dim crc As String = TestApp.INI("LastCRCCallers")
-
         TestApp.Stop()
         Lanvodex.Download_If_Different(query, "LastCRCCallers", callers, "callers.xml")
         Assert.Equal(crc, TestApp.INI("LastCRCCallers"))
