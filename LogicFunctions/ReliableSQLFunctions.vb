@@ -186,8 +186,6 @@ Public Class ReliableSQLFunctions
             Dim _RetryPolicy = New RetryPolicy(New SqlDatabaseTransientErrorDetectionStrategy(), maxRetryCount)
             'custom retry strategy
 
-            Dim dummy As New DataSet
-
             Dim timeInterval As TimeSpan = TimeSpan.FromSeconds(3)
 
             'I want to retry 10 times
@@ -356,8 +354,6 @@ Public Class ReliableSQLFunctions
             Dim _RetryPolicy = New RetryPolicy(New SqlDatabaseTransientErrorDetectionStrategy(), 10)
             'custom retry strategy
             Dim returnedID As Object = Nothing
-            Dim dummy As New DataSet
-
             Dim timeInterval As TimeSpan = TimeSpan.FromSeconds(3)
             'I want to retry 10 times
             Dim strategy1 As New FixedInterval("fixed", 10, timeInterval)
@@ -419,8 +415,6 @@ Public Class ReliableSQLFunctions
             Dim _RetryPolicy = New RetryPolicy(New SqlDatabaseTransientErrorDetectionStrategy(), 10)
             'custom retry strategy
             Dim returnedID As Object = Nothing
-            Dim dummy As New DataSet
-
             Dim timeInterval As TimeSpan = TimeSpan.FromSeconds(3)
             'I want to retry 10 times
             Dim strategy1 As New FixedInterval("fixed", 10, timeInterval)
@@ -479,10 +473,8 @@ Public Class ReliableSQLFunctions
         Dim cryptoTransformSHA1 As _
             System.Security.Cryptography.SHA1CryptoServiceProvider = _
             New System.Security.Cryptography.SHA1CryptoServiceProvider()
-        Dim hash As String = BitConverter.ToString( _
+        Return BitConverter.ToString( _
             cryptoTransformSHA1.ComputeHash(buffer)).Replace("-", "")
-
-        Return hash
     End Function
 
     ''' <summary>
@@ -543,13 +535,11 @@ Public Class ReliableSQLFunctions
 
         Try
 
-            Dim connection_string As String = i_SqlCmd.Connection.ConnectionString
-
-            Using connection As New SqlClient.SqlConnection(connection_string)
+            Using connection As New SqlClient.SqlConnection(i_SqlCmd.Connection.ConnectionString)
 
                 Using cmd As New SqlClient.SqlCommand(i_SqlCmd.CommandText, connection)
 
-                    Dim _iKey As Integer
+                    Dim aff_rec As Integer
 
                     cmd.Parameters.Clear()
 
@@ -558,11 +548,11 @@ Public Class ReliableSQLFunctions
                     Next
 
                     cmd.Connection.Open()
-                    _iKey = cmd.ExecuteNonQuery()
+                    aff_rec = cmd.ExecuteNonQuery()
                     cmd.Connection.Close()
 
 
-                    Return _iKey
+                    Return aff_rec
 
                 End Using
 
@@ -584,8 +574,7 @@ Public Class ReliableSQLFunctions
         Dim prm As New SqlParameter("@stream", SqlDbType.Image)
 
         ' ToArray copies the whole buffer regardless of the stream's Position.
-        Dim aryBin As Byte() = strm.ToArray
-        prm.Value = aryBin
+        prm.Value = strm.ToArray
 
 
         SqlCmd.Parameters.Add(prm)
@@ -597,7 +586,7 @@ Public Class ReliableSQLFunctions
             Return True
         Catch Ex As Exception
             sqlCon.Close()
-            MessageBox.Show(Ex.Message.ToString, "Data Error")
+            MessageBox.Show(Ex.Message, "Data Error")
             Return False
         End Try
 
@@ -671,7 +660,7 @@ Public Class ReliableSQLFunctions
             Return True
         Catch Ex As Exception
             sqlCon.Close()
-            MessageBox.Show(Ex.Message.ToString, "Data Error")
+            MessageBox.Show(Ex.Message, "Data Error")
             Return False
         End Try
 

@@ -47,10 +47,9 @@ Public Class StringFunctions
         ' between groups. Example: "555.123.4567" gives "(555) 123-4567". Any other number is
         ' returned as given.
         Dim regexPattern = "^\(?([1-9]\d{2})\)?\D*?([1-9]\d{2})\D*?(\d{4})$"
-        Dim TheMatch As Match = Regex.Match(number, regexPattern.ToString())
+        Dim TheMatch As Match = Regex.Match(number, regexPattern)
         If Not TheMatch.Success Then Return number
-        Dim result = "(" & TheMatch.Groups(1).ToString() & ") " & TheMatch.Groups(2).ToString() & "-" & TheMatch.Groups(3).ToString()
-        Return result
+        Return "(" & TheMatch.Groups(1).ToString() & ") " & TheMatch.Groups(2).ToString() & "-" & TheMatch.Groups(3).ToString()
     End Function
     Public Shared Sub RefreshObjectiveList(_textbox As TextBox, ByVal _listbox As ListBox)
         _listbox.Items.Clear()
@@ -70,12 +69,12 @@ Public Class StringFunctions
     Public Shared Function TrimCustomPhone(_string As Object) As String
         ' Only the prefixes are removed and "Not Asked" is mapped; other text is returned
         ' unchanged.
-        Dim String1 As String = _string.Replace("Optional ", "")
-        String1 = String1.Replace("Required ", "")
-        If String1 = "Not Asked" Then
-            String1 = "Phone"
+        Dim phoneLabel As String = _string.Replace("Optional ", "")
+        phoneLabel = phoneLabel.Replace("Required ", "")
+        If phoneLabel = "Not Asked" Then
+            phoneLabel = "Phone"
         End If
 
-        Return String1
+        Return phoneLabel
     End Function
 End Class
