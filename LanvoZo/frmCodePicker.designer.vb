@@ -28,7 +28,7 @@ Partial Class frmCodePicker
         Me.TextBoxSearch = New System.Windows.Forms.TextBox()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.ComboBoxCodes = New System.Windows.Forms.ListBox()
+        Me.ListBoxCodes = New System.Windows.Forms.ListBox()
         Me.ButtonLetOfficerDecide = New System.Windows.Forms.Button()
         Me.LabelF2 = New System.Windows.Forms.Label()
         Me.LabelF1 = New System.Windows.Forms.Label()
@@ -99,14 +99,14 @@ Partial Class frmCodePicker
         Me.Label2.TabIndex = 31
         Me.Label2.Text = "    - by Description"
         '
-        'ComboBoxCodes
+        'ListBoxCodes
         '
-        Me.ComboBoxCodes.FormattingEnabled = True
-        Me.ComboBoxCodes.ItemHeight = 32
-        Me.ComboBoxCodes.Location = New System.Drawing.Point(12, 61)
-        Me.ComboBoxCodes.Name = "ComboBoxCodes"
-        Me.ComboBoxCodes.Size = New System.Drawing.Size(736, 228)
-        Me.ComboBoxCodes.TabIndex = 32
+        Me.ListBoxCodes.FormattingEnabled = True
+        Me.ListBoxCodes.ItemHeight = 32
+        Me.ListBoxCodes.Location = New System.Drawing.Point(12, 61)
+        Me.ListBoxCodes.Name = "ListBoxCodes"
+        Me.ListBoxCodes.Size = New System.Drawing.Size(736, 228)
+        Me.ListBoxCodes.TabIndex = 32
         '
         'ButtonLetOfficerDecide
         '
@@ -153,7 +153,7 @@ Partial Class frmCodePicker
         Me.Controls.Add(Me.LabelF2)
         Me.Controls.Add(Me.LabelF1)
         Me.Controls.Add(Me.ButtonLetOfficerDecide)
-        Me.Controls.Add(Me.ComboBoxCodes)
+        Me.Controls.Add(Me.ListBoxCodes)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.TextBoxSearch)
@@ -181,7 +181,7 @@ Partial Class frmCodePicker
     Friend WithEvents TextBoxSearch As TextBox
     Friend WithEvents Label1 As Label
     Friend WithEvents Label2 As Label
-    Friend WithEvents ComboBoxCodes As ListBox
+    Friend WithEvents ListBoxCodes As ListBox
     Friend WithEvents ButtonLetOfficerDecide As Button
     Friend WithEvents LabelF2 As Label
     Friend WithEvents LabelF1 As Label

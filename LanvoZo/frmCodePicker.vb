@@ -40,11 +40,11 @@ Public Class frmCodePicker
             ' walks.
             _myCache.DefaultView.Sort = "Code"
             If _myCache.Rows.Count > 0 Then
-                ComboBoxCodes.DataSource = _myCache
-                ComboBoxCodes.DisplayMember = "JoinedDescription"
-                ComboBoxCodes.ValueMember = "ID"
+                ListBoxCodes.DataSource = _myCache
+                ListBoxCodes.DisplayMember = "JoinedDescription"
+                ListBoxCodes.ValueMember = "ID"
                 ' Starting with no selection keeps Select disabled through SelectedValueChanged.
-                ComboBoxCodes.SelectedIndex = -1
+                ListBoxCodes.SelectedIndex = -1
                 TextBoxSearch.Focus()
             Else
                 MsgBox("No available call types to dispatch for this type of destination!", MsgBoxStyle.Critical)
@@ -58,10 +58,10 @@ Public Class frmCodePicker
             _myCache = frmStatusMap.cachedCodes.Copy
             _myCache.DefaultView.Sort = "Description"
             If _myCache.Rows.Count > 0 Then
-                ComboBoxCodes.DataSource = _myCache
-                ComboBoxCodes.DisplayMember = "JoinedDescription"
-                ComboBoxCodes.ValueMember = "ID"
-                ComboBoxCodes.SelectedIndex = -1
+                ListBoxCodes.DataSource = _myCache
+                ListBoxCodes.DisplayMember = "JoinedDescription"
+                ListBoxCodes.ValueMember = "ID"
+                ListBoxCodes.SelectedIndex = -1
                 TextBoxSearch.Focus()
             Else
                 MsgBox("No available call types to dispatch for this type of destination!", MsgBoxStyle.Critical)
@@ -89,27 +89,27 @@ Public Class frmCodePicker
             Try
                 ' Every matching row sets the selection in turn, so the last match in list order
                 ' stays selected. With codes B1 and B2 sorted by Code, typing "b" ends on B2.
-                For Each i As DataRowView In ComboBoxCodes.Items
+                For Each rowView As DataRowView In ListBoxCodes.Items
                     Select Case TextBoxSearch.Tag
                         Case 0
                             ' Matching is a case-insensitive prefix test.
-                            If i("Code").ToString.ToUpper.StartsWith(TextBoxSearch.Text.ToUpper) Then
-                                ComboBoxCodes.SelectedValue = i("ID")
-                                If ComboBoxCodes.SelectedIndex = -1 Then
+                            If rowView("Code").ToString.ToUpper.StartsWith(TextBoxSearch.Text.ToUpper) Then
+                                ListBoxCodes.SelectedValue = rowView("ID")
+                                If ListBoxCodes.SelectedIndex = -1 Then
                                     Beep()
                                     Exit Sub
                                 Else
-                                    ComboBoxCodes.Focus()
+                                    ListBoxCodes.Focus()
                                 End If
                             End If
                         Case 1
-                            If i("Description").ToString.ToUpper.StartsWith(TextBoxSearch.Text.ToUpper) Then
-                                ComboBoxCodes.SelectedValue = i("ID")
-                                If ComboBoxCodes.SelectedIndex = -1 Then
+                            If rowView("Description").ToString.ToUpper.StartsWith(TextBoxSearch.Text.ToUpper) Then
+                                ListBoxCodes.SelectedValue = rowView("ID")
+                                If ListBoxCodes.SelectedIndex = -1 Then
                                     Beep()
                                     Exit Sub
                                 Else
-                                    ComboBoxCodes.Focus()
+                                    ListBoxCodes.Focus()
                                 End If
                             End If
                     End Select
@@ -121,7 +121,7 @@ Public Class frmCodePicker
 
     End Sub
 
-    Private Sub ComboBoxCodes_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBoxCodes.KeyDown
+    Private Sub ListBoxCodes_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ListBoxCodes.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
                 ButtonSelect.PerformClick()
@@ -151,10 +151,10 @@ Public Class frmCodePicker
         _myCache.DefaultView.Sort = "Code"
         ' With no call types the dialog closes during Load, before the dispatcher sees it.
         If _myCache.Rows.Count > 0 Then
-            ComboBoxCodes.DataSource = _myCache
-            ComboBoxCodes.DisplayMember = "JoinedDescription"
-            ComboBoxCodes.ValueMember = "ID"
-            ComboBoxCodes.SelectedIndex = -1
+            ListBoxCodes.DataSource = _myCache
+            ListBoxCodes.DisplayMember = "JoinedDescription"
+            ListBoxCodes.ValueMember = "ID"
+            ListBoxCodes.SelectedIndex = -1
             TextBoxSearch.Focus()
         Else
             MsgBox("No available call types to dispatch for this type of destination!", MsgBoxStyle.Critical)
@@ -165,8 +165,8 @@ Public Class frmCodePicker
 
     Private Sub ButtonSelect_Click(sender As Object, e As EventArgs) Handles ButtonSelect.Click
 
-        If Not ComboBoxCodes.SelectedIndex = -1 Then
-            Dim _selected As DataRowView = ComboBoxCodes.SelectedItem
+        If Not ListBoxCodes.SelectedIndex = -1 Then
+            Dim _selected As DataRowView = ListBoxCodes.SelectedItem
             Dim _Description As String = ""
             Dim _AutoGenerateCode As String = "00000000-0000-0000-0000-000000000000"
 
@@ -186,12 +186,12 @@ Public Class frmCodePicker
                 .LabelCallCode.Text = _Description
                 ' Tag holds the type ID and AccessibleDescription holds AutoGenerateCode as text.
                 ' refreshinfo reads the same ID as a Guid.
-                .LabelCallCode.Tag = ComboBoxCodes.SelectedValue
+                .LabelCallCode.Tag = ListBoxCodes.SelectedValue
                 .LabelCallCode.AccessibleDescription = _AutoGenerateCode
             End With
-            returnGuid = ComboBoxCodes.SelectedValue
+            returnGuid = ListBoxCodes.SelectedValue
             ' The ID column must hold GUID text, or this constructor throws.
-            Dim calltypeguid As New System.Guid(ComboBoxCodes.SelectedValue.ToString)
+            Dim calltypeguid As New System.Guid(ListBoxCodes.SelectedValue.ToString)
             CType(_owner, frmNewCall).refreshinfo(calltypeguid, Nothing)
             CType(_owner, frmNewCall).RectangleShapeDwelling.Visible = True
             CType(_owner, frmNewCall).RectangleShapePoint.Visible = False
@@ -207,16 +207,16 @@ Public Class frmCodePicker
         Me.Close()
     End Sub
 
-    Private Sub ComboBoxCodes_DoubleClick(sender As Object, e As EventArgs) Handles ComboBoxCodes.DoubleClick
+    Private Sub ListBoxCodes_DoubleClick(sender As Object, e As EventArgs) Handles ListBoxCodes.DoubleClick
         'Select the value of the option in the listbox and make it the selection for this dropdown
-        If ComboBoxCodes.SelectedItems.Count = 1 Then
+        If ListBoxCodes.SelectedItems.Count = 1 Then
             ButtonSelect.PerformClick()
         End If
     End Sub
 
-    Private Sub ComboBoxCodes_SelectedValueChanged(sender As Object, e As EventArgs) Handles ComboBoxCodes.SelectedValueChanged
+    Private Sub ListBoxCodes_SelectedValueChanged(sender As Object, e As EventArgs) Handles ListBoxCodes.SelectedValueChanged
         ' Select is enabled only while a row is selected.
-        If Not ComboBoxCodes.SelectedItem Is Nothing Then
+        If Not ListBoxCodes.SelectedItem Is Nothing Then
             ButtonSelect.Enabled = True
         Else
             ButtonSelect.Enabled = False
@@ -226,7 +226,7 @@ Public Class frmCodePicker
     End Sub
 
 
-    Private Sub ComboBoxCodes_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxCodes.SelectedIndexChanged
+    Private Sub ListBoxCodes_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBoxCodes.SelectedIndexChanged
 
     End Sub
 

@@ -26,7 +26,7 @@ Partial Class frmCodePickerForMapped
         Me.ButtonSelect = New System.Windows.Forms.Button
         Me.ButtonCancel = New System.Windows.Forms.Button
         Me.TextBoxSearch = New System.Windows.Forms.TextBox
-        Me.ComboBoxCodes = New System.Windows.Forms.ListBox
+        Me.ListBoxCodes = New System.Windows.Forms.ListBox
         Me.ButtonLetOfficerDecide = New System.Windows.Forms.Button
         Me.LabelF2 = New System.Windows.Forms.Label
         Me.LabelF1 = New System.Windows.Forms.Label
@@ -77,14 +77,14 @@ Partial Class frmCodePickerForMapped
         Me.TextBoxSearch.TabIndex = 0
         Me.TextBoxSearch.Tag = "0"
         '
-        'ComboBoxCodes
+        'ListBoxCodes
         '
-        Me.ComboBoxCodes.FormattingEnabled = True
-        Me.ComboBoxCodes.ItemHeight = 32
-        Me.ComboBoxCodes.Location = New System.Drawing.Point(14, 63)
-        Me.ComboBoxCodes.Name = "ComboBoxCodes"
-        Me.ComboBoxCodes.Size = New System.Drawing.Size(736, 228)
-        Me.ComboBoxCodes.TabIndex = 33
+        Me.ListBoxCodes.FormattingEnabled = True
+        Me.ListBoxCodes.ItemHeight = 32
+        Me.ListBoxCodes.Location = New System.Drawing.Point(14, 63)
+        Me.ListBoxCodes.Name = "ListBoxCodes"
+        Me.ListBoxCodes.Size = New System.Drawing.Size(736, 228)
+        Me.ListBoxCodes.TabIndex = 33
         '
         'ButtonLetOfficerDecide
         '
@@ -155,7 +155,7 @@ Partial Class frmCodePickerForMapped
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.ButtonLetOfficerDecide)
-        Me.Controls.Add(Me.ComboBoxCodes)
+        Me.Controls.Add(Me.ListBoxCodes)
         Me.Controls.Add(Me.TextBoxSearch)
         Me.Controls.Add(Me.ButtonCancel)
         Me.Controls.Add(Me.ButtonSelect)
@@ -178,7 +178,7 @@ Partial Class frmCodePickerForMapped
     Friend WithEvents ButtonSelect As System.Windows.Forms.Button
     Friend WithEvents ButtonCancel As System.Windows.Forms.Button
     Friend WithEvents TextBoxSearch As System.Windows.Forms.TextBox
-    Friend WithEvents ComboBoxCodes As System.Windows.Forms.ListBox
+    Friend WithEvents ListBoxCodes As System.Windows.Forms.ListBox
     Friend WithEvents ButtonLetOfficerDecide As System.Windows.Forms.Button
     Friend WithEvents LabelF2 As System.Windows.Forms.Label
     Friend WithEvents LabelF1 As System.Windows.Forms.Label

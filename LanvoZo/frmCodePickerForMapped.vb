@@ -25,10 +25,10 @@ Public Class frmCodePickerForMapped
         Return returnGuid
     End Function
 
-    Private Sub frmCodePicker_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmCodePickerForMapped_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
     End Sub
 
-    Private Sub frmCodePicker_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmCodePickerForMapped_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F1 Then
 
 
@@ -49,12 +49,12 @@ Public Class frmCodePickerForMapped
 
             If _myCache.Rows.Count > 0 Then
 
-                ComboBoxCodes.DataSource = _myCache
-                ComboBoxCodes.DisplayMember = "JoinedDescription"
-                ComboBoxCodes.ValueMember = "ID"
+                ListBoxCodes.DataSource = _myCache
+                ListBoxCodes.DisplayMember = "JoinedDescription"
+                ListBoxCodes.ValueMember = "ID"
                 ' Clear the row the binding selects by itself, so Select stays disabled until a
                 ' code is chosen.
-                ComboBoxCodes.SelectedIndex = -1
+                ListBoxCodes.SelectedIndex = -1
                 TextBoxSearch.Focus()
             Else
                 MsgBox("No available call types to dispatch for this type of destination!", MsgBoxStyle.Critical)
@@ -78,10 +78,10 @@ Public Class frmCodePickerForMapped
 
             If _myCache.Rows.Count > 0 Then
 
-                ComboBoxCodes.DataSource = _myCache
-                ComboBoxCodes.DisplayMember = "JoinedDescription"
-                ComboBoxCodes.ValueMember = "ID"
-                ComboBoxCodes.SelectedIndex = -1
+                ListBoxCodes.DataSource = _myCache
+                ListBoxCodes.DisplayMember = "JoinedDescription"
+                ListBoxCodes.ValueMember = "ID"
+                ListBoxCodes.SelectedIndex = -1
                 TextBoxSearch.Focus()
             Else
                 MsgBox("No available call types to dispatch for this type of destination!", MsgBoxStyle.Critical)
@@ -111,28 +111,28 @@ Public Class frmCodePickerForMapped
 
             ' Items are walked in display order. The first prefix match wins, and empty text
             ' matches the first row. If nothing matches, nothing is selected and there is no beep.
-            For Each DV As DataRowView In ComboBoxCodes.Items
+            For Each DV As DataRowView In ListBoxCodes.Items
 
                 Select Case TextBoxSearch.Tag
 
                     Case 0
                         ' Both sides are upper-cased, so "abc" finds "ABC1".
                         If DV("Code").ToString.ToUpper.StartsWith(TextBoxSearch.Text.ToUpper) Then
-                            ComboBoxCodes.SelectedValue = DV("ID")
-                            If ComboBoxCodes.SelectedIndex = -1 Then
+                            ListBoxCodes.SelectedValue = DV("ID")
+                            If ListBoxCodes.SelectedIndex = -1 Then
                                 Beep()
                             Else
-                                ComboBoxCodes.Focus()
+                                ListBoxCodes.Focus()
                             End If
                             Return
                         End If
                     Case 1
                         If DV("Description").ToString.ToUpper.StartsWith(TextBoxSearch.Text.ToUpper) Then
-                            ComboBoxCodes.SelectedValue = DV("ID")
-                            If ComboBoxCodes.SelectedIndex = -1 Then
+                            ListBoxCodes.SelectedValue = DV("ID")
+                            If ListBoxCodes.SelectedIndex = -1 Then
                                 Beep()
                             Else
-                                ComboBoxCodes.Focus()
+                                ListBoxCodes.Focus()
                             End If
                             Return
                         End If
@@ -143,7 +143,7 @@ Public Class frmCodePickerForMapped
         End If
     End Sub
 
-    Private Sub ComboBoxCodes_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBoxCodes.KeyDown
+    Private Sub ListBoxCodes_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ListBoxCodes.KeyDown
 
 
         Select Case e.KeyCode
@@ -171,7 +171,7 @@ Public Class frmCodePickerForMapped
         End Select
     End Sub
 
-    Private Sub frmCodePicker_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCodePickerForMapped_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'If needed add, "LET OFFICER DECIDE" button that emulates action of Enter bypass button
         If My.Application.INI.Item("DispatchAllowNoCaseTypes", "False") Then
             ButtonLetOfficerDecide.Visible = True
@@ -184,10 +184,10 @@ Public Class frmCodePickerForMapped
 
         If _myCache.Rows.Count > 0 Then
 
-            ComboBoxCodes.DataSource = _myCache
-            ComboBoxCodes.DisplayMember = "JoinedDescription"
-            ComboBoxCodes.ValueMember = "ID"
-            ComboBoxCodes.SelectedIndex = -1
+            ListBoxCodes.DataSource = _myCache
+            ListBoxCodes.DisplayMember = "JoinedDescription"
+            ListBoxCodes.ValueMember = "ID"
+            ListBoxCodes.SelectedIndex = -1
             TextBoxSearch.Focus()
         Else
             MsgBox("No available call types to dispatch for this type of destination!", MsgBoxStyle.Critical)
@@ -196,9 +196,9 @@ Public Class frmCodePickerForMapped
     End Sub
 
     Private Sub ButtonSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonSelect.Click
-        If ComboBoxCodes.SelectedIndex = -1 Then Return
+        If ListBoxCodes.SelectedIndex = -1 Then Return
 
-        Dim itemDV As DataRowView = ComboBoxCodes.SelectedItem
+        Dim itemDV As DataRowView = ListBoxCodes.SelectedItem
         Dim dispCode As String = ""
         Dim _ref As String = "00000000-0000-0000-0000-000000000000"
 
@@ -213,14 +213,14 @@ Public Class frmCodePickerForMapped
         Dim callFormClass As frmNewCall = Owner
 
         callFormClass.LabelCallCode.Text = dispCode
-        callFormClass.LabelCallCode.Tag = ComboBoxCodes.SelectedValue
+        callFormClass.LabelCallCode.Tag = ListBoxCodes.SelectedValue
         callFormClass.LabelCallCode.AccessibleDescription = _ref ' added to insert RefNumber into call form for codes like "000001 MEDICALOUTSIDE"
-        returnGuid = ComboBoxCodes.SelectedValue
+        returnGuid = ListBoxCodes.SelectedValue
 
 
         ' ID must be in GUID text form, or New Guid throws.
-        Dim destinationGuid As New Guid(ComboBoxCodes.SelectedValue.ToString)
-        callFormClass.refreshinfo(destinationGuid, Nothing)
+        Dim callTypeGuid As New Guid(ListBoxCodes.SelectedValue.ToString)
+        callFormClass.refreshinfo(callTypeGuid, Nothing)
 
         callFormClass.RectangleShapeDwelling.Visible = False
         callFormClass.RectangleShapePoint.Visible = True
@@ -245,28 +245,28 @@ Public Class frmCodePickerForMapped
         Me.Close()
     End Sub
 
-    Private Sub ComboBoxCodes_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxCodes.SelectedValueChanged
-        If ComboBoxCodes.SelectedItem Is Nothing Then
+    Private Sub ListBoxCodes_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBoxCodes.SelectedValueChanged
+        If ListBoxCodes.SelectedItem Is Nothing Then
             ButtonSelect.Enabled = False
         Else
             ButtonSelect.Enabled = True
         End If
     End Sub
-    Private Sub ComboBoxCodes_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxCodes.DoubleClick
+    Private Sub ListBoxCodes_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBoxCodes.DoubleClick
         ' Selects only when exactly one row is selected.
-        If ComboBoxCodes.SelectedItems.Count = 1 Then ButtonSelect.PerformClick()
+        If ListBoxCodes.SelectedItems.Count = 1 Then ButtonSelect.PerformClick()
     End Sub
 
     Private Sub ButtonLetOfficerDecide_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonLetOfficerDecide.Click
-        Dim CallFormClassesBehindCodePicker As Form
+        Dim ownerForm As Form
         ' Opened over frmDwellingSearch, the new-call form is that form's owner.
         If Me.Owner.Name = "frmDwellingSearch" Then
-            CallFormClassesBehindCodePicker = Me.Owner.Owner
+            ownerForm = Me.Owner.Owner
         Else
-            CallFormClassesBehindCodePicker = Me.Owner()
+            ownerForm = Me.Owner()
         End If
 
-        Dim callFormClass As frmNewCall = CallFormClassesBehindCodePicker
+        Dim callFormClass As frmNewCall = ownerForm
 
 
         callFormClass.LabelCallCode.Text = "TO BE DETERMINED"
@@ -275,8 +275,8 @@ Public Class frmCodePickerForMapped
         callFormClass.LabelCallCode.AccessibleDescription = "00000000-0000-0000-0000-000000000000"
         returnGuid = Guid.Parse("88888888-8888-8888-8888-888888888888")
 
-        Dim destinationGuid As New Guid("88888888-8888-8888-8888-888888888888")
-        callFormClass.refreshinfo(destinationGuid, Nothing)
+        Dim callTypeGuid As New Guid("88888888-8888-8888-8888-888888888888")
+        callFormClass.refreshinfo(callTypeGuid, Nothing)
 
         ' 3.0.0.4 used to show code of dwelling/area/vehicle/etc..
         callFormClass.RectangleShapeDwelling.Visible = False

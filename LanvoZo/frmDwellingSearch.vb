@@ -29,7 +29,7 @@ Public Class frmDwellingSearch
     ''' KeyPreview is on, so these keys work while any control has focus. Switching mode clears the
     ''' text so the old query is not reused.
     ''' </summary>
-    Private Sub frmNewCallResults_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmDwellingSearch_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.F1
                 RadioButtonF1.Checked = True
@@ -61,7 +61,7 @@ Public Class frmDwellingSearch
         End Select
     End Sub
 
-    Private Sub frmNewCallResults_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmDwellingSearch_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If frmStatusMap.cachedDwellings IsNot Nothing Then
             ' Clone copies only the schema, not the rows. Without a cache the form closes before
             ' any search can run.
@@ -271,12 +271,12 @@ Public Class frmDwellingSearch
                 If row("ID") = selectedRow("ID") And row("InformationType") = "OP" Then
                     If row("Info1") Is DBNull.Value = True Then
                     Else
-                        Dim str1 As String
+                        Dim info1Text As String
                         ' "^LB^" marks a line break. "Gate code^LB^Dog" becomes two profile lines.
                         ' A literal "~" in the text also splits.
-                        str1 = row("Info1").ToString.Replace("^LB^", "~")
-                        Dim strSplit1() As String = str1.Split("~")
-                        For Each s As String In strSplit1
+                        info1Text = row("Info1").ToString.Replace("^LB^", "~")
+                        Dim info1Lines() As String = info1Text.Split("~")
+                        For Each s As String In info1Lines
                             NewCallOwner.ListBoxProfile.Items.Add(s)
                         Next
                     End If
@@ -289,10 +289,10 @@ Public Class frmDwellingSearch
 
                     If row("Info3") Is DBNull.Value = True Then
                     Else
-                        Dim str3 As String
-                        str3 = row("Info3").ToString.Replace("^LB^", "~")
-                        Dim strSplit3() As String = str3.Split("~")
-                        For Each s As String In strSplit3
+                        Dim info3Text As String
+                        info3Text = row("Info3").ToString.Replace("^LB^", "~")
+                        Dim info3Lines() As String = info3Text.Split("~")
+                        For Each s As String In info3Lines
                             NewCallOwner.ListBoxProfile.Items.Add(s)
                         Next
 
@@ -330,8 +330,8 @@ Public Class frmDwellingSearch
                     NewCallOwner.TextCaller.Items.Add(row("Description"))
                 Next
             End If
-            Dim rowCopy As DataRowView = CType(ListDwellingResults.SelectedItem, DataRowView)
-            NewCallOwner.DestinationLabel.Text = rowCopy("Address")
+            Dim selectedDwelling As DataRowView = CType(ListDwellingResults.SelectedItem, DataRowView)
+            NewCallOwner.DestinationLabel.Text = selectedDwelling("Address")
             ' Tag carries the dwelling ID, because ValueMember is "ID".
             NewCallOwner.DestinationLabel.Tag = ListDwellingResults.SelectedValue
             NewCallOwner.ButtonAccountHistory.Visible = True
@@ -341,12 +341,12 @@ Public Class frmDwellingSearch
 
             ' 0 hides the label and 1 shows it with the notes, where "^LB^" becomes a line break.
             ' Any other value leaves the label as it was.
-            Select Case rowCopy("OutOfTown")
+            Select Case selectedDwelling("OutOfTown")
                 Case 0
                     NewCallOwner.LabelOOT.Visible = False
                 Case 1
                     NewCallOwner.LabelOOT.Visible = True
-                    NewCallOwner.LabelOOT.Text = "OUT OF TOWN" & Chr(13) & Chr(10) & rowCopy("OutOfTownNotes").ToString.Replace("^LB^", Chr(13) & Chr(10))
+                    NewCallOwner.LabelOOT.Text = "OUT OF TOWN" & Chr(13) & Chr(10) & selectedDwelling("OutOfTownNotes").ToString.Replace("^LB^", Chr(13) & Chr(10))
             End Select
 
             ' A single profile line is preselected.
@@ -363,7 +363,7 @@ Public Class frmDwellingSearch
                 End If
                 Dim PickCodeForm As New frmCodePicker
                 ' The classification ID is handed to the picker through AccessibleDescription.
-                PickCodeForm.AccessibleDescription = rowCopy("ClassificationID").ToString
+                PickCodeForm.AccessibleDescription = selectedDwelling("ClassificationID").ToString
                 PickCodeForm.TopMost = True
                 If My.Application.INI("debugMode", "False") Then
                     PickCodeForm.TopMost = False
@@ -409,30 +409,27 @@ Public Class frmDwellingSearch
             End If
             Dim selectedRow As DataRowView = CType(ListDwellingResults.SelectedItem, DataRowView)
             If selectedRow Is Nothing Then Exit Sub
-            Dim iform As New frmWebDetail
-            iform.Text = "OfficerPulse - Account History"
+            Dim historyForm As New frmWebDetail
+            historyForm.Text = "OfficerPulse - Account History"
             Dim dispid As String
             ' Without a stored dispatcher ID, a default Guid is sent as uid.
             If My.Application.INI("LastDispatcherID", "") = "" Then
-                Dim g As Guid
-                g = Nothing
-                dispid = g.ToString
+                dispid = New Guid().ToString
             Else
                 dispid = My.Application.INI("LastDispatcherID", "")
             End If
 
-            Dim uname As String = System.Web.HttpUtility.UrlEncode(My.Application.INI("DispatchDescription", ""))
             Dim webURL As String = SharedFunctions.ReadSetting("U").ToString.Replace("gTour", "gTour2")
             ' The base URL must end with "/" because "web/" is appended directly. mid carries the
             ' selected dwelling's ID.
-            iform.WebBrowser1.Navigate(
+            historyForm.WebBrowser1.Navigate(
                 String.Format("{0}web/UnitSecurityHistory.aspx?sid={1}&uid={2}&mid={3}&desktop=1", webURL,
                 SharedFunctions.ReadSetting("S").ToString, dispid, selectedRow("ID").ToString))
 
-            iform.MenuStrip1.Visible = False
-            iform.CheckBox1.Visible = False
-            iform.ShowDialog()
-            iform.Dispose()
+            historyForm.MenuStrip1.Visible = False
+            historyForm.CheckBox1.Visible = False
+            historyForm.ShowDialog()
+            historyForm.Dispose()
         Catch ex As Exception
         End Try
     End Sub

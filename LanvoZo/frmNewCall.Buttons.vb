@@ -25,18 +25,18 @@ Partial Public Class frmNewCall
 
                 ' Rows are gathered first and removed afterwards; removing from Rows while looping
                 ' over it would throw.
-                Dim placeHolder As New ArrayList
+                Dim rowsToRemove As New ArrayList
                 For Each c As Officer In arrayAssignedOfficers
                     For Each r As DataRow In snapshotDevices.Rows
                         ' In unit mode a row is matched on UserID; in user mode it is matched on
                         ' ID.
                         If r.Item("UserID").ToString = c.MyInt.ToString Then
-                            placeHolder.Add(r)
+                            rowsToRemove.Add(r)
                         End If
                     Next
                 Next
 
-                For Each x As DataRow In placeHolder
+                For Each x As DataRow In rowsToRemove
                     snapshotDevices.Rows.Remove(x)
                 Next
 
@@ -55,16 +55,16 @@ Partial Public Class frmNewCall
                 snapshotUsers = snapshotUsersTemp.Copy
                 DataRepeaterAvailableOfficers.DataSource = snapshotUsers
 
-                Dim placeHolder As New ArrayList
+                Dim rowsToRemove As New ArrayList
                 For Each c As Officer In arrayAssignedOfficers
                     For Each r As DataRow In snapshotUsers.Rows
                         If r.Item("ID").ToString = c.MyInt.ToString Then
-                            placeHolder.Add(r)
+                            rowsToRemove.Add(r)
                         End If
                     Next
                 Next
 
-                For Each x As DataRow In placeHolder
+                For Each x As DataRow In rowsToRemove
                     snapshotUsers.Rows.Remove(x)
                 Next
             End If
@@ -86,7 +86,7 @@ Partial Public Class frmNewCall
             For i As Integer = 0 To DataRepeaterAvailableOfficers.Controls.Count - 1
                 If Not DataRepeaterAvailableOfficers.Controls.Count < 1 Then
                     DataRepeaterAvailableOfficers.CurrentItemIndex = 0
-                    PictureFace_DoubleClick(CType(DataRepeaterAvailableOfficers.Controls(0).Controls("LabelInstructions"), Label), Nothing)
+                    AvailableOfficerLabel_Click(DataRepeaterAvailableOfficers.Controls(0).Controls("LabelRowNumber"), Nothing)
                 End If
 
             Next
@@ -96,12 +96,11 @@ Partial Public Class frmNewCall
     End Sub
 
     Private Sub ButtonCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCancel.Click
-        Const editModeOrAddMode As Boolean = True
         Try
             Select Case EditMode
                 Case False
                     Me.Close()
-                Case editModeOrAddMode
+                Case True
                     Me.Close()
             End Select
 
@@ -131,7 +130,7 @@ Partial Public Class frmNewCall
         Try
             If RadioButton2.Checked Then
                 PictureBoxJeep.Visible = False
-                LabelInstructions.Visible = False
+                LabelRowNumber.Visible = False
                 'swap radio button unit with units
                 If snapshotUsers Is Nothing Then
                     DataRepeaterAvailableOfficers.DataSource = New DataTable
@@ -140,32 +139,32 @@ Partial Public Class frmNewCall
                     ' Same rebuild as in unit mode: make a fresh copy of the full user list, bind
                     ' to it, then drop every user who is already assigned.
                     snapshotUsers = snapshotUsersTemp.Copy
-                    LabelInitials.DataBindings.Clear()
-                    LabelInitials.DataBindings.Add("Text", snapshotUsers, "Username")
+                    LabelOfficerName.DataBindings.Clear()
+                    LabelOfficerName.DataBindings.Add("Text", snapshotUsers, "Username")
                     ' Users carry no status, so the tag is set to 0 here. In unit mode it is bound
                     ' to Status.
-                    LabelInitials.Tag = 0
+                    LabelOfficerName.Tag = 0
                     DataRepeaterAvailableOfficers.ItemTemplate.DataBindings.Clear()
 
 
                     DataRepeaterAvailableOfficers.ItemTemplate.DataBindings.Add("Tag", snapshotUsers, "ID")
-                    LabelPendingTasks.DataBindings.Clear()
-                    LabelPendingTasks.DataBindings.Add("Text", snapshotUsers, "Initials")
+                    LabelOfficerInitials.DataBindings.Clear()
+                    LabelOfficerInitials.DataBindings.Add("Text", snapshotUsers, "Initials")
 
-                    LabelInstructions.DataBindings.Clear()
+                    LabelRowNumber.DataBindings.Clear()
 
                     DataRepeaterAvailableOfficers.DataSource = snapshotUsers
 
-                    Dim placeHolder As New ArrayList
+                    Dim rowsToRemove As New ArrayList
                     For Each c As Officer In arrayAssignedOfficers
                         For Each r As DataRow In snapshotUsers.Rows
                             If r.Item("ID").ToString = c.MyInt.ToString Then
-                                placeHolder.Add(r)
+                                rowsToRemove.Add(r)
                             End If
                         Next
                     Next
 
-                    For Each x As DataRow In placeHolder
+                    For Each x As DataRow In rowsToRemove
                         snapshotUsers.Rows.Remove(x)
                     Next
                 End If
@@ -181,7 +180,7 @@ Partial Public Class frmNewCall
             ButtonAllAvailable.Enabled = RadioButton1.Checked
             If RadioButton1.Checked Then
                 PictureBoxJeep.Visible = True
-                LabelInstructions.Visible = True
+                LabelRowNumber.Visible = True
                 'swap radio button unit with units
                 If snapshotDevices Is Nothing Then
                     Me.DataRepeaterAvailableOfficers.DataSource = New DataTable
@@ -190,30 +189,30 @@ Partial Public Class frmNewCall
                     ' Rebuild from the full device list, then remove the units of officers already
                     ' assigned. The labels and the template are bound to this same copy.
                     snapshotDevices = snapshotDevicesTemp.Copy
-                    LabelInitials.DataBindings.Clear()
-                    LabelInitials.DataBindings.Add("Text", snapshotDevices, "DeviceDescription")
-                    LabelInitials.DataBindings.Add("Tag", snapshotDevices, "Status")
+                    LabelOfficerName.DataBindings.Clear()
+                    LabelOfficerName.DataBindings.Add("Text", snapshotDevices, "DeviceDescription")
+                    LabelOfficerName.DataBindings.Add("Tag", snapshotDevices, "Status")
                     DataRepeaterAvailableOfficers.ItemTemplate.DataBindings.Clear()
 
                     DataRepeaterAvailableOfficers.ItemTemplate.DataBindings.Add("Tag", snapshotDevices, "UserID")
-                    LabelPendingTasks.DataBindings.Clear()
-                    LabelPendingTasks.DataBindings.Add("Text", snapshotDevices, "Initials")
+                    LabelOfficerInitials.DataBindings.Clear()
+                    LabelOfficerInitials.DataBindings.Add("Text", snapshotDevices, "Initials")
 
-                    LabelInstructions.DataBindings.Clear()
-                    LabelInstructions.DataBindings.Add("Text", snapshotDevices, "RowNumber")
+                    LabelRowNumber.DataBindings.Clear()
+                    LabelRowNumber.DataBindings.Add("Text", snapshotDevices, "RowNumber")
 
                     Me.DataRepeaterAvailableOfficers.DataSource = snapshotDevices
 
-                    Dim placeHolder As New ArrayList
+                    Dim rowsToRemove As New ArrayList
                     For Each c As Officer In arrayAssignedOfficers
                         For Each r As DataRow In snapshotDevices.Rows
                             If r.Item("UserID").ToString = c.MyInt.ToString Then
-                                placeHolder.Add(r)
+                                rowsToRemove.Add(r)
                             End If
                         Next
                     Next
 
-                    For Each x As DataRow In placeHolder
+                    For Each x As DataRow In rowsToRemove
                         snapshotDevices.Rows.Remove(x)
                     Next
 
@@ -226,7 +225,7 @@ Partial Public Class frmNewCall
         End Try
     End Sub
 
-    Private Sub ListBox1_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ListBoxProfile.DrawItem
+    Private Sub ListBoxProfile_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ListBoxProfile.DrawItem
         Try
             e.DrawBackground()
             Dim g As Graphics = e.Graphics
@@ -263,7 +262,7 @@ Partial Public Class frmNewCall
         End Try
     End Sub
 
-    Private Sub ListBox1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListBoxProfile.MouseDoubleClick
+    Private Sub ListBoxProfile_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListBoxProfile.MouseDoubleClick
         Try
 
             '-find index of "Occupants" 
@@ -394,10 +393,10 @@ Partial Public Class frmNewCall
     End Sub
 
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DestinationLabel.DoubleClick
+    Private Sub DestinationLabel_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DestinationLabel.DoubleClick
         Try
-            Dim MyDw As New frmDwellingSearch
-            MyDw.ShowDialog(Me, True, 1)
+            Dim dwellingSearch As New frmDwellingSearch
+            dwellingSearch.ShowDialog(Me, True, 1)
         Catch ex As Exception
 
         End Try
@@ -426,7 +425,6 @@ Partial Public Class frmNewCall
             If DestinationLabel.Tag IsNot Nothing Then
                 ' The destination only has to be set. Distances are measured from the dispatch
                 ' coordinates in the INI settings, not from the destination.
-                Dim TotalDistance As Double = 0
                 Dim ListOfDistances As New ArrayList
 
                 For i As Integer = 0 To DataRepeaterAvailableOfficers.Controls.Count - 1
@@ -443,15 +441,14 @@ Partial Public Class frmNewCall
                         lowestDistance = CDbl(ListOfDistances.Item(i))
                     End If
                 Next
-                Dim lowestDistanceFinal As Double = lowestDistance
                 ' IndexOf returns the first match, so on a tie the earliest item in the repeater
                 ' wins.
-                Dim indexWithLowest As Integer = ListOfDistances.IndexOf(lowestDistanceFinal)
+                Dim indexWithLowest As Integer = ListOfDistances.IndexOf(lowestDistance)
 
                 ' The list position lines up with the repeater control index, because distances
                 ' were added in control order.
                 DataRepeaterAvailableOfficers.CurrentItemIndex = indexWithLowest
-                PictureFace_DoubleClick(CType(DataRepeaterAvailableOfficers.Controls(indexWithLowest).Controls("LabelInstructions"), Label), Nothing)
+                AvailableOfficerLabel_Click(DataRepeaterAvailableOfficers.Controls(indexWithLowest).Controls("LabelRowNumber"), Nothing)
 
 
             Else
@@ -481,10 +478,10 @@ Partial Public Class frmNewCall
                 ' behind this window, then set again after.
                 Me.TopMost = False
                 ' The comment box opens with "N/A" filled in.
-                Dim myInputBox As String = InputBox("Closing Comments:", , "N/A")
+                Dim closingCommentText As String = InputBox("Closing Comments:", , "N/A")
                 Me.TopMost = True
-                If myInputBox <> "" Then
-                    sqlCMD.Parameters.AddWithValue("@ClosingComments", myInputBox)
+                If closingCommentText <> "" Then
+                    sqlCMD.Parameters.AddWithValue("@ClosingComments", closingCommentText)
                 Else
                     Exit Sub
                 End If
@@ -556,7 +553,6 @@ Partial Public Class frmNewCall
                 tempLastDispatcherID = My.Application.INI("LastDispatcherID", "")
             End If
 
-            Dim tempDescription As String = Web.HttpUtility.UrlEncode(My.Application.INI("DispatchDescription", ""))
             Dim tempURL As String = SharedFunctions.ReadSetting("U").ToString.Replace("gTour", "gTour2")
 
             ' DestinationLabel.Tag must be set. If it is Nothing, ToString throws and the catch
@@ -590,13 +586,13 @@ Partial Public Class frmNewCall
 End Class
 
 ''' <summary>
-''' Pairs an id Guid with initials. MyInt holds the Guid given to the constructor, and MyString
-''' holds the initials.
+''' Pairs an id Guid with a display name. MyInt holds the Guid given to the constructor, and MyString
+''' holds the display name.
 ''' </summary>
 Public Class Officer
-    Public Sub New(ByVal id As Guid, ByVal initials As String)
+    Public Sub New(ByVal id As Guid, ByVal displayName As String)
         MyInt = id
-        MyString = initials
+        MyString = displayName
     End Sub
 
     Private _id As Guid

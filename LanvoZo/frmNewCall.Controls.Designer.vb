@@ -8,8 +8,8 @@ Partial Class frmNewCall
     Friend WithEvents ButtonDispatcher As System.Windows.Forms.Button
     Friend WithEvents LabelDispatcher As System.Windows.Forms.Label
     Friend WithEvents LabelDistance As System.Windows.Forms.Label
-    Friend WithEvents LabelPendingTasks As System.Windows.Forms.Label
-    Friend WithEvents LabelInitials As System.Windows.Forms.Label
+    Friend WithEvents LabelOfficerInitials As System.Windows.Forms.Label
+    Friend WithEvents LabelOfficerName As System.Windows.Forms.Label
     Friend WithEvents PanelNotes As System.Windows.Forms.Panel
     Friend WithEvents PanelAssignees As System.Windows.Forms.Panel
     Friend WithEvents Button2 As System.Windows.Forms.Button
@@ -20,7 +20,7 @@ Partial Class frmNewCall
     Friend WithEvents PanelCaller As System.Windows.Forms.Panel
     Friend WithEvents ButtonCaller As System.Windows.Forms.Button
     Friend WithEvents FlowLayoutPanelQuestions As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents LabelInstructions As System.Windows.Forms.Label
+    Friend WithEvents LabelRowNumber As System.Windows.Forms.Label
     Friend WithEvents FlowLayoutPanelMilestones As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton

@@ -21,9 +21,9 @@ Partial Public Class frmNewCall
 					cmd.Parameters.AddWithValue("@SiteID", _CallRow.DataBoundItem("SiteID"))
 					cmd.Parameters.AddWithValue("@CallLogID", _CallRow.DataBoundItem("ID"))
 
-					Dim _dsInactive As DataSet = Lanvodex.GetRemoteDataset(cmd)
-					If _dsInactive IsNot Nothing Then
-						dtCurrentInspection = _dsInactive.Tables(0)
+					Dim dsInspection As DataSet = Lanvodex.GetRemoteDataset(cmd)
+					If dsInspection IsNot Nothing Then
+						dtCurrentInspection = dsInspection.Tables(0)
 					End If
 				Catch ex As Exception
 					MsgBox(ex.Message)
@@ -35,12 +35,12 @@ Partial Public Class frmNewCall
 					cmd2.Parameters.AddWithValue("@SiteID", _CallRow.DataBoundItem("SiteID"))
 					cmd2.Parameters.AddWithValue("@CallLogID", _CallRow.DataBoundItem("ID"))
 
-					Dim _dsInactive2 As DataSet = Lanvodex.GetRemoteDataset(cmd2)
-					If _dsInactive2 IsNot Nothing Then
+					Dim dsProgress As DataSet = Lanvodex.GetRemoteDataset(cmd2)
+					If dsProgress IsNot Nothing Then
 						' The progress table is taken only when exactly one table comes back.
 						' Otherwise the earlier dtCurrentProgress is kept.
-						If _dsInactive2.Tables.Count = 1 Then
-							dtCurrentProgress = _dsInactive2.Tables(0)
+						If dsProgress.Tables.Count = 1 Then
+							dtCurrentProgress = dsProgress.Tables(0)
 						End If
 					End If
 				Catch ex As Exception
@@ -87,32 +87,32 @@ Partial Public Class frmNewCall
 			dtMilestoneResults.Clear()
 			dtInspectionResults.Clear()
 			If frmStatusMap.cachedMilestones IsNot Nothing Then
-				For Each drCodes As DataRow In frmStatusMap.cachedMilestones.Rows
-					If drCodes("ProgressID").ToString = trackingguid.ToString Then
-						dtMilestoneResults.ImportRow(drCodes)
+				For Each drMilestone As DataRow In frmStatusMap.cachedMilestones.Rows
+					If drMilestone("ProgressID").ToString = trackingguid.ToString Then
+						dtMilestoneResults.ImportRow(drMilestone)
 					End If
 				Next
 			End If
 
 			'Get all the Inspection Data for this Code
 			If frmStatusMap.cachedInspections IsNot Nothing Then
-				For Each drCodes As DataRow In frmStatusMap.cachedInspections.Rows
-					If drCodes("InspectionID").ToString = inspectionguid.ToString Then
-						dtInspectionResults.ImportRow(drCodes)
+				For Each drQuestion As DataRow In frmStatusMap.cachedInspections.Rows
+					If drQuestion("InspectionID").ToString = inspectionguid.ToString Then
+						dtInspectionResults.ImportRow(drQuestion)
 					End If
 				Next
 			End If
 
-			For Each drCodes As DataRow In dtInspectionResults.Rows
+			For Each drQuestion As DataRow In dtInspectionResults.Rows
 				Dim panel As New Panel
 				panel.Dock = DockStyle.Top
-				panel.Tag = drCodes("ID")
+				panel.Tag = drQuestion("ID")
 				' Each panel carries the question ID in Tag. The Optional flag and the
 				' QuestionType go as text in the two accessibility strings.
-				panel.AccessibleDefaultActionDescription = drCodes("Optional")
-				panel.AccessibleDescription = drCodes("QuestionType").ToString
+				panel.AccessibleDefaultActionDescription = drQuestion("Optional")
+				panel.AccessibleDescription = drQuestion("QuestionType").ToString
 				Dim Label As New Windows.Forms.Label
-				Label.Text = drCodes("QuestionTitle")
+				Label.Text = drQuestion("QuestionTitle")
 				Label.Dock = DockStyle.Top
 				Label.Font = New System.Drawing.Font("Segoe UI", 8.0!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 				Label.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -120,17 +120,17 @@ Partial Public Class frmNewCall
 				Label.Size = New System.Drawing.Size(316, 21)
 				Label.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
 				' Optional = 0 marks a required question, which is shaded.
-				If drCodes("Optional") = 0 Then
+				If drQuestion("Optional") = 0 Then
 					Label.BackColor = Color.LightSalmon
 					Label.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
 				End If
 
 				' Any QuestionType not listed skips the row through Continue For, so no panel or
 				' label is added for it.
-				Select Case drCodes("QuestionType")
+				Select Case drQuestion("QuestionType")
 					Case 0, 11, 12
 						Dim TextBox As System.Windows.Forms.Control
-						If drCodes("QuestionType") = 0 Or drCodes("QuestionType") = 11 Then
+						If drQuestion("QuestionType") = 0 Or drQuestion("QuestionType") = 11 Then
 							TextBox = New Forms.TextBox
 						Else
 							TextBox = New MaskedTextBox
@@ -143,11 +143,11 @@ Partial Public Class frmNewCall
 						TextBox.Location = New Point(0, 21)
 						TextBox.Size = New System.Drawing.Size(316, 23)
 						If dtCurrentInspection IsNot Nothing Then
-							For Each drcodes1 As DataRow In dtCurrentInspection.Rows
+							For Each drSaved As DataRow In dtCurrentInspection.Rows
 								' The saved answer is found by QuestionID against the panel's Tag.
 								' The first match is used.
-								If panel.Tag.ToString = drcodes1("QuestionID").ToString Then
-									TextBox.Text = drcodes1("ResponseText")
+								If panel.Tag.ToString = drSaved("QuestionID").ToString Then
+									TextBox.Text = drSaved("ResponseText")
 									Exit For
 								End If
 							Next
@@ -164,17 +164,17 @@ Partial Public Class frmNewCall
 						cboList.Size = New System.Drawing.Size(316, 23)
 						' AnswerList holds choices split on "~". For example "Yes~No~N/A" gives
 						' three items.
-						Dim arr As String() = drCodes("AnswerList").ToString().Split("~"c)
+						Dim arr As String() = drQuestion("AnswerList").ToString().Split("~"c)
 						For Each I As String In arr
 							cboList.Items.Add(I)
 						Next
 						If dtCurrentInspection IsNot Nothing Then
-							For Each drcodes1 As DataRow In dtCurrentInspection.Rows
-								If panel.Tag.ToString = drcodes1("QuestionID").ToString Then
+							For Each drSaved As DataRow In dtCurrentInspection.Rows
+								If panel.Tag.ToString = drSaved("QuestionID").ToString Then
 									' With DropDownList, setting Text selects the item with that
 									' text. A saved answer not in AnswerList leaves nothing
 									' selected.
-									cboList.Text = drcodes1("ResponseText")
+									cboList.Text = drSaved("ResponseText")
 									Exit For
 								End If
 							Next
@@ -190,8 +190,8 @@ Partial Public Class frmNewCall
 						numbox.Size = New System.Drawing.Size(316, 23)
 						' With no bounds from the question, the range defaults to 0 to 999.
 						If dtInspectionResults.Columns.Contains("ValueMinimum") Then
-							If Not drCodes("ValueMinimum") Is DBNull.Value Then
-								numbox.Minimum = CDec(drCodes("ValueMinimum"))
+							If Not drQuestion("ValueMinimum") Is DBNull.Value Then
+								numbox.Minimum = CDec(drQuestion("ValueMinimum"))
 							Else
 								numbox.Minimum = 0
 							End If
@@ -199,8 +199,8 @@ Partial Public Class frmNewCall
 							numbox.Minimum = 0
 						End If
 						If dtInspectionResults.Columns.Contains("ValueMinimum") Then
-							If Not drCodes("ValueMaximum") Is DBNull.Value Then
-								numbox.Maximum = CDec(drCodes("ValueMaximum"))
+							If Not drQuestion("ValueMaximum") Is DBNull.Value Then
+								numbox.Maximum = CDec(drQuestion("ValueMaximum"))
 							Else
 								numbox.Maximum = 999
 							End If
@@ -208,21 +208,21 @@ Partial Public Class frmNewCall
 							numbox.Maximum = 999
 						End If
 						' Type 8 takes whole numbers and type 9 takes two decimal places.
-						If drCodes("QuestionType") = 8 Then
+						If drQuestion("QuestionType") = 8 Then
 							numbox.DecimalPlaces = 0
 						End If
-						If drCodes("QuestionType") = 9 Then
+						If drQuestion("QuestionType") = 9 Then
 							numbox.DecimalPlaces = 2
 						End If
 
 						If dtCurrentInspection IsNot Nothing Then
-							For Each drcodes1 As DataRow In dtCurrentInspection.Rows
-								If panel.Tag.ToString = drcodes1("QuestionID").ToString Then
+							For Each drSaved As DataRow In dtCurrentInspection.Rows
+								If panel.Tag.ToString = drSaved("QuestionID").ToString Then
 									' Value is set only after Minimum and Maximum. A saved
 									' response outside that range is brought to its nearer bound;
 									' text that is not a number leaves the box at its minimum.
 									Dim savedNumber As Decimal
-									If Decimal.TryParse(drcodes1("ResponseText").ToString, savedNumber) Then numbox.Value = Math.Min(Math.Max(savedNumber, numbox.Minimum), numbox.Maximum)
+									If Decimal.TryParse(drSaved("ResponseText").ToString, savedNumber) Then numbox.Value = Math.Min(Math.Max(savedNumber, numbox.Minimum), numbox.Maximum)
 									Exit For
 								End If
 							Next
@@ -231,21 +231,21 @@ Partial Public Class frmNewCall
 						panel.Controls.Add(numbox)
 
 					Case 14
-						Dim cboList As New CheckedListBox
-						cboList.Dock = DockStyle.Top
-						cboList.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-						cboList.Location = New Point(0, 21)
-						cboList.Size = New System.Drawing.Size(316, 76)
-						cboList.CheckOnClick = True
-						Dim arr As String() = drCodes("AnswerList").ToString().Split("~"c)
+						Dim checkedList As New CheckedListBox
+						checkedList.Dock = DockStyle.Top
+						checkedList.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+						checkedList.Location = New Point(0, 21)
+						checkedList.Size = New System.Drawing.Size(316, 76)
+						checkedList.CheckOnClick = True
+						Dim arr As String() = drQuestion("AnswerList").ToString().Split("~"c)
 						For Each I As String In arr
-							cboList.Items.Add(I)
+							checkedList.Items.Add(I)
 						Next
 						If dtCurrentInspection IsNot Nothing Then
-							For Each drcodes1 As DataRow In dtCurrentInspection.Rows
-								If panel.Tag.ToString = drcodes1("QuestionID").ToString Then
-									For Each I As String In drcodes1("ResponseText").ToString.Split(","c)
-										If cboList.Items.Contains(I.Trim) Then cboList.SetItemChecked(cboList.Items.IndexOf(I.Trim), True)
+							For Each drSaved As DataRow In dtCurrentInspection.Rows
+								If panel.Tag.ToString = drSaved("QuestionID").ToString Then
+									For Each I As String In drSaved("ResponseText").ToString.Split(","c)
+										If checkedList.Items.Contains(I.Trim) Then checkedList.SetItemChecked(checkedList.Items.IndexOf(I.Trim), True)
 									Next
 									Exit For
 								End If
@@ -253,7 +253,7 @@ Partial Public Class frmNewCall
 						End If
 
 						panel.Size = New System.Drawing.Size(316, 106)
-						panel.Controls.Add(cboList)
+						panel.Controls.Add(checkedList)
 
 					Case 13
 						Dim btnContact As New Windows.Forms.Button
@@ -264,18 +264,18 @@ Partial Public Class frmNewCall
 						btnContact.Text = "Enter Contact Details"
 						' The button carries AnswerList in Tag and the saved ResponseText in
 						' AccessibleDescription. That text is left blank when there is none.
-						btnContact.Tag = drCodes("AnswerList")
+						btnContact.Tag = drQuestion("AnswerList")
 						btnContact.AccessibleDescription = ""
 						'Add in the record ID
 						If dtCurrentInspection IsNot Nothing Then
-							For Each drcodes1 As DataRow In dtCurrentInspection.Rows
-								If panel.Tag.ToString = drcodes1("QuestionID").ToString Then
-									btnContact.AccessibleDescription = drcodes1("ResponseText")
+							For Each drSaved As DataRow In dtCurrentInspection.Rows
+								If panel.Tag.ToString = drSaved("QuestionID").ToString Then
+									btnContact.AccessibleDescription = drSaved("ResponseText")
 									Exit For
 								End If
 							Next
 						End If
-						AddHandler btnContact.Click, AddressOf cdClick
+						AddHandler btnContact.Click, AddressOf contactDetailsClick
 						panel.Size = New System.Drawing.Size(316, 60)
 						panel.Controls.Add(btnContact)
 
@@ -286,18 +286,18 @@ Partial Public Class frmNewCall
 						btnVehicle.Location = New Point(0, 21)
 						btnVehicle.Size = New System.Drawing.Size(316, 50)
 						btnVehicle.Text = "Enter Vehicle Details"
-						btnVehicle.Tag = drCodes("AnswerList")
+						btnVehicle.Tag = drQuestion("AnswerList")
 						btnVehicle.AccessibleDescription = ""
 						'Add in the record ID
 						If dtCurrentInspection IsNot Nothing Then
-							For Each drcodes1 As DataRow In dtCurrentInspection.Rows
-								If panel.Tag.ToString = drcodes1("QuestionID").ToString Then
-									btnVehicle.AccessibleDescription = drcodes1("ResponseText")
+							For Each drSaved As DataRow In dtCurrentInspection.Rows
+								If panel.Tag.ToString = drSaved("QuestionID").ToString Then
+									btnVehicle.AccessibleDescription = drSaved("ResponseText")
 									Exit For
 								End If
 							Next
 						End If
-						AddHandler btnVehicle.Click, AddressOf vdClick
+						AddHandler btnVehicle.Click, AddressOf vehicleDetailsClick
 						panel.Size = New System.Drawing.Size(316, 60)
 						panel.Controls.Add(btnVehicle)
 
@@ -313,24 +313,24 @@ Partial Public Class frmNewCall
 				FlowLayoutPanelQuestions.Controls.Add(panel)
 			Next
 
-			For Each drCodes As DataRow In dtMilestoneResults.Rows
+			For Each drMilestone As DataRow In dtMilestoneResults.Rows
 				Dim panel As New Panel
 				panel.Size = New System.Drawing.Size(200, 71)
 				panel.Dock = DockStyle.Top
-				panel.Tag = drCodes("ID")
-				panel.AccessibleDefaultActionDescription = drCodes("StageOptional")
-				panel.AccessibleDescription = drCodes("StageName").ToString
+				panel.Tag = drMilestone("ID")
+				panel.AccessibleDefaultActionDescription = drMilestone("StageOptional")
+				panel.AccessibleDescription = drMilestone("StageName").ToString
 				panel.Location = New System.Drawing.Point(0, 38)
 
 				Dim Label As New Windows.Forms.Label
-				Label.Text = drCodes("StageName")
+				Label.Text = drMilestone("StageName")
 				Label.Dock = DockStyle.Top
 				Label.Font = New System.Drawing.Font("Segoe UI", 8.0!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 				Label.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
 				Label.Location = New Point(0, 0)
 				Label.Size = New System.Drawing.Size(200, 16)
 				Label.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-				If drCodes("StageOptional") = 0 Then
+				If drMilestone("StageOptional") = 0 Then
 					Label.BackColor = Color.Tomato
 					Label.Image = My.Resources._184_warning
 					Label.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -370,12 +370,12 @@ Partial Public Class frmNewCall
 				lblTimeStamp.TextAlign = ContentAlignment.MiddleCenter
 				lblTimeStamp.ForeColor = System.Drawing.Color.DarkGreen
 				If dtCurrentProgress IsNot Nothing Then
-					For Each drcodes1 As DataRow In dtCurrentProgress.Rows
+					For Each drSaved As DataRow In dtCurrentProgress.Rows
 						' Saved progress is matched to a milestone by StageName text, not by ID.
 						' The first matching row wins, so stages that share a name show the same
 						' saved time.
-						If Label.Text = drcodes1("StageName").ToString Then
-							Dim ourLocalTime As Date = ReturnDTAsREALLocalTime(drcodes1("AuthoredDate"))
+						If Label.Text = drSaved("StageName").ToString Then
+							Dim ourLocalTime As Date = ReturnDTAsREALLocalTime(drSaved("AuthoredDate"))
 							dpTimeTaken.Value = ourLocalTime
 							dpTimeTaken.CustomFormat = "MM'/'dd'/'yyyy hh':'mm':'ss tt"
 							' MinDate and MaxDate both equal the saved time, so the picker cannot
@@ -384,13 +384,13 @@ Partial Public Class frmNewCall
 							dpTimeTaken.MinDate = ourLocalTime
 							dpTimeTaken.MaxDate = ourLocalTime
 							dpTimeTaken.Visible = True
-							dpTimeTaken.Tag = drcodes1("AuthoredDate")
+							dpTimeTaken.Tag = drSaved("AuthoredDate")
 							lblTimeStamp.Visible = True
 							' frmStatusMap must be in OpenForms. Otherwise DirectCast yields
 							' Nothing, the call throws, and the refresh stops here.
-							lblTimeStamp.Text = DirectCast(My.Application.OpenForms("frmStatusMap"), frmStatusMap).lookupUsername(drcodes1("AuthorID").ToString) & "/" & drcodes1("DeviceDescription")
+							lblTimeStamp.Text = DirectCast(My.Application.OpenForms("frmStatusMap"), frmStatusMap).lookupUsername(drSaved("AuthorID").ToString) & "/" & drSaved("DeviceDescription")
 
-							lblTimeStamp.Tag = drcodes1("AuthorID").ToString
+							lblTimeStamp.Tag = drSaved("AuthorID").ToString
 							' The "1" is set only for milestones that already have a saved time.
 							' Disabling Now then stops them from being stamped again.
 							lblTimeStamp.AccessibleDescription = "1"

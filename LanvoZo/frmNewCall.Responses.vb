@@ -61,10 +61,10 @@ Partial Public Class frmNewCall
                                     result = result + "," + itm
                                 Next
                             Case GetType(Button).Name
-                                If CType(qst.Controls(0), Button).AccessibleDescription.ToString = "" Then
+                                If CType(qst.Controls(0), Button).AccessibleDescription = "" Then
                                     result = ""
                                 Else
-                                    result = CType(qst.Controls(0), Button).AccessibleDescription.ToString
+                                    result = CType(qst.Controls(0), Button).AccessibleDescription
                                 End If
                         End Select
                         ' Only one missing question is reported per call.
@@ -92,11 +92,10 @@ Partial Public Class frmNewCall
         Try
             Dim InspectionTable As New DataTable("InspectionDetails")
 
-            Dim quest As DataColumn
-            quest = InspectionTable.Columns.Add("QuestionID", Type.GetType("System.Guid"))
-            quest = InspectionTable.Columns.Add("QuestionDescription", Type.GetType("System.String"))
-            quest = InspectionTable.Columns.Add("ResponseType", Type.GetType("System.Int16"))
-            quest = InspectionTable.Columns.Add("ResponseText", Type.GetType("System.String"))
+            InspectionTable.Columns.Add("QuestionID", Type.GetType("System.Guid"))
+            InspectionTable.Columns.Add("QuestionDescription", Type.GetType("System.String"))
+            InspectionTable.Columns.Add("ResponseType", Type.GetType("System.Int16"))
+            InspectionTable.Columns.Add("ResponseText", Type.GetType("System.String"))
 
             '-----Look through all available Questions for ones that have answers
             For Each qst As Panel In FlowLayoutPanelQuestions.Controls
@@ -127,7 +126,7 @@ Partial Public Class frmNewCall
                     If result <> "" Then
                         ' Panel Tag must parse as a Guid and AccessibleDescription as an integer;
                         ' a failure on any panel drops the whole table to the empty fallback.
-                        InspectionTable.Rows.Add(Guid.Parse(qst.Tag.ToString), CStr(CType(qst.Controls(1), Label).Text), CInt(qst.AccessibleDescription), result)
+                        InspectionTable.Rows.Add(Guid.Parse(qst.Tag.ToString), CType(qst.Controls(1), Label).Text, CInt(qst.AccessibleDescription), result)
                     End If
                 End If
             Next
@@ -135,12 +134,11 @@ Partial Public Class frmNewCall
 
         Catch ex As Exception
             ' This fallback has no columns, unlike the normal result.
-            Dim EmptyTable As New DataTable("InspectionDetails")
-            Return EmptyTable
+            Return New DataTable("InspectionDetails")
         End Try
     End Function
 
-    Public Sub cdClick(sender As Object, e As EventArgs)
+    Public Sub contactDetailsClick(sender As Object, e As EventArgs)
         Try
             Dim dialog As New dialogContactAnswers
             Dim response As String = dialog.ShowDialog(Me, CType(sender, Button).AccessibleDescription, CStr(CType(sender, Button).Tag))
@@ -154,7 +152,7 @@ Partial Public Class frmNewCall
     End Sub
 
 
-    Public Sub vdClick(sender As Object, e As EventArgs)
+    Public Sub vehicleDetailsClick(sender As Object, e As EventArgs)
         Try
             Dim dialog As New dialogVehicleAnswers
             Dim response As String = dialog.ShowDialog(Me, CType(sender, Button).AccessibleDescription, CStr(CType(sender, Button).Tag))
@@ -172,11 +170,10 @@ Partial Public Class frmNewCall
     Public Function packageMilestones() As DataTable
         Try
             Dim milestoneTable As New DataTable("ProgressDetails")
-            Dim col As DataColumn
 
-            col = milestoneTable.Columns.Add("StageName", Type.GetType("System.String"))
-            col = milestoneTable.Columns.Add("AuthoredDate", Type.GetType("System.DateTime"))
-            col = milestoneTable.Columns.Add("AuthorID", Type.GetType("System.Guid"))
+            milestoneTable.Columns.Add("StageName", Type.GetType("System.String"))
+            milestoneTable.Columns.Add("AuthoredDate", Type.GetType("System.DateTime"))
+            milestoneTable.Columns.Add("AuthorID", Type.GetType("System.Guid"))
 
             For Each mst As Panel In FlowLayoutPanelMilestones.Controls
                 If mst.GetType.Name = GetType(Panel).Name Then
@@ -188,14 +185,13 @@ Partial Public Class frmNewCall
                     If value <> DateTime.MinValue Then
                         ' The dispatcher label Tag must hold a Guid string; a blank one throws and
                         ' the caller gets an empty table with no columns.
-                        milestoneTable.Rows.Add(CStr(CType(mst.Controls(2), Label).Text), value, Guid.Parse(CType(CType(mst.Controls(3), Label).Tag, String)))
+                        milestoneTable.Rows.Add(CType(mst.Controls(2), Label).Text, value, Guid.Parse(CType(CType(mst.Controls(3), Label).Tag, String)))
                     End If
                 End If
             Next
             Return milestoneTable
         Catch ex As Exception
-            Dim milestoneTable As New DataTable("ProgressDetails")
-            Return milestoneTable
+            Return New DataTable("ProgressDetails")
         End Try
     End Function
     ''' <summary>
@@ -225,11 +221,11 @@ Partial Public Class frmNewCall
                 If timestamp Is Nothing Then
                     Exit Sub
                 End If
-                Dim testedTime As DateTime = CType(timestamp, DateTime)
+                Dim chosenTime As DateTime = CType(timestamp, DateTime)
 
                 ' Setting MinDate and MaxDate to the same time locks the picker to that one value.
-                CType(CType(sender, Button).Parent.Controls(0), DateTimePicker).MinDate = testedTime
-                CType(CType(sender, Button).Parent.Controls(0), DateTimePicker).MaxDate = testedTime
+                CType(CType(sender, Button).Parent.Controls(0), DateTimePicker).MinDate = chosenTime
+                CType(CType(sender, Button).Parent.Controls(0), DateTimePicker).MaxDate = chosenTime
                 CType(CType(sender, Button).Parent.Controls(0), DateTimePicker).Value = CDate(timestamp)
                 CType(CType(sender, Button).Parent.Controls(0), DateTimePicker).CustomFormat = "MM'/'dd'/'yyyy hh':'mm':'ss tt"
                 CType(CType(sender, Button).Parent.Controls(0), DateTimePicker).Visible = True

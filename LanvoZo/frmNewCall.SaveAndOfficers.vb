@@ -16,7 +16,7 @@ Partial Public Class frmNewCall
                 Exit Sub
             End If
 
-            Dim dt As DataTable = packageMilestones()
+            Dim dtMilestones As DataTable = packageMilestones()
             Dim dtQuestions As DataTable = packageQuestions()
 
             Dim strNewCall As String = ""
@@ -45,10 +45,6 @@ Partial Public Class frmNewCall
 
 
             Dim sqlNewCall As New SqlCommand(strNewCall, Nothing)
-
-            Dim floatMinDistance As Single = 0
-
-            Dim DwellingID As Integer = 0
 
 
             If (InfoLayerMode = False) Then
@@ -81,8 +77,6 @@ Partial Public Class frmNewCall
 
             Dim strGeneratedDescription As String = "N/A"
 
-            Dim currentDwellingID As Integer = 0
-            Dim currentTypeID As Integer = 0
             ' With the map hidden, DestinationLabel.Tag holds a dwelling ID. With it shown, Tag
             ' holds a PointLatLng. Each branch casts Tag to its own type.
             If (Me.GMapControl1.Visible = False) Then
@@ -138,9 +132,8 @@ Partial Public Class frmNewCall
             End If
 
             ' @DestinationID is always sent as 0.
-            currentDwellingID = 0
             sqlNewCall.Parameters.AddWithValue("@Description", strGeneratedDescription)
-            sqlNewCall.Parameters.AddWithValue("@DestinationID", currentDwellingID)
+            sqlNewCall.Parameters.AddWithValue("@DestinationID", 0)
 
 
             sqlNewCall.Parameters.AddWithValue("@Caller", Me.TextCaller.Text)
@@ -216,7 +209,7 @@ Partial Public Class frmNewCall
                 End If
                 ' A result of 1 means the call was created. Only then does the form close.
                 ' Otherwise every entry stays in place so Save can be pressed again.
-                If (Lanvodex.GetRemoteCommandResultForNewCall(sqlNewCall, Me.FlowLayoutPanelMilestones.Tag, dt, Me.FlowLayoutPanelQuestions.Tag, dtQuestions) = 1) Then
+                If (Lanvodex.GetRemoteCommandResultForNewCall(sqlNewCall, Me.FlowLayoutPanelMilestones.Tag, dtMilestones, Me.FlowLayoutPanelQuestions.Tag, dtQuestions) = 1) Then
 
                     Me.Close()
                 Else
@@ -231,7 +224,7 @@ Partial Public Class frmNewCall
                 sqlNewCall.Parameters.AddWithValue("@AutoGenerateOther", 0)
                 sqlNewCall.Parameters.AddWithValue("@CallLogID", CallID)
 
-                If (Lanvodex.GetRemoteCommandResultForEditCall2(sqlNewCall, Me.FlowLayoutPanelMilestones.Tag, dt, Me.FlowLayoutPanelQuestions.Tag, dtQuestions) = 1) Then
+                If (Lanvodex.GetRemoteCommandResultForEditCall2(sqlNewCall, Me.FlowLayoutPanelMilestones.Tag, dtMilestones, Me.FlowLayoutPanelQuestions.Tag, dtQuestions) = 1) Then
                     ' The open Recent Calls list is refreshed so the edited call shows there.
                     If Application.OpenForms("frmRecentCalls") IsNot Nothing Then
                         CType(Application.OpenForms("frmRecentCalls"), frmRecentCalls).ButtonRefresh.PerformClick()
@@ -254,12 +247,9 @@ Partial Public Class frmNewCall
     ''' </summary>
     Public Function GetDwellingLocation(ByVal _ID As Integer) As PointLatLng
         Try
-            Dim dt As DataTable = frmStatusMap.cachedDwellings
-
-            For Each dr As DataRow In dt.Rows
+            For Each dr As DataRow In frmStatusMap.cachedDwellings.Rows
                 If dr("ID") = _ID Then
-                    Dim thisPoint As New PointLatLng(dr("Latitude"), dr("Longitude"))
-                    Return thisPoint
+                    Return New PointLatLng(dr("Latitude"), dr("Longitude"))
                 End If
             Next
             ' When no row matches, the default PointLatLng is returned, which GetDistance reports
@@ -285,23 +275,23 @@ Partial Public Class frmNewCall
                         ' decides the result.
                         If (dr("UserID").ToString = _UserID.ToString) Then
                             Dim dDistance As Double = MathFunctions.CalcDistance(CDbl(dr("Latitude")), CDbl(dr("Longitude")), _ToWhere.Lat, _ToWhere.Lng, "M")
-                            Dim tc As String = "N/A"
+                            Dim distanceText As String = "N/A"
                             ' 0.189393939 mi is 1000 ft, and 0.000189393939 mi is one foot
                             ' (1/5280). So 0.1 mi shows as "528.0ft" and 1.234 mi shows as
                             ' "1.23mi".
                             If dDistance < 0.189393939 Then
                                 dDistance = (dDistance / 0.000189393939)
-                                tc = FormatNumber(dDistance, 1) & "ft"
+                                distanceText = FormatNumber(dDistance, 1) & "ft"
 
                             Else
-                                tc = FormatNumber(dDistance, 2) & "mi"
+                                distanceText = FormatNumber(dDistance, 2) & "mi"
                             End If
                             ' A device latitude of exactly 0 overrides the distance text,
                             ' whichever unit was chosen.
                             If dr("Latitude") = 0 Then
-                                tc = "GPS OFF"
+                                distanceText = "GPS OFF"
                             End If
-                            Return tc
+                            Return distanceText
                         End If
                     Catch ex As Exception
 
@@ -330,8 +320,7 @@ Partial Public Class frmNewCall
                 For Each dr As DataRow In snapshotDevices.Rows
 
                     If (dr("UserID").ToString = _UserID.ToString) Then
-                        Dim dDistance As Double = MathFunctions.CalcDistance(CDbl(dr("Latitude")), CDbl(dr("Longitude")), _ToWhere.Lat, _ToWhere.Lng, "M")
-                        Return dDistance
+                        Return MathFunctions.CalcDistance(CDbl(dr("Latitude")), CDbl(dr("Longitude")), _ToWhere.Lat, _ToWhere.Lng, "M")
                     End If
 
 
@@ -350,21 +339,21 @@ Partial Public Class frmNewCall
     ''' Paints one available-officer row. The colours are reset on every draw so that a reused row
     ''' doesn't keep the grey of a disabled officer.
     ''' </summary>
-    Private Sub DataRepeater1_DrawItem(sender As Object, e As DataRepeaterItemEventArgs) Handles DataRepeaterAvailableOfficers.DrawItem
+    Private Sub DataRepeaterAvailableOfficers_DrawItem(sender As Object, e As DataRepeaterItemEventArgs) Handles DataRepeaterAvailableOfficers.DrawItem
         Try
 
 
-            e.DataRepeaterItem.Controls(Me.LabelInitials.Name).BackColor = Color.White
-            e.DataRepeaterItem.Controls(Me.LabelInitials.Name).ForeColor = Color.Black
+            e.DataRepeaterItem.Controls(Me.LabelOfficerName.Name).BackColor = Color.White
+            e.DataRepeaterItem.Controls(Me.LabelOfficerName.Name).ForeColor = Color.Black
 
             e.DataRepeaterItem.BackColor = Color.Black
 
-            If e.DataRepeaterItem.Controls(Me.LabelInitials.Name).Tag = 0 Then ' Disabled
-                e.DataRepeaterItem.Controls(Me.LabelInitials.Name).BackColor = Color.LightGray
-                e.DataRepeaterItem.Controls(Me.LabelPendingTasks.Name).BackColor = Color.LightGray
+            If e.DataRepeaterItem.Controls(Me.LabelOfficerName.Name).Tag = 0 Then ' Disabled
+                e.DataRepeaterItem.Controls(Me.LabelOfficerName.Name).BackColor = Color.LightGray
+                e.DataRepeaterItem.Controls(Me.LabelOfficerInitials.Name).BackColor = Color.LightGray
                 e.DataRepeaterItem.Controls(Me.LabelDistance.Name).BackColor = Color.LightGray
                 e.DataRepeaterItem.BackColor = Color.DimGray
-                e.DataRepeaterItem.Controls(Me.LabelPendingTasks.Name).Text = ""
+                e.DataRepeaterItem.Controls(Me.LabelOfficerInitials.Name).Text = ""
                 e.DataRepeaterItem.Controls(Me.LabelDistance.Name).Text = ""
             Else
 
@@ -397,13 +386,13 @@ Partial Public Class frmNewCall
 
     End Sub
 
-    Private Sub DataRepeater1_ItemTemplate_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ItemTemplate.MouseDown
+    Private Sub ItemTemplate_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ItemTemplate.MouseDown
         Try
 
 
-            ' The drag payload is "userID~initials". DragDrop splits on "~", so the two sides must
+            ' The drag payload is "userID~name". DragDrop splits on "~", so the two sides must
             ' keep this format.
-            DataRepeaterAvailableOfficers.ItemTemplate.DoDragDrop(DataRepeaterAvailableOfficers.CurrentItem.Tag.ToString & "~" & DataRepeaterAvailableOfficers.CurrentItem.Controls("LabelInitials").Text, DragDropEffects.Move)
+            DataRepeaterAvailableOfficers.ItemTemplate.DoDragDrop(DataRepeaterAvailableOfficers.CurrentItem.Tag.ToString & "~" & DataRepeaterAvailableOfficers.CurrentItem.Controls("LabelOfficerName").Text, DragDropEffects.Move)
         Catch ex As Exception
 
         End Try
@@ -445,9 +434,9 @@ Partial Public Class frmNewCall
 
     End Sub
     ''' <summary>
-    ''' Despite its name, this runs on a single click of any label in an available-officer row.
+    ''' Runs on a single click of any label in an available-officer row.
     ''' </summary>
-    Private Sub PictureFace_DoubleClick(sender As Object, e As EventArgs) Handles LabelDistance.Click, LabelPendingTasks.Click, LabelInitials.Click, LabelInstructions.Click
+    Private Sub AvailableOfficerLabel_Click(sender As Object, e As EventArgs) Handles LabelDistance.Click, LabelOfficerInitials.Click, LabelOfficerName.Click, LabelRowNumber.Click
 
 
         Try
@@ -455,7 +444,7 @@ Partial Public Class frmNewCall
             ' UserID. Otherwise it comes from snapshotUsers keyed on ID. Removing the row takes
             ' the assigned officer out of that list.
             If (Me.RadioButton1.Checked = True) Then
-                Dim strData As String = Me.DataRepeaterAvailableOfficers.CurrentItem.Tag.ToString & "~" & Me.DataRepeaterAvailableOfficers.CurrentItem.Controls("LabelInitials").Text
+                Dim strData As String = Me.DataRepeaterAvailableOfficers.CurrentItem.Tag.ToString & "~" & Me.DataRepeaterAvailableOfficers.CurrentItem.Controls("LabelOfficerName").Text
                 Dim arrayData() As String = strData.Split("~")
                 Me.arrayAssignedOfficers.Add(New Officer(New Guid(arrayData(0)), arrayData(1)))
 
@@ -469,7 +458,7 @@ Partial Public Class frmNewCall
                 Next
 
             Else
-                Dim strData As String = Me.DataRepeaterAvailableOfficers.CurrentItem.Tag.ToString & "~" & Me.DataRepeaterAvailableOfficers.CurrentItem.Controls("LabelInitials").Text
+                Dim strData As String = Me.DataRepeaterAvailableOfficers.CurrentItem.Tag.ToString & "~" & Me.DataRepeaterAvailableOfficers.CurrentItem.Controls("LabelOfficerName").Text
                 Dim arrayData() As String = strData.Split("~")
                 Me.arrayAssignedOfficers.Add(New Officer(New Guid(arrayData(0)), arrayData(1)))
 

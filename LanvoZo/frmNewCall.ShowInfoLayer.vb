@@ -14,8 +14,7 @@ Imports Microsoft.Reporting.WinForms
 Partial Public Class frmNewCall
     Inherits System.Windows.Forms.Form
 
-    'THIS OBJURBL CAN BE MODIFIED BY THE FORM, WITHOUT AFFECTING PARENT DATATABLE
-    'THIS OBJURBL CAN BE MODIFIED BY THE FORM, WITHOUT AFFECTING PARENT DATATABLE
+    'THIS DATATABLE CAN BE MODIFIED BY THE FORM, WITHOUT AFFECTING PARENT DATATABLE
 
     Overloads Sub Show(ByVal owner As Form, ByVal _markerDr As DataRow, ByVal _ClickedPoint As GMap.NET.PointLatLng)
 
@@ -46,15 +45,15 @@ Partial Public Class frmNewCall
                 DataRepeaterAvailableOfficers.DataSource = New DataTable
             Else
                 'PREPARE DATA SOURCES 
-                Me.LabelInitials.DataBindings.Clear()
-                Me.LabelInitials.DataBindings.Add("Text", Me.snapshotDevices, "DeviceDescription")
-                Me.LabelInitials.DataBindings.Add("Tag", Me.snapshotDevices, "Status")
+                Me.LabelOfficerName.DataBindings.Clear()
+                Me.LabelOfficerName.DataBindings.Add("Text", Me.snapshotDevices, "DeviceDescription")
+                Me.LabelOfficerName.DataBindings.Add("Tag", Me.snapshotDevices, "Status")
                 Me.DataRepeaterAvailableOfficers.ItemTemplate.DataBindings.Clear()
                 Me.DataRepeaterAvailableOfficers.ItemTemplate.DataBindings.Add("Tag", Me.snapshotDevices, "UserID")
-                Me.LabelPendingTasks.DataBindings.Clear()
-                Me.LabelPendingTasks.DataBindings.Add("Text", Me.snapshotDevices, "Initials")
-                Me.LabelInstructions.DataBindings.Clear()
-                Me.LabelInstructions.DataBindings.Add("Text", Me.snapshotDevices, "RowNumber")
+                Me.LabelOfficerInitials.DataBindings.Clear()
+                Me.LabelOfficerInitials.DataBindings.Add("Text", Me.snapshotDevices, "Initials")
+                Me.LabelRowNumber.DataBindings.Clear()
+                Me.LabelRowNumber.DataBindings.Add("Text", Me.snapshotDevices, "RowNumber")
 
 
                 Me.DataRepeaterAvailableOfficers.DataSource = Me.snapshotDevices
@@ -128,7 +127,7 @@ Partial Public Class frmNewCall
 
 
             ' WITH ONE ARGUMENT THIS CALLS THE INHERITED FORM.SHOW, NOT THIS OVERLOAD.
-            Me.Show(CType(owner, IWin32Window))
+            Me.Show(owner)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -178,9 +177,9 @@ Partial Public Class frmNewCall
                     End If
 
                     'ADD WARNINGS
-                    Dim add As Integer = dr.Item("Info4").ToString.Trim.Length
+                    Dim warningLength As Integer = dr.Item("Info4").ToString.Trim.Length
                     ' INFO4 SHORTER THAN 4 CHARACTERS AFTER TRIMMING COUNTS AS NO WARNING.
-                    If add < 4 Then
+                    If warningLength < 4 Then
                         Me.LabelWarningHeader.Visible = False
                         Me.TextBoxWarning.Visible = False
                     Else
@@ -236,7 +235,7 @@ Partial Public Class frmNewCall
         End Try
     End Function
 
-    Private Sub DispatchNewCallForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub frmNewCall_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
 
 
         Try
@@ -271,17 +270,17 @@ Partial Public Class frmNewCall
             End If
 
 
-            Dim myS As New frmDwellingSearch
-            myS.TopMost = True
+            Dim dwellingSearch As New frmDwellingSearch
+            dwellingSearch.TopMost = True
 
 
             ' THE DEBUGMODE VALUE MUST CONVERT TO A BOOLEAN. IF IT DOES NOT, THE SEARCH IS NOT
             ' SHOWN.
             If My.Application.INI.Item("debugMode", "False") Then
-                myS.TopMost = False
+                dwellingSearch.TopMost = False
             End If
 
-            myS.ShowDialog(Me, False, _SearchMode)
+            dwellingSearch.ShowDialog(Me, False, _SearchMode)
 
         Catch ex As Exception
 

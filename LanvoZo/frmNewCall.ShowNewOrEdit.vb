@@ -16,20 +16,20 @@ Partial Public Class frmNewCall
                 Case Keys.Escape
                     ButtonCancel.PerformClick()
                 ' Ctrl+1 to Ctrl+9 pick an available officer by the row number shown in
-                ' LabelInstructions. Rows past 9 cannot be reached this way.
+                ' LabelRowNumber. Rows past 9 cannot be reached this way.
                 Case Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.D5, Keys.D6, Keys.D7, Keys.D8, Keys.D9
                     If e.Control Then
                         ' Works only while RadioButton1 is checked.
                         If RadioButton1.Checked Then
                             ' The key name minus "D" gives the digit, e.g. Keys.D3 -> "D3" -> "3",
                             ' which is matched as text against the bound RowNumber.
-                            Dim stemp As String = CStr(CInt(e.KeyCode.ToString.Replace("D", "")))
+                            Dim rowNumberText As String = CStr(CInt(e.KeyCode.ToString.Replace("D", "")))
                             For Each dri As DataRepeaterItem In DataRepeaterAvailableOfficers.Controls
-                                If DirectCast(dri.Controls("LabelInstructions"), Label).Text = stemp Then
+                                If dri.Controls("LabelRowNumber").Text = rowNumberText Then
                                     DataRepeaterAvailableOfficers.CurrentItemIndex = dri.ItemIndex
                                     ' Selects the row, then runs the same handler as a
-                                    ' double-click on it. Only the first matching row is used.
-                                    PictureFace_DoubleClick(DirectCast(dri.Controls("LabelInstructions"), Label), Nothing)
+                                    ' click on it. Only the first matching row is used.
+                                    AvailableOfficerLabel_Click(dri.Controls("LabelRowNumber"), Nothing)
                                     Exit For
                                 End If
                             Next
@@ -50,11 +50,11 @@ Partial Public Class frmNewCall
                         Exit Sub
                     End If
                     Dim dialogCPicker As New dialogCoordinatePicker
-                    Dim zCord As PointLatLng = dialogCPicker.ShowDialog(Me, Nothing, New GMap.NET.PointLatLng(CDbl(My.Application.INI("SiteCenterLat", "")), CDbl(My.Application.INI("SiteCenterLong", ""))))
+                    Dim pickedPoint As PointLatLng = dialogCPicker.ShowDialog(Me, Nothing, New GMap.NET.PointLatLng(CDbl(My.Application.INI("SiteCenterLat", "")), CDbl(My.Application.INI("SiteCenterLong", ""))))
 
                     ' A latitude of exactly 0 is taken as a cancelled picker, so a point on the
                     ' equator cannot be chosen.
-                    If zCord.Lat = 0 Then
+                    If pickedPoint.Lat = 0 Then
                         'cancelled.
                     Else
 
@@ -71,8 +71,8 @@ Partial Public Class frmNewCall
                         GMapControl1.MaxZoom = CInt(My.Application.INI("SiteZoomLevel", ""))
                         GMapControl1.MinZoom = CInt(My.Application.INI("SiteZoomLevel", ""))
                         GMapControl1.Manager.Mode = AccessMode.ServerAndCache
-                        center = New GMarkerCross(zCord)
-                        GMapControl1.Position = zCord
+                        center = New GMarkerCross(pickedPoint)
+                        GMapControl1.Position = pickedPoint
 
                         Dim Overlay = New GMapOverlay("top")
                         ' Clearing first leaves a single overlay with one cross marker, even when
@@ -85,7 +85,7 @@ Partial Public Class frmNewCall
                         DestinationLabel.Text = "Mapped Location"
                         ' The Tag's type records the destination kind: a PointLatLng for a mapped
                         ' point, or an Integer DwellingID for a dwelling.
-                        DestinationLabel.Tag = zCord
+                        DestinationLabel.Tag = pickedPoint
                         RectangleShapeDwelling.Visible = False
                         RectangleShapePoint.Visible = True
 
@@ -147,15 +147,15 @@ Partial Public Class frmNewCall
 
                 ' Bindings are cleared before they are added, because WinForms throws when one
                 ' property is bound twice.
-                LabelInitials.DataBindings.Clear()
-                LabelInitials.DataBindings.Add("Text", snapshotDevices, "DeviceDescription")
-                LabelInitials.DataBindings.Add("Tag", snapshotDevices, "Status")
+                LabelOfficerName.DataBindings.Clear()
+                LabelOfficerName.DataBindings.Add("Text", snapshotDevices, "DeviceDescription")
+                LabelOfficerName.DataBindings.Add("Tag", snapshotDevices, "Status")
                 DataRepeaterAvailableOfficers.ItemTemplate.DataBindings.Clear()
                 DataRepeaterAvailableOfficers.ItemTemplate.DataBindings.Add("Tag", snapshotDevices, "UserID")
-                LabelPendingTasks.DataBindings.Clear()
-                LabelPendingTasks.DataBindings.Add("Text", snapshotDevices, "Initials")
-                LabelInstructions.DataBindings.Clear()
-                LabelInstructions.DataBindings.Add("Text", snapshotDevices, "RowNumber")
+                LabelOfficerInitials.DataBindings.Clear()
+                LabelOfficerInitials.DataBindings.Add("Text", snapshotDevices, "Initials")
+                LabelRowNumber.DataBindings.Clear()
+                LabelRowNumber.DataBindings.Add("Text", snapshotDevices, "RowNumber")
 
 
                 DataRepeaterAvailableOfficers.DataSource = snapshotDevices
@@ -202,14 +202,14 @@ Partial Public Class frmNewCall
                     Me.Text = "Edit Existing Call"
 
                     ' The lookups below need frmStatusMap to be open.
-                    Dim frmZ As frmStatusMap = CType(My.Application.OpenForms("frmStatusMap"), frmStatusMap)
+                    Dim statusMap As frmStatusMap = CType(My.Application.OpenForms("frmStatusMap"), frmStatusMap)
 
                     Select Case _CallRow.DataBoundItem("CallTypeID").ToString
                         Case "00000000-0000-0000-0000-000000000000"
                             'FIXED POSITION
                             If IsDBNull(_CallRow.DataBoundItem("DwellingID")) = False Then
                                 'fixed to a Dwelling
-                                DestinationLabel.Text = frmZ.lookupDwellingAddress(CInt(_CallRow.DataBoundItem("DwellingID")))
+                                DestinationLabel.Text = statusMap.lookupDwellingAddress(CInt(_CallRow.DataBoundItem("DwellingID")))
                                 DestinationLabel.Tag = CInt(_CallRow.DataBoundItem("DwellingID"))
                                 RefreshDwellingCallerChoices(CInt(_CallRow.DataBoundItem("DwellingID")))
                                 ButtonAccountHistory.Visible = True
@@ -254,7 +254,7 @@ Partial Public Class frmNewCall
                         Case Else
                     End Select
 
-                    LabelCallCode.Text = frmZ.lookupCodeDescription(_CallRow.DataBoundItem("CodeID").ToString)
+                    LabelCallCode.Text = statusMap.lookupCodeDescription(_CallRow.DataBoundItem("CodeID").ToString)
                     LabelCallCode.Tag = _CallRow.DataBoundItem("CodeID")
                     If LabelCallCode.Tag.ToString = "88888888-8888-8888-8888-888888888888" Then
                         'Call code is unknown
@@ -266,13 +266,13 @@ Partial Public Class frmNewCall
                     For i As Integer = 1 To 6
                         If _CallRow.DataBoundItem("Assigned" & i) Is DBNull.Value = False Then
                             If _CallRow.DataBoundItem("Assigned" & i).ToString <> "00000000-0000-0000-0000-000000000000" Then
-                                Dim stemp As String = _CallRow.DataBoundItem("Assigned" & i).ToString
-                                arrayAssignedOfficers.Add(New LanvoZo.Officer(Guid.Parse(stemp), frmZ.lookupUsername(stemp)))
+                                Dim officerId As String = _CallRow.DataBoundItem("Assigned" & i).ToString
+                                arrayAssignedOfficers.Add(New LanvoZo.Officer(Guid.Parse(officerId), statusMap.lookupUsername(officerId)))
                                 ' The officer is removed from the available snapshot so they
                                 ' cannot be assigned twice. Only the first matching row is
                                 ' removed.
                                 For Each dr As DataRow In snapshotDevices.Rows
-                                    If dr("UserID").ToString = stemp Then
+                                    If dr("UserID").ToString = officerId Then
                                         snapshotDevices.Rows.Remove(dr)
                                         Exit For
                                     End If
@@ -284,11 +284,11 @@ Partial Public Class frmNewCall
 
                     TextCaller.Text = _CallRow.DataBoundItem("NotesCaller").ToString
                     TextNotes.Text = _CallRow.DataBoundItem("NotesNotes").ToString
-                    LabelDispatcher.Text = frmZ.lookupUsername(_CallRow.DataBoundItem("DispatcherID").ToString)
+                    LabelDispatcher.Text = statusMap.lookupUsername(_CallRow.DataBoundItem("DispatcherID").ToString)
                     LabelDispatcher.Tag = Guid.Parse(_CallRow.DataBoundItem("DispatcherID").ToString)
 
 
-                    frmZ = Nothing
+                    statusMap = Nothing
 
                     ' Called last, after the destination, code and officers are filled in.
                     refreshinfo(Guid.Parse(_CallRow.DataBoundItem("CodeID").ToString), _CallRow)

@@ -33,10 +33,10 @@ Partial Class frmNewCall
         Me.ListBoxProfile = New System.Windows.Forms.ListBox()
         Me.DataRepeaterAvailableOfficers = New Microsoft.VisualBasic.PowerPacks.DataRepeater()
         Me.PictureBoxJeep = New System.Windows.Forms.PictureBox()
-        Me.LabelInstructions = New System.Windows.Forms.Label()
+        Me.LabelRowNumber = New System.Windows.Forms.Label()
         Me.LabelDistance = New System.Windows.Forms.Label()
-        Me.LabelPendingTasks = New System.Windows.Forms.Label()
-        Me.LabelInitials = New System.Windows.Forms.Label()
+        Me.LabelOfficerInitials = New System.Windows.Forms.Label()
+        Me.LabelOfficerName = New System.Windows.Forms.Label()
         Me.ButtonCancel = New System.Windows.Forms.Button()
         Me.ButtonSave = New System.Windows.Forms.Button()
         Me.RadioButton1 = New System.Windows.Forms.RadioButton()
@@ -368,10 +368,10 @@ Partial Class frmNewCall
         Me.DataRepeaterAvailableOfficers.ItemHeaderSize = 0
         Me.DataRepeaterAvailableOfficers.ItemTemplate.BackColor = System.Drawing.Color.LightGray
         Me.DataRepeaterAvailableOfficers.ItemTemplate.Controls.Add(Me.PictureBoxJeep)
-        Me.DataRepeaterAvailableOfficers.ItemTemplate.Controls.Add(Me.LabelInstructions)
+        Me.DataRepeaterAvailableOfficers.ItemTemplate.Controls.Add(Me.LabelRowNumber)
         Me.DataRepeaterAvailableOfficers.ItemTemplate.Controls.Add(Me.LabelDistance)
-        Me.DataRepeaterAvailableOfficers.ItemTemplate.Controls.Add(Me.LabelPendingTasks)
-        Me.DataRepeaterAvailableOfficers.ItemTemplate.Controls.Add(Me.LabelInitials)
+        Me.DataRepeaterAvailableOfficers.ItemTemplate.Controls.Add(Me.LabelOfficerInitials)
+        Me.DataRepeaterAvailableOfficers.ItemTemplate.Controls.Add(Me.LabelOfficerName)
         Me.DataRepeaterAvailableOfficers.ItemTemplate.Size = New System.Drawing.Size(120, 104)
         Me.DataRepeaterAvailableOfficers.LayoutStyle = Microsoft.VisualBasic.PowerPacks.DataRepeaterLayoutStyles.Horizontal
         Me.DataRepeaterAvailableOfficers.Location = New System.Drawing.Point(450, 139)
@@ -390,18 +390,18 @@ Partial Class frmNewCall
         Me.PictureBoxJeep.TabIndex = 12
         Me.PictureBoxJeep.TabStop = False
         '
-        'LabelInstructions
+        'LabelRowNumber
         '
-        Me.LabelInstructions.BackColor = System.Drawing.Color.White
-        Me.LabelInstructions.Dock = System.Windows.Forms.DockStyle.Top
-        Me.LabelInstructions.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.LabelInstructions.ForeColor = System.Drawing.Color.Black
-        Me.LabelInstructions.Image = My.Resources.Resources.i0
-        Me.LabelInstructions.Location = New System.Drawing.Point(0, 69)
-        Me.LabelInstructions.Name = "LabelInstructions"
-        Me.LabelInstructions.Size = New System.Drawing.Size(119, 38)
-        Me.LabelInstructions.TabIndex = 11
-        Me.LabelInstructions.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.LabelRowNumber.BackColor = System.Drawing.Color.White
+        Me.LabelRowNumber.Dock = System.Windows.Forms.DockStyle.Top
+        Me.LabelRowNumber.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LabelRowNumber.ForeColor = System.Drawing.Color.Black
+        Me.LabelRowNumber.Image = My.Resources.Resources.i0
+        Me.LabelRowNumber.Location = New System.Drawing.Point(0, 69)
+        Me.LabelRowNumber.Name = "LabelRowNumber"
+        Me.LabelRowNumber.Size = New System.Drawing.Size(119, 38)
+        Me.LabelRowNumber.TabIndex = 11
+        Me.LabelRowNumber.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'LabelDistance
         '
@@ -415,30 +415,30 @@ Partial Class frmNewCall
         Me.LabelDistance.Text = "2.3 Miles"
         Me.LabelDistance.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'LabelPendingTasks
+        'LabelOfficerInitials
         '
-        Me.LabelPendingTasks.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.LabelPendingTasks.Dock = System.Windows.Forms.DockStyle.Top
-        Me.LabelPendingTasks.ForeColor = System.Drawing.Color.Black
-        Me.LabelPendingTasks.Location = New System.Drawing.Point(0, 23)
-        Me.LabelPendingTasks.Name = "LabelPendingTasks"
-        Me.LabelPendingTasks.Size = New System.Drawing.Size(119, 23)
-        Me.LabelPendingTasks.TabIndex = 8
-        Me.LabelPendingTasks.Text = "2 Calls"
-        Me.LabelPendingTasks.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.LabelOfficerInitials.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.LabelOfficerInitials.Dock = System.Windows.Forms.DockStyle.Top
+        Me.LabelOfficerInitials.ForeColor = System.Drawing.Color.Black
+        Me.LabelOfficerInitials.Location = New System.Drawing.Point(0, 23)
+        Me.LabelOfficerInitials.Name = "LabelOfficerInitials"
+        Me.LabelOfficerInitials.Size = New System.Drawing.Size(119, 23)
+        Me.LabelOfficerInitials.TabIndex = 8
+        Me.LabelOfficerInitials.Text = "2 Calls"
+        Me.LabelOfficerInitials.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'LabelInitials
+        'LabelOfficerName
         '
-        Me.LabelInitials.BackColor = System.Drawing.Color.Green
-        Me.LabelInitials.Dock = System.Windows.Forms.DockStyle.Top
-        Me.LabelInitials.Font = New System.Drawing.Font("Segoe UI", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
-        Me.LabelInitials.ForeColor = System.Drawing.Color.White
-        Me.LabelInitials.Location = New System.Drawing.Point(0, 0)
-        Me.LabelInitials.Name = "LabelInitials"
-        Me.LabelInitials.Size = New System.Drawing.Size(119, 23)
-        Me.LabelInitials.TabIndex = 6
-        Me.LabelInitials.Text = "JR / Patrol 1"
-        Me.LabelInitials.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.LabelOfficerName.BackColor = System.Drawing.Color.Green
+        Me.LabelOfficerName.Dock = System.Windows.Forms.DockStyle.Top
+        Me.LabelOfficerName.Font = New System.Drawing.Font("Segoe UI", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+        Me.LabelOfficerName.ForeColor = System.Drawing.Color.White
+        Me.LabelOfficerName.Location = New System.Drawing.Point(0, 0)
+        Me.LabelOfficerName.Name = "LabelOfficerName"
+        Me.LabelOfficerName.Size = New System.Drawing.Size(119, 23)
+        Me.LabelOfficerName.TabIndex = 6
+        Me.LabelOfficerName.Text = "JR / Patrol 1"
+        Me.LabelOfficerName.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'ButtonCancel
         '

@@ -69,7 +69,7 @@ Public Class NewCallTests
 
     ''' <summary>Each available item as "name|initials|distance".</summary>
     Private Shared Function Units(ByVal form As frmNewCall) As String()
-        Return form.DataRepeaterAvailableOfficers.Controls.Cast(Of Control).Select(Function(i) i.Controls("LabelInitials").Text & "|" & i.Controls("LabelPendingTasks").Text & "|" & i.Controls("LabelDistance").Text).ToArray
+        Return form.DataRepeaterAvailableOfficers.Controls.Cast(Of Control).Select(Function(i) i.Controls("LabelOfficerName").Text & "|" & i.Controls("LabelOfficerInitials").Text & "|" & i.Controls("LabelDistance").Text).ToArray
     End Function
 
     Private Shared Function Assigned(ByVal form As frmNewCall) As String()
@@ -77,7 +77,7 @@ Public Class NewCallTests
     End Function
 
     Private Shared Sub ClickUnit(ByVal form As frmNewCall, ByVal index As Integer)
-        Raise(form.DataRepeaterAvailableOfficers.Controls(index).Controls("LabelInitials"), "OnClick", EventArgs.Empty)
+        Raise(form.DataRepeaterAvailableOfficers.Controls(index).Controls("LabelOfficerName"), "OnClick", EventArgs.Empty)
     End Sub
 
     ''' <summary>Opens the call from Recent Cases as the dispatcher does, by double-clicking its row.</summary>
@@ -125,9 +125,9 @@ Public Class NewCallTests
                       Key(picker, query.Item1)
                       picker.TextBoxSearch.Text = query.Item2
                       Key(picker.TextBoxSearch, Keys.Enter)
-                      picked.Add(picker.ComboBoxCodes.GetItemText(picker.ComboBoxCodes.SelectedItem))
+                      picked.Add(picker.ListBoxCodes.GetItemText(picker.ListBoxCodes.SelectedItem))
                   Next
-                  Key(picker.ComboBoxCodes, Keys.Enter)
+                  Key(picker.ListBoxCodes, Keys.Enter)
                   picked.Add("open: " & picker.Visible)
                   If picker.Visible Then picker.ButtonSelect.PerformClick()
               End Sub})
@@ -319,11 +319,11 @@ Public Class NewCallTests
         Answering(Sub() Key(form, Keys.F10), steps:={
               Sub(f)
                   Dim picker As frmCodePickerForMapped = CType(f, frmCodePickerForMapped)
-                  seen.AddRange(picker.ComboBoxCodes.Items.Cast(Of Object).Select(Function(i) picker.ComboBoxCodes.GetItemText(i)))
+                  seen.AddRange(picker.ListBoxCodes.Items.Cast(Of Object).Select(Function(i) picker.ListBoxCodes.GetItemText(i)))
                   seen.Add(picker.ButtonLetOfficerDecide.Visible.ToString)
                   picker.TextBoxSearch.Text = "10-5"
                   Key(picker.TextBoxSearch, Keys.Enter)
-                  Key(picker.ComboBoxCodes, Keys.Enter)
+                  Key(picker.ListBoxCodes, Keys.Enter)
               End Sub})
         Assert.Equal({"10-52 - Medical Assist", "True"}, seen)
         Assert.Equal("Medical Assist", form.LabelCallCode.Text)
