@@ -39,15 +39,15 @@ Public Class dialogCoordinatePicker
         Dim cpy As DataTable = frmStatusMap.cachedOutdoorMarkers.Copy
         Dim dv As New DataView(cpy)
         ' Distinct TypeID/TypeDescription pairs give one combo entry per site type.
-        Dim varCopy As DataTable = dv.ToTable(True, "TypeID", "TypeDescription")
-        varCopy.DefaultView.Sort = "TypeDescription"
+        Dim siteTypes As DataTable = dv.ToTable(True, "TypeID", "TypeDescription")
+        siteTypes.DefaultView.Sort = "TypeDescription"
         ComboBox1.DisplayMember = "TypeDescription"
         ComboBox1.ValueMember = "TypeID"
-        ComboBox1.DataSource = varCopy
+        ComboBox1.DataSource = siteTypes
 
         ' Fills the site list for the first type; skipped with no types because the handler reads
         ' SelectedValue.
-        If varCopy.Rows.Count > 0 Then
+        If siteTypes.Rows.Count > 0 Then
             ComboBox1_SelectedIndexChanged(Nothing, Nothing)
         End If
 
@@ -60,7 +60,7 @@ Public Class dialogCoordinatePicker
     ''' Keeps the cross at the map centre while the map is dragged or recentred. The null check is
     ''' needed because Position is set before the marker is created.
     ''' </summary>
-    Private Sub GMapControl1_OnCurrentPositionChanged(ByVal _point As PointLatLng) Handles GMapControl1.OnPositionChanged
+    Private Sub GMapControl1_OnPositionChanged(ByVal _point As PointLatLng) Handles GMapControl1.OnPositionChanged
         If Me.center IsNot Nothing Then
             Me.center.Position = _point
         End If
@@ -73,15 +73,13 @@ Public Class dialogCoordinatePicker
                 ' A left click moves the cross there and recentres the map, so Set returns the
                 ' clicked point.
                 Me.center.Position = GMapControl1.FromLocalToLatLng(e.X, e.Y)
-                Dim p As GPoint = GMapControl1.MapProvider.Projection.FromLatLngToPixel(Me.center.Position.Lat, Me.center.Position.Lng, CInt(GMapControl1.Zoom))
-                Dim g As GPoint = GMapControl1.MapProvider.Projection.FromPixelToTileXY(p)
                 GMapControl1.Position = Me.center.Position
             End If
         End If
 
     End Sub
 
-    Private Sub ButtonCloseForm_Click(sender As Object, e As EventArgs) Handles ButtonCancel.Click
+    Private Sub ButtonCancel_Click(sender As Object, e As EventArgs) Handles ButtonCancel.Click
         m_ReturnPoint = New PointLatLng(0.0, 0.0)
         Me.Close()
     End Sub
@@ -102,10 +100,10 @@ Public Class dialogCoordinatePicker
 
         ' TypeID is compared as quoted text, e.g. TypeID 3 gives "TypeID='3'".
         dv.RowFilter = "TypeID='" & ComboBox1.SelectedValue.ToString & "'"
-        Dim varCopy As DataTable = dv.ToTable()
-        varCopy.DefaultView.Sort = "Description"
+        Dim sitesOfType As DataTable = dv.ToTable()
+        sitesOfType.DefaultView.Sort = "Description"
 
-        ListBox1.DataSource = varCopy
+        ListBox1.DataSource = sitesOfType
         ListBox1.DisplayMember = "Description"
         ListBox1.ValueMember = "id"
 

@@ -38,15 +38,14 @@ Public Class frmProximity
 
 
         'Overlays
-        'OverlayBackGround
-        Dim maOverlayBackGround As GMapOverlay = New GMapOverlay("devices")
+        Dim devicesCopyOverlay As GMapOverlay = New GMapOverlay("devices")
 
         ' Each device gets its own marker here, placed for this control's zoom and offset, so the
         ' status map's markers keep their positions and overlay.
         For Each v As GMapMarker In frmStatusMap.devicesOverlay.Markers
             Dim copy As New CustomMarkers.GMapMarkerDeviceFace(v.Position, CType(v, CustomMarkers.GMapMarkerDeviceFace).faceImage) With {.ToolTipText = v.ToolTipText, .Tag = v.Tag}
             Me.GMapControl1.UpdateMarkerLocalPosition(copy)
-            maOverlayBackGround.Markers().Add(copy)
+            devicesCopyOverlay.Markers().Add(copy)
 
         Next
 
@@ -54,7 +53,7 @@ Public Class frmProximity
         Dim top As New GMapOverlay("top")
         Me.GMapControl1.Overlays.Clear()
         Me.GMapControl1.Overlays.Add(top)
-        Me.GMapControl1.Overlays.Add(maOverlayBackGround)
+        Me.GMapControl1.Overlays.Add(devicesCopyOverlay)
 
         Me.GMapControl1.UpdateMarkerLocalPosition(center)
         top.Markers.Add(center)
@@ -65,7 +64,7 @@ Public Class frmProximity
 
     End Function
 
-    Private Sub GMapControl1_OnCurrentPositionChanged(_point As PointLatLng) Handles GMapControl1.OnPositionChanged
+    Private Sub GMapControl1_OnPositionChanged(_point As PointLatLng) Handles GMapControl1.OnPositionChanged
 
     End Sub
 

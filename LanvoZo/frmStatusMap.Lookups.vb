@@ -38,15 +38,15 @@ Partial Public Class frmStatusMap
             ' more recent-call windows.
             ButtonShowCalls.Enabled = False
 
-            Dim frmNewTrail As New frmRecentCalls
-            frmNewTrail.Show(Me)
+            Dim recentCallsForm As New frmRecentCalls
+            recentCallsForm.Show(Me)
 
         Catch ex As Exception
         End Try
 
     End Sub
 
-    Private Sub ButtonLayers_Click(sender As Object, e As EventArgs) Handles ShowLayersToolStripMenuItem.Click
+    Private Sub ShowLayersToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowLayersToolStripMenuItem.Click
 
         Try
 
@@ -69,13 +69,13 @@ Partial Public Class frmStatusMap
                     Try
                         ' Only info layers that are not illustration-only get a selectable button.
                         If row("TreatAsInfoLayer") = 1 And row("InfoLayerIllustrationOnly") = 0 Then
-                            Dim RadioButton1 As New RadioButton()
-                            RadioButton1.Text = row("TypeDescription")
-                            RadioButton1.Tag = row("TypeID")
-                            AddHandler RadioButton1.CheckedChanged, AddressOf RadioButton1_CheckedChanged
+                            Dim layerButton As New RadioButton()
+                            layerButton.Text = row("TypeDescription")
+                            layerButton.Tag = row("TypeID")
+                            AddHandler layerButton.CheckedChanged, AddressOf RadioButton1_CheckedChanged
 
                             If typeIsExisting = False Then
-                                Me.FlowLayoutPanelLayers.Controls.Add(RadioButton1)
+                                Me.FlowLayoutPanelLayers.Controls.Add(layerButton)
                             End If
                         End If
                     Catch ex As Exception
@@ -174,8 +174,6 @@ Partial Public Class frmStatusMap
                         ' "42^LB^", and the length is InStr of "^LB^" = 3, giving "42^". Replace
                         ' then strips the "^". With no "^LB^" after the label, the length is 0 and
                         ' the result is an empty string.
-                        Dim locationFirstChar As Integer = InStr(info, "Key#:") + "Key#:".Length
-                        Dim trimmmedLength As Integer = InStr(info.Substring(InStr(info, "Key#:") + "Key#:".Length), "^LB^")
                         Dim keyNumber As String = info.Substring(InStr(info, "Key#:") + "Key#:".Length,
                             InStr(info.Substring(InStr(info, "Key#:") + "Key#:".Length), "^LB^"))
 
@@ -201,8 +199,6 @@ Partial Public Class frmStatusMap
                 If _id = row("ID") And row("InformationType") = "OP" Then
                     Dim info As String = row("Info1")
                     If info.Contains("Alarm Code:") Then
-                        Dim locationFirstChar As Integer = InStr(info, "Alarm Code:") + "Alarm code:".Length
-                        Dim trimmmedLength As Integer = InStr(info.Substring(InStr(info, "Alarm Code:") + "Alarm Code:".Length), "^LB^")
                         Dim codeNumber As String = info.Substring(InStr(info, "Alarm Code:") + "Alarm Code:".Length,
                             InStr(info.Substring(InStr(info, "Alarm Code:") + "Alarm Code::".Length), "^LB^"))
 
@@ -226,8 +222,6 @@ Partial Public Class frmStatusMap
                     Dim info As String = row("Info1")
                     If info.Contains("Security Code:") Then
 
-                        Dim locationFirstChar As Integer = InStr(info, "Security Code:") + "Security Code:".Length
-                        Dim trimmmedLength As Integer = InStr(info.Substring(InStr(info, "Security Code:") + "Security Code:".Length), "^LB^")
                         Dim accountNumber As String = info.Substring(InStr(info, "Security Code:") + "Security Code:".Length,
                             InStr(info.Substring(InStr(info, "Security Code:") + "Security Code:".Length), "^LB^"))
 

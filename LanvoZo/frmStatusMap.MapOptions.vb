@@ -35,18 +35,18 @@ Partial Public Class frmStatusMap
                                 If dr("GeoZone").ToString = "N/A" Then
                                     ' "Golf " is removed from the label text of related-layer
                                     ' boxes only.
-                                    Dim circle As GMapMarker = New CustomMarkers.GMapMarkerRedBox(New PointLatLng(dr("Latitude"), dr("Longitude")), SharedFunctions.TextAsBox(dr("Description").ToString.Replace("Golf ", ""), Color.Red))
-                                    circle.Tag = dr("ID").ToString
-                                    GMapControl1.UpdateMarkerLocalPosition(circle)
-                                    topOverlay.Markers.Add(circle)
+                                    Dim box As GMapMarker = New CustomMarkers.GMapMarkerRedBox(New PointLatLng(dr("Latitude"), dr("Longitude")), SharedFunctions.TextAsBox(dr("Description").ToString.Replace("Golf ", ""), Color.Red))
+                                    box.Tag = dr("ID").ToString
+                                    GMapControl1.UpdateMarkerLocalPosition(box)
+                                    topOverlay.Markers.Add(box)
                                 End If
                             End If
                             If dr("TypeID").ToString = CType(sender, RadioButton).Tag.ToString Then
                                 If dr("GeoZone").ToString = "N/A" Then
-                                    Dim circle As GMapMarker = New CustomMarkers.GMapMarkerOrangeBox(New PointLatLng(dr("Latitude"), dr("Longitude")), SharedFunctions.TextAsBox(dr("Description"), Color.Orange))
-                                    circle.Tag = dr("ID").ToString
-                                    GMapControl1.UpdateMarkerLocalPosition(circle)
-                                    topOverlay.Markers.Add(circle)
+                                    Dim box As GMapMarker = New CustomMarkers.GMapMarkerOrangeBox(New PointLatLng(dr("Latitude"), dr("Longitude")), SharedFunctions.TextAsBox(dr("Description"), Color.Orange))
+                                    box.Tag = dr("ID").ToString
+                                    GMapControl1.UpdateMarkerLocalPosition(box)
+                                    topOverlay.Markers.Add(box)
                                 End If
                             End If
                             ' "N/A" means the row has no zone, so only its box marker is shown.
@@ -59,7 +59,7 @@ Partial Public Class frmStatusMap
                             ' culture. A malformed pair throws, and only that row's zone is
                             ' skipped; later rows are still drawn.
                             Dim pnts As String() = dr("GeoZone").ToString.Split(";")
-                            Dim markers As New List(Of PointLatLng)
+                            Dim polygonPoints As New List(Of PointLatLng)
 
                             Try
                                 For co = 0 To pnts.Length - 1
@@ -67,14 +67,14 @@ Partial Public Class frmStatusMap
                                     Dim lon As Double = pnts(co).Split(",")(1)
 
                                     Dim pnt As New PointLatLng(lat, lon)
-                                    markers.Add(pnt)
+                                    polygonPoints.Add(pnt)
                                 Next
                             Catch
                                 Continue For
                             End Try
                             ' True keeps the zones already added for earlier rows. The polygon Tag
                             ' is the row ID.
-                            ShowPolygon(markers, True, dr("ID"))
+                            ShowPolygon(polygonPoints, True, dr("ID"))
                         End If
                     End If
                 Next
@@ -123,7 +123,7 @@ Partial Public Class frmStatusMap
     ''' <summary>
     ''' ButtonMapOptions.Tag holds the panel state: 0 is hidden, 1 is shown.
     ''' </summary>
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles ButtonMapOptions.Click
+    Private Sub ButtonMapOptions_Click(sender As Object, e As EventArgs) Handles ButtonMapOptions.Click
         Try
             Select Case ButtonMapOptions.Tag
                 Case 0
@@ -197,9 +197,9 @@ Partial Public Class frmStatusMap
     End Sub
 
     ''' <summary>
-    ''' ButtonRefreshLive.Click is also handled by Button1_Click_4, so one click runs both handlers.
+    ''' ButtonRefreshLive.Click is also handled by ButtonRefreshLiveGeoZones_Click, so one click runs both handlers.
     ''' </summary>
-    Private Sub Button1_Click_3(sender As Object, e As EventArgs) Handles ButtonRefreshLive.Click
+    Private Sub ButtonRefreshLive_Click(sender As Object, e As EventArgs) Handles ButtonRefreshLive.Click
         Try
             Dim dtGeoZones As DataTable = Nothing
 
@@ -219,7 +219,7 @@ Partial Public Class frmStatusMap
                         End If
 
                         Dim pnts As String() = dr("GeoZone").ToString.Split(";")
-                        Dim markers As New List(Of PointLatLng)
+                        Dim polygonPoints As New List(Of PointLatLng)
 
                         ' A malformed zone skips only its own row, so the reset and sync below
                         ' still run.
@@ -229,13 +229,13 @@ Partial Public Class frmStatusMap
                                 Dim lon As Double = pnts(co).Split(",")(1)
 
                                 Dim pnt As New PointLatLng(lat, lon)
-                                markers.Add(pnt)
+                                polygonPoints.Add(pnt)
                             Next
                         Catch
                             Continue For
                         End Try
                         ' DontClear is True so every zone builds up after the single clear above.
-                        ShowPolygon(markers, dr, True)
+                        ShowPolygon(polygonPoints, dr, True)
 
                     Next
                 End If
@@ -267,36 +267,32 @@ Partial Public Class frmStatusMap
             Dim polygon As New GMapPolygon(PointsList, "polyShape")
             If _DontClear = False Then topOverlay.Polygons.Clear()
             topOverlay.Polygons.Add(polygon)
-            ' AuthoredDate is converted before the difference with ServerClock. This comes after
-            ' the add, so a row whose date fails conversion still gets its polygon.
-            Dim timeSinceUpdate As Integer = DateDiff(DateInterval.Second, TimeFunctions.ReturnDTAsREALUniversalTime(_dr("AuthoredDate")), My.Application.ServerClock)
         Catch ex As Exception
         End Try
 
     End Sub
     Private Sub ButtonSS_Click(sender As Object, e As EventArgs) Handles ButtonSS.Click
         Try
-            Dim S2 As New frmWebDetail
-            S2.Text = "OfficerPulse - Site Central"
-            Dim td, pd As String
+            Dim webDetail As New frmWebDetail
+            webDetail.Text = "OfficerPulse - Site Central"
+            Dim dispatcherID, dispatchDescription As String
 
             ' With no dispatcher ID, a default Guid is sent as uid so the query string always has
             ' one.
             If My.Application.INI("LastDispatcherID", "") = "" Then
                 Dim u As New Guid
-                u = Nothing
-                td = u.ToString
+                dispatcherID = u.ToString
             Else
-                td = My.Application.INI("LastDispatcherID", "")
+                dispatcherID = My.Application.INI("LastDispatcherID", "")
             End If
 
-            pd = HttpUtility.UrlEncode(My.Application.INI("DispatchDescription", ""))
+            dispatchDescription = HttpUtility.UrlEncode(My.Application.INI("DispatchDescription", ""))
 
             Dim url As String = SharedFunctions.ReadSetting("U").ToString.Replace("gTour", "gTour2")
             ' The format appends "web/..." straight after the setting, so that URL must end with
             ' "/". Only the description is URL-encoded.
-            S2.WebBrowser1.Navigate(String.Format("{0}web/myReports/index.aspx?sid={1}&uid={2}&dl={3}&desktop=1", url, SharedFunctions.ReadSetting("S").ToString, td, pd))
-            S2.Show(Me)
+            webDetail.WebBrowser1.Navigate(String.Format("{0}web/myReports/index.aspx?sid={1}&uid={2}&dl={3}&desktop=1", url, SharedFunctions.ReadSetting("S").ToString, dispatcherID, dispatchDescription))
+            webDetail.Show(Me)
             ' The button stays disabled after opening, so one click opens one window.
             ButtonSS.Enabled = False
         Catch ex As Exception
@@ -304,7 +300,7 @@ Partial Public Class frmStatusMap
         End Try
     End Sub
 
-    Private Sub Button1_Click_4(sender As Object, e As EventArgs) Handles ButtonRefreshLive.Click
+    Private Sub ButtonRefreshLiveGeoZones_Click(sender As Object, e As EventArgs) Handles ButtonRefreshLive.Click
         Try
             ' Downloads the geozone view into cacheGeoZones, keyed by LastCRCGeoZones.
             Lanvodex.Download_If_Different("SELECT * from View_StressMapData2 WHERE SiteID = @SiteID", "LastCRCGeoZones", cacheGeoZones, "geozones.xml", False)
@@ -364,24 +360,23 @@ Partial Public Class frmStatusMap
 
     Private Sub ButtonBB_Click(sender As Object, e As EventArgs) Handles ButtonBB.Click
         Try
-            Dim S2 As New frmWebDetail
-            S2.Text = "OfficerPulse - Bulletin Board"
-            Dim td, pd As String
+            Dim webDetail As New frmWebDetail
+            webDetail.Text = "OfficerPulse - Bulletin Board"
+            Dim dispatcherID, dispatchDescription As String
 
 
             If My.Application.INI("LastDispatcherID", "") = "" Then
                 Dim u As New Guid
-                u = Nothing
-                td = u.ToString
+                dispatcherID = u.ToString
             Else
-                td = My.Application.INI("LastDispatcherID", "")
+                dispatcherID = My.Application.INI("LastDispatcherID", "")
             End If
 
-            pd = HttpUtility.UrlEncode(My.Application.INI("DispatchDescription", ""))
+            dispatchDescription = HttpUtility.UrlEncode(My.Application.INI("DispatchDescription", ""))
 
             Dim url As String = SharedFunctions.ReadSetting("U").ToString.Replace("gTour", "gTour2")
-            S2.WebBrowser1.Navigate(String.Format("{0}web/myReports/BulletinBoard.aspx?sid={1}&uid={2}&dl={3}&desktop=1", url, SharedFunctions.ReadSetting("S").ToString, td, pd))
-            S2.Show(Me)
+            webDetail.WebBrowser1.Navigate(String.Format("{0}web/myReports/BulletinBoard.aspx?sid={1}&uid={2}&dl={3}&desktop=1", url, SharedFunctions.ReadSetting("S").ToString, dispatcherID, dispatchDescription))
+            webDetail.Show(Me)
             ButtonBB.Enabled = False
         Catch ex As Exception
 
@@ -411,7 +406,7 @@ Partial Public Class frmStatusMap
         End Try
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles ButtonCloseMapOptions.Click
+    Private Sub ButtonCloseMapOptions_Click(sender As Object, e As EventArgs) Handles ButtonCloseMapOptions.Click
         Try
             ButtonMapOptions.PerformClick()
         Catch ex As Exception
@@ -419,7 +414,7 @@ Partial Public Class frmStatusMap
         End Try
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles ButtonCloseLayers.Click
+    Private Sub ButtonCloseLayers_Click(sender As Object, e As EventArgs) Handles ButtonCloseLayers.Click
         Try
             ShowLayersToolStripMenuItem.PerformClick()
         Catch ex As Exception
@@ -443,7 +438,7 @@ Partial Public Class frmStatusMap
         End Try
     End Sub
 
-    Private Sub Button1_Click_2(sender As Object, e As EventArgs) Handles ButtonZoomAndCenter.Click
+    Private Sub ButtonZoomAndCenter_Click(sender As Object, e As EventArgs) Handles ButtonZoomAndCenter.Click
         Try
             ' DeleteOlderThan(Now) drops every tile cached before this moment. Then the view fits
             ' the "devices" markers.
@@ -466,14 +461,14 @@ Partial Public Class frmStatusMap
             End If
             If ListView2.SelectedItems.Count = 1 Then
                 If IsNothing(cacheMarkers) = False Then
-                    Dim F As New frmBreadcrumbViewer
+                    Dim breadcrumbViewer As New frmBreadcrumbViewer
                     Dim itm As ListViewItem = ListView2.SelectedItems(0)
                     ' Rows.Find needs a primary key on cacheMarkers and gives Nothing for an
                     ' unknown Tag. The indexer then throws and no viewer opens.
-                    F.Tag = cacheMarkers.Rows.Find(itm.Tag)("DeviceDescription")
-                    F.ShowDialog()
+                    breadcrumbViewer.Tag = cacheMarkers.Rows.Find(itm.Tag)("DeviceDescription")
+                    breadcrumbViewer.ShowDialog()
                     ' ShowDialog does not dispose the form, so it is disposed here.
-                    F.Dispose()
+                    breadcrumbViewer.Dispose()
                 End If
 
             End If
@@ -484,27 +479,26 @@ Partial Public Class frmStatusMap
 
     Private Sub ButtonChat_Click(sender As Object, e As EventArgs) Handles ButtonChat.Click
         Try
-            Dim S2 As New frmWebDetail
-            S2.Text = "SeldaVelPulse Chat"
-            Dim td, pd As String
+            Dim webDetail As New frmWebDetail
+            webDetail.Text = "SeldaVelPulse Chat"
+            Dim dispatcherID, dispatchDescription As String
 
 
             If My.Application.INI("LastDispatcherID", "") = "" Then
                 Dim u As New Guid
-                u = Nothing
-                td = u.ToString
+                dispatcherID = u.ToString
             Else
-                td = My.Application.INI("LastDispatcherID", "")
+                dispatcherID = My.Application.INI("LastDispatcherID", "")
             End If
 
-            pd = HttpUtility.UrlEncode(My.Application.INI("DispatchDescription", ""))
+            dispatchDescription = HttpUtility.UrlEncode(My.Application.INI("DispatchDescription", ""))
 
             Dim url As String = SharedFunctions.ReadSetting("U").ToString.Replace("gTour", "gTour2")
             ' frmWebDetail loads the chat page from its title on Reload; the Tag only keeps this
             ' address. The description goes as loc.
-            S2.Tag = String.Format("https://chat.example/cometchat/pulse-sso.php?sid={1}&uid={2}&desktop=1&loc={3}", url, SharedFunctions.ReadSetting("S").ToString, td, pd)
-            S2.RefreshToolStripMenuItem.PerformClick()
-            S2.Show(Me)
+            webDetail.Tag = String.Format("https://chat.example/cometchat/pulse-sso.php?sid={1}&uid={2}&desktop=1&loc={3}", url, SharedFunctions.ReadSetting("S").ToString, dispatcherID, dispatchDescription)
+            webDetail.RefreshToolStripMenuItem.PerformClick()
+            webDetail.Show(Me)
             ButtonChat.Enabled = False
         Catch ex As Exception
 

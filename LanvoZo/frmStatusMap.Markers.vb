@@ -139,7 +139,6 @@ Partial Public Class frmStatusMap
                 Next
             End If
 
-            Dim myLayerIndex As Integer = GMapControl1.Overlays.IndexOf(devicesOverlay)
 
             hazardsOverlay = New GMapOverlay("hazards")
             hazardsOverlay.Markers.Clear()
@@ -434,7 +433,7 @@ Partial Public Class frmStatusMap
         End Try
     End Sub
 
-    Private Sub TimerClockCheck_Tick(sender As Object, e As EventArgs) Handles TimerClock.Tick
+    Private Sub TimerClock_Tick(sender As Object, e As EventArgs) Handles TimerClock.Tick
         Try
             ' cachedURL and cachedSiteID must be set before this timer runs, or the request URL is
             ' incomplete.

@@ -62,9 +62,7 @@ Partial Public Class frmStatusMap
 
         End Select
 
-        Dim FullVersion As Version = My.Application.Info.Version
-        Dim AssemblyVersion As String = FullVersion.ToString
-        Me.Text = "SeldaVelPulse - Security Dispatcher - " & My.Application.INI("SN") & " - v" & AssemblyVersion
+        Me.Text = "SeldaVelPulse - Security Dispatcher - " & My.Application.INI("SN") & " - v" & My.Application.Info.Version.ToString
 
         topOverlay = New GMap.NET.WindowsForms.GMapOverlay("top")
 
@@ -78,7 +76,7 @@ Partial Public Class frmStatusMap
         cachedURL = SharedFunctions.ReadSetting("U")
         ' The tick handlers are called directly with Nothing, so they must not rely on sender or
         ' e.
-        TimerClockCheck_Tick(Nothing, Nothing)
+        TimerClock_Tick(Nothing, Nothing)
         GetDevices(cachedURL, cachedSiteID)
         TimerRefreshMarkers_Tick(Nothing, Nothing)
 
@@ -306,9 +304,7 @@ Partial Public Class frmStatusMap
     ''' </summary>
     Public Function ReadEncXML(ByVal _path As String) As String
 
-        Dim fileReader As String
-        fileReader = System.IO.File.ReadAllText(_path)
-        Return CryptoZ.Decrypt(fileReader, "ENCRYPTION_KEY_PLACEHOLDER")
+        Return CryptoZ.Decrypt(System.IO.File.ReadAllText(_path), "ENCRYPTION_KEY_PLACEHOLDER")
     End Function
 
     ''' <summary>

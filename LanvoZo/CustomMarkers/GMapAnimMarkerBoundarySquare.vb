@@ -11,9 +11,9 @@ Public Class GMapMarkerRect
     Public InnerMarker As GMap.NET.WindowsForms.Markers.GMarkerGoogle
     Public isBuilding As Boolean
 
-    Public Sub New(p As PointLatLng, Optional b As Boolean = False)
+    Public Sub New(p As PointLatLng, Optional building As Boolean = False)
         MyBase.New(p)
-        isBuilding = b
+        isBuilding = building
         Size = New Size(70, 70)
         ' Shifting by half the size centres the area on the point. For 70x70, 70 \ 2 = 35, giving
         ' an offset of (-35, -35).
@@ -38,9 +38,9 @@ Public Class GMapMarkerHQ
     Public InnerMarker As GMap.NET.WindowsForms.Markers.GMarkerGoogle
     Public isBuilding As Boolean
 
-    Public Sub New(p As PointLatLng, Optional b As Boolean = False)
+    Public Sub New(p As PointLatLng, Optional building As Boolean = False)
         MyBase.New(p)
-        isBuilding = b
+        isBuilding = building
         Size = New Size(70, 70)
         Offset = New Point(-Size.Width \ 2, -Size.Height \ 2)
 
@@ -72,7 +72,7 @@ Public Class GMapMarkerFaceCircle
         ' The face is drawn at InnerMarker's position, not this marker's, so InnerMarker must be
         ' set before the first render. The image is 50x50, shifted 20 px left, with its top at the
         ' marker's Y.
-        g.DrawImage(faceImage, CInt(InnerMarker.LocalPosition.X - 20), CInt(InnerMarker.LocalPosition.Y), 50, 50)
+        g.DrawImage(faceImage, InnerMarker.LocalPosition.X - 20, InnerMarker.LocalPosition.Y, 50, 50)
 
     End Sub
 
@@ -94,7 +94,7 @@ Public Class GMapMarkerDeviceFace
     Public Overrides Sub OnRender(g As Graphics)
         ' A 25x15 image is drawn from LocalPosition as its top-left corner, while the marker's
         ' area is 20x15.
-        g.DrawImage(faceImage, CInt(LocalPosition.X), CInt(LocalPosition.Y), 25, 15)
+        g.DrawImage(faceImage, LocalPosition.X, LocalPosition.Y, 25, 15)
     End Sub
 
 End Class
@@ -112,7 +112,7 @@ Public Class GMapMarkerRedBox
     End Sub
     Public Overrides Sub OnRender(g As Graphics)
         ' A 25x15 image is drawn inside a 35x15 area.
-        g.DrawImage(faceImage, CInt(LocalPosition.X), CInt(LocalPosition.Y), 25, 15)
+        g.DrawImage(faceImage, LocalPosition.X, LocalPosition.Y, 25, 15)
     End Sub
 End Class
 Public Class GMapMarkerOrangeBox
@@ -128,7 +128,7 @@ Public Class GMapMarkerOrangeBox
         Offset = New Point(-Size.Width \ 2, -Size.Height \ 2)
     End Sub
     Public Overrides Sub OnRender(g As Graphics)
-        g.DrawImage(faceImage, CInt(LocalPosition.X), CInt(LocalPosition.Y), 25, 15)
+        g.DrawImage(faceImage, LocalPosition.X, LocalPosition.Y, 25, 15)
     End Sub
 End Class
 
@@ -146,7 +146,7 @@ Public Class GMapMarkerDeviceHazard
     End Sub
     Public Overrides Sub OnRender(g As Graphics)
         ' A 30x30 image is drawn inside a 35x35 area.
-        g.DrawImage(faceImage, CInt(LocalPosition.X), CInt(LocalPosition.Y), 30, 30)
+        g.DrawImage(faceImage, LocalPosition.X, LocalPosition.Y, 30, 30)
     End Sub
 End Class
 
