@@ -19,7 +19,7 @@ Public Class frmActions
         End Get
     End Property
 
-    Private Sub DispatchActionsForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmActions_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Runs the tick handler once at load so the clock shows the current time at once, not the
         ' designer text, until the first 5000 ms tick.
         Timer1_Tick(Nothing, Nothing)
@@ -32,11 +32,11 @@ Public Class frmActions
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
 
-        Dim NewModalFrm As frmNewCall
-        NewModalFrm = New frmNewCall
+        Dim newCallForm As frmNewCall
+        newCallForm = New frmNewCall
         ' Show opens the form modeless, so this panel stays usable and several request forms can
         ' be open at once.
-        NewModalFrm.Show()
+        newCallForm.Show()
     End Sub
 
     Public Sub SetWholeRowColor(FieldName As String, e As DataGridViewCellFormattingEventArgs)
@@ -75,8 +75,8 @@ Public Class frmActions
 
     Private Sub DataGridView1_CellClick(sender As Object, e As DataGridViewCellEventArgs)
         ' Only clicks in the button column open the details; row -1 is the header row.
-        Dim col = TypeOf DataGridView1.Columns(e.ColumnIndex) Is DataGridViewButtonColumn
-        If col = True Then
+        Dim isButtonColumn = TypeOf DataGridView1.Columns(e.ColumnIndex) Is DataGridViewButtonColumn
+        If isButtonColumn = True Then
             If Not e.RowIndex = -1 Then
                 LabelMoreInfoHeader.Tag = DataGridView1.Rows(e.RowIndex).DataBoundItem("UserID")
 
@@ -105,11 +105,11 @@ Public Class frmActions
     End Sub
     Public Sub CellImageLookupForUserPicture(FieldName As String, ImageColumnName As String, e As DataGridViewCellFormattingEventArgs, BlankImage As Bitmap, isDispatcher As Boolean,
    Optional showInitials As Boolean = False)
-        Dim currentCellAddress As Integer
+        Dim fieldValue As Integer
 
         If e.RowIndex > -1 AndAlso e.ColumnIndex = (DataGridView1.Columns(ImageColumnName).Index) Then
             If Not DataGridView1.Rows(e.RowIndex).DataBoundItem(FieldName) Is Nothing And Not DataGridView1.Rows(e.RowIndex).DataBoundItem(FieldName) Is DBNull.Value Then
-                currentCellAddress = CInt(DataGridView1.Rows(e.RowIndex).DataBoundItem(FieldName))
+                fieldValue = CInt(DataGridView1.Rows(e.RowIndex).DataBoundItem(FieldName))
             Else
                 e.Value = BlankImage
             End If

@@ -139,7 +139,7 @@ Public Class frmActivation
         Application.Exit()
     End Sub
 
-    Private Sub Label1_Click(sender As Object, e As MouseEventArgs) Handles Label1.MouseDoubleClick
+    Private Sub Label1_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Label1.MouseDoubleClick
         If e.Button = MouseButtons.Right Then
             Dim x = 0, y = 0, z = 0
             x = y \ z

@@ -115,8 +115,6 @@ Public Class frmRecentCalls
             dgvRecentCalls.DataSource = Nothing
             dgvRecentCalls.Columns.Clear()
 
-            Dim textColumn = New DataGridViewTextBoxCell()
-
             dgvRecentCalls.Columns.Add("CreationTime", "Dispatched Time")
             dgvRecentCalls.Columns(0).DataPropertyName = "CreationTime"
             dgvRecentCalls.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
@@ -348,7 +346,7 @@ Public Class frmRecentCalls
     End Sub
 
 
-    Private Sub dgvRecentCalls_CellClick1(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRecentCalls.CellClick
+    Private Sub dgvRecentCalls_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRecentCalls.CellClick
         Try
             Debug.WriteLine("touch")
             My.Application.INI("LastInteraction", "") = Now
@@ -376,14 +374,12 @@ Public Class frmRecentCalls
     Public Function GetUserStatuses(ByVal _userid As Guid, ByVal _calllogid As Integer) As String
         Try
             Dim dt As DataTable = frmStatusMap.cachedRecentCallsStatus.Copy
-            Dim dv As DataView
             dt.DefaultView.Sort = "ClientBasedServerTime DESC"
-            dv = dt.DefaultView
 
             ' ToTable copies the rows in the view's newest-first order. Select with only a filter
             ' returns rows in table order, so drs and the lines built below run from latest to
             ' earliest event.
-            Dim dtFiltered As DataTable = dv.ToTable()
+            Dim dtFiltered As DataTable = dt.DefaultView.ToTable()
             Dim drs() As DataRow = dtFiltered.Select(String.Format("UserName = '{0}' AND ID = {1}", _userid.ToString, _calllogid.ToString))
 
             If drs.Length > 0 Then
@@ -398,32 +394,32 @@ Public Class frmRecentCalls
                             Dim str As String = cbst.ToString("MM/dd HH:mm")
                             al.Add("10-4 ENROUTE @ " & str)
                         Case 18
-                            Dim cbst1 As Date = CDate(dr.Item("ClientBasedServerTime"))
-                            cbst1 = cbst1.ToUniversalTime
-                            Dim str1 As String = cbst1.ToString("MM/dd HH:mm")
-                            Dim cbst2 As Date = CDate(dr.Item("SubEventDelayStamp"))
-                            cbst2 = cbst2.ToUniversalTime
-                            Dim str2 As String = cbst2.ToString("MM/dd HH:mm")
-                            al.Add("10-6 BUSY @ " & str1 & " UNTIL " & str2 & vbCrLf & "(" & dr.Item("LogoffReason").ToString.ToUpper & ")")
+                            Dim cbst As Date = CDate(dr.Item("ClientBasedServerTime"))
+                            cbst = cbst.ToUniversalTime
+                            Dim str As String = cbst.ToString("MM/dd HH:mm")
+                            Dim delayStamp As Date = CDate(dr.Item("SubEventDelayStamp"))
+                            delayStamp = delayStamp.ToUniversalTime
+                            Dim delayStr As String = delayStamp.ToString("MM/dd HH:mm")
+                            al.Add("10-6 BUSY @ " & str & " UNTIL " & delayStr & vbCrLf & "(" & dr.Item("LogoffReason").ToString.ToUpper & ")")
                         Case 19
-                            Dim cbst3 As Date = CDate(dr.Item("ClientBasedServerTime"))
-                            cbst3 = cbst3.ToUniversalTime
-                            Dim str3 As String = cbst3.ToString("MM/dd HH:mm")
-                            al.Add("10-7 DECLINING @ " & str3 & vbCrLf & "(" & dr.Item("LogoffReason").ToString.ToUpper & ")")
+                            Dim cbst As Date = CDate(dr.Item("ClientBasedServerTime"))
+                            cbst = cbst.ToUniversalTime
+                            Dim str As String = cbst.ToString("MM/dd HH:mm")
+                            al.Add("10-7 DECLINING @ " & str & vbCrLf & "(" & dr.Item("LogoffReason").ToString.ToUpper & ")")
                         Case 20
-                            Dim cbst4 As Date = CDate(dr.Item("ClientBasedServerTime"))
-                            cbst4 = cbst4.ToUniversalTime
-                            Dim str4 As String = cbst4.ToString("MM/dd HH:mm")
-                            al.Add(dr.Item("ProgressDescription") & " @ " & str4)
+                            Dim cbst As Date = CDate(dr.Item("ClientBasedServerTime"))
+                            cbst = cbst.ToUniversalTime
+                            Dim str As String = cbst.ToString("MM/dd HH:mm")
+                            al.Add(dr.Item("ProgressDescription") & " @ " & str)
                     End Select
                 Next
 
-                Dim str7 As String = ""
+                Dim statusLines As String = ""
                 For Each str As String In al
-                    str7 &= str & vbCrLf
+                    statusLines &= str & vbCrLf
                 Next
 
-                Return str7
+                Return statusLines
             Else
                 Return "No Events"
             End If
@@ -679,7 +675,7 @@ Public Class frmRecentCalls
     End Sub
 
     ' Mono never raises CellContentDoubleClick, so a double-click anywhere in a cell edits.
-    Private Sub dgvRecentCalls_CellContentDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRecentCalls.CellDoubleClick
+    Private Sub dgvRecentCalls_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRecentCalls.CellDoubleClick
         Try
             Debug.WriteLine("touch")
             My.Application.INI("LastInteraction", "") = Now
@@ -759,9 +755,8 @@ Public Class frmRecentCalls
             ' at (795, 527).
             Dim NewXLocation = MousePosition.X - Location.X - 5
             Dim NewYLocation = MousePosition.Y - Location.Y - 23
-            Dim popupPoint = New Point(NewXLocation, NewYLocation)
 
-            ContextMenuStrip1.Show(Me, popupPoint)
+            ContextMenuStrip1.Show(Me, New Point(NewXLocation, NewYLocation))
 
         Catch ex As Exception
 
@@ -893,7 +888,7 @@ Public Class frmRecentCalls
                                             mwc.DownloadFile(row("Thumblink"), tempLocation)
                                         End Using
 
-                                        row("ThumbLink") = "file:////" & tempLocation.ToString.Replace(" ", "%20")
+                                        row("ThumbLink") = "file:////" & tempLocation.Replace(" ", "%20")
                                     End If
                                 Next
                             End If
@@ -928,7 +923,7 @@ Public Class frmRecentCalls
         End Try
     End Sub
 
-    Private Sub ButtonViewReport_Click_1(sender As Object, e As EventArgs) Handles ButtonViewReport.Click
+    Private Sub ButtonViewReport_Click(sender As Object, e As EventArgs) Handles ButtonViewReport.Click
         Try
             ' Calls flagged AdminOnlyView never open here.
             If (dgvRecentCalls.Rows(dgvRecentCalls.SelectedCells(0).RowIndex).DataBoundItem("AdminOnlyView") = 1) Then
@@ -1039,7 +1034,7 @@ Public Class frmRecentCalls
                                                 mwc.DownloadFile(row("Thumblink"), tempLocation)
                                             End Using
 
-                                            row("ThumbLink") = "file:////" & tempLocation.ToString.Replace(" ", "%20")
+                                            row("ThumbLink") = "file:////" & tempLocation.Replace(" ", "%20")
                                         End If
                                     Next
                                 End If

@@ -9,7 +9,7 @@ Public Class frmReportView2
     Public m_MemStream As MemoryStream
 
 
-    Private Sub frmReportView_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub frmReportView2_Load(sender As Object, e As EventArgs) Handles Me.Load
     End Sub
     Private Sub rv_RenderingComplete(sender As Object, e As Microsoft.Reporting.WinForms.RenderingCompleteEventArgs) Handles rv.RenderingComplete
     End Sub

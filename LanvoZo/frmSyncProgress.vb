@@ -41,7 +41,6 @@ Public Class frmSyncProgress
         My.Application.INI("GeoFenceWidthLongitude") = CStr(row("GeoFenceWidthLongitude"))
         My.Application.INI("GeoFenceHeightLatitude") = CStr(row("GeoFenceHeightLatitude"))
         My.Application.INI("SiteZoomLevel") = CStr(row("SiteZoomLevel"))
-        My.Application.INI("SiteZoomLevel") = CStr(row("SiteZoomLevel"))
         My.Application.INI("JoinedName") = CStr(row("JoinedName"))
         My.Application.INI("DisableDST") = CStr(row("DisableDST"))
         My.Application.INI("TimeZone") = CStr(row("TimeZone"))

@@ -81,7 +81,7 @@ Public Class frmWebDetail
     End Sub
 
 
-    Private Sub WebBrowser1_LocationChanged(sender As Object, e As EventArgs) Handles WebBrowser1.Navigated
+    Private Sub WebBrowser1_Navigated(sender As Object, e As EventArgs) Handles WebBrowser1.Navigated
         Try
             If WebBrowser1.Url Is Nothing Then Return
             If Not WebBrowser1.Url.ToString.Contains("gTour2") And Not WebBrowser1.Url.ToString.Contains("messenger.example") Then
