@@ -8,12 +8,8 @@ Public Class ImageFunctions
         ' Drawing from a copy leaves the caller's bitmap untouched.
         Dim objBmpImage = New Bitmap(i_bmp)
 
-        ' now we can get the new height and width
-        Dim newHeight = Val(y)
-        Dim newWidth = Val(x)
-
         ' Create the new image we will draw on.
-        Dim objCleanUpBmpImage = New Bitmap(CInt(newWidth), CInt(newHeight))
+        Dim objCleanUpBmpImage = New Bitmap(x, y)
 
 
         ' Create a graphics object to draw with
@@ -22,7 +18,7 @@ Public Class ImageFunctions
         ' Really high quality
         objGraphics.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
 
-        objGraphics.DrawImage(objBmpImage, New Rectangle(0, 0, CInt(newWidth), CInt(newHeight)), New Rectangle(0, 0, objBmpImage.Width, objBmpImage.Height), GraphicsUnit.Pixel)
+        objGraphics.DrawImage(objBmpImage, New Rectangle(0, 0, x, y), New Rectangle(0, 0, objBmpImage.Width, objBmpImage.Height), GraphicsUnit.Pixel)
 
         ' Clean up the graphics
         objGraphics.Dispose()
@@ -89,12 +85,12 @@ Public Class ImageFunctions
                                ByVal Format As System.Drawing.Imaging.ImageFormat,
                                ByVal Font As Font, ByVal Color As Color,
                                ByVal Position As Point) As Image
-        Dim _brushes As New SolidBrush(Color)
+        Dim _brush As New SolidBrush(Color)
         Dim _imagesize As New Size
         _imagesize.Height = _img.Height
         _imagesize.Width = _img.Width
         Dim _bmp As New Bitmap(_img, _imagesize)
-        Dim _graphcs As Graphics = Graphics.FromImage(_bmp)
+        Dim _graphics As Graphics = Graphics.FromImage(_bmp)
         Dim StrF As New StringFormat()
         StrF.Alignment = StringAlignment.Center
         StrF.LineAlignment = StringAlignment.Center
@@ -102,12 +98,12 @@ Public Class ImageFunctions
 
         ' For a 64 pixel tall image, the band covers rows 44 to 63.
         Dim stringRectangle As New Rectangle(0, _imagesize.Height - 20, _imagesize.Width, 20)
-        _graphcs.FillRectangle(Brushes.Black, New RectangleF(0, _imagesize.Height - 20, _imagesize.Width, 20))
+        _graphics.FillRectangle(Brushes.Black, New RectangleF(0, _imagesize.Height - 20, _imagesize.Width, 20))
 
 
-        _graphcs.DrawString(Text, Font, _brushes, stringRectangle, StrF)
-        _graphcs.Dispose()
-        _brushes.Dispose()
+        _graphics.DrawString(Text, Font, _brush, stringRectangle, StrF)
+        _graphics.Dispose()
+        _brush.Dispose()
         StrF.Dispose()
 
         Return _bmp
@@ -120,8 +116,7 @@ Public Class ImageFunctions
     ''' </summary>
     Public Shared Function byteArrayToImage(ByVal byteArrayIn As Byte()) As Image
         Dim ms As New IO.MemoryStream(byteArrayIn)
-        Dim returnImage As Image = Image.FromStream(ms)
-        Return returnImage
+        Return Image.FromStream(ms)
     End Function
 
 

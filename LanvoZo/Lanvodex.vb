@@ -42,19 +42,19 @@ Module Lanvodex
         For Each thisParam As SqlParameter In _sqlCMD.Parameters
             Select Case thisParam.DbType
                 Case DbType.Int16
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Int16", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Int16", thisParam.Value.ToString)
                 Case DbType.Int32
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Int32", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Int32", thisParam.Value.ToString)
                 Case DbType.Int64
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Int64", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Int64", thisParam.Value.ToString)
                 Case DbType.String
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "VarChar", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "VarChar", thisParam.Value.ToString)
                 Case DbType.DateTime
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "DateTime", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "DateTime", thisParam.Value.ToString)
                 Case DbType.Guid
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Guid", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Guid", thisParam.Value.ToString)
                 Case DbType.Double
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Float", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Float", thisParam.Value.ToString)
             End Select
         Next
 
@@ -86,8 +86,8 @@ Module Lanvodex
                 reader.Dispose()
 
                 Dim remoteDs As New DataSet
-                Dim xmlStream2 As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(responseString))
-                remoteDs.ReadXml(xmlStream2)
+                Dim xmlStream As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(responseString))
+                remoteDs.ReadXml(xmlStream)
 
                 Return remoteDs
             Catch ex As Exception
@@ -116,19 +116,19 @@ Module Lanvodex
         For Each thisParam As SqlParameter In _sqlCMD.Parameters
             Select Case thisParam.DbType
                 Case DbType.Int16
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Int16", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Int16", thisParam.Value.ToString)
                 Case DbType.Int32
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Int32", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Int32", thisParam.Value.ToString)
                 Case DbType.Int64
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Int64", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Int64", thisParam.Value.ToString)
                 Case DbType.String
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "VarChar", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "VarChar", thisParam.Value.ToString)
                 Case DbType.DateTime
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "DateTime", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "DateTime", thisParam.Value.ToString)
                 Case DbType.Guid
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Guid", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Guid", thisParam.Value.ToString)
                 Case DbType.Double
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Float", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Float", thisParam.Value.ToString)
             End Select
         Next
 
@@ -160,8 +160,8 @@ Module Lanvodex
                 reader.Dispose()
 
                 Dim remoteDs As New DataSet
-                Dim xmlStream2 As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(responseString))
-                remoteDs.ReadXml(xmlStream2)
+                Dim xmlStream As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(responseString))
+                remoteDs.ReadXml(xmlStream)
 
                 Return remoteDs
             Catch ex As Exception
@@ -190,19 +190,19 @@ Module Lanvodex
         For Each thisParam As SqlParameter In _sqlCMD.Parameters
             Select Case thisParam.DbType
                 Case DbType.Int16
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Int16", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Int16", thisParam.Value.ToString)
                 Case DbType.Int32
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Int32", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Int32", thisParam.Value.ToString)
                 Case DbType.Int64
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Int64", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Int64", thisParam.Value.ToString)
                 Case DbType.String
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "VarChar", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "VarChar", thisParam.Value.ToString)
                 Case DbType.DateTime
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "DateTime", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "DateTime", thisParam.Value.ToString)
                 Case DbType.Guid
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Guid", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Guid", thisParam.Value.ToString)
                 Case DbType.Double
-                    parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Float", thisParam.Value.ToString)
+                    parametersTable.Rows.Add(thisParam.ParameterName, "Float", thisParam.Value.ToString)
             End Select
         Next
 
@@ -234,8 +234,8 @@ Module Lanvodex
                 End If
 
                 Dim remoteDs As New DataSet
-                Dim xmlStream2 As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(rtnString))
-                remoteDs.ReadXml(xmlStream2)
+                Dim xmlStream As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(rtnString))
+                remoteDs.ReadXml(xmlStream)
 
                 File.Delete(tempFile)
 
@@ -297,19 +297,19 @@ Module Lanvodex
         For Each thisParam As SqlParameter In _SqlCommand.Parameters
             Select Case thisParam.DbType
                 Case DbType.Int16
-                    resultTable.Rows.Add(thisParam.ParameterName.ToString, "Int16", thisParam.Value.ToString)
+                    resultTable.Rows.Add(thisParam.ParameterName, "Int16", thisParam.Value.ToString)
                 Case DbType.Int32
-                    resultTable.Rows.Add(thisParam.ParameterName.ToString, "Int32", thisParam.Value.ToString)
+                    resultTable.Rows.Add(thisParam.ParameterName, "Int32", thisParam.Value.ToString)
                 Case DbType.Int64
-                    resultTable.Rows.Add(thisParam.ParameterName.ToString, "Int64", thisParam.Value.ToString)
+                    resultTable.Rows.Add(thisParam.ParameterName, "Int64", thisParam.Value.ToString)
                 Case DbType.String
-                    resultTable.Rows.Add(thisParam.ParameterName.ToString, "VarChar", thisParam.Value.ToString)
+                    resultTable.Rows.Add(thisParam.ParameterName, "VarChar", thisParam.Value.ToString)
                 Case DbType.DateTime
-                    resultTable.Rows.Add(thisParam.ParameterName.ToString, "DateTime", thisParam.Value.ToString)
+                    resultTable.Rows.Add(thisParam.ParameterName, "DateTime", thisParam.Value.ToString)
                 Case DbType.Guid
-                    resultTable.Rows.Add(thisParam.ParameterName.ToString, "Guid", thisParam.Value.ToString)
+                    resultTable.Rows.Add(thisParam.ParameterName, "Guid", thisParam.Value.ToString)
                 Case DbType.Double
-                    resultTable.Rows.Add(thisParam.ParameterName.ToString, "Float", thisParam.Value.ToString)
+                    resultTable.Rows.Add(thisParam.ParameterName, "Float", thisParam.Value.ToString)
             End Select
         Next
 
@@ -355,8 +355,8 @@ Module Lanvodex
                 Dim rtnString As String = System.Text.Encoding.UTF8.GetString(webCl.UploadFile(New Uri(url), "POST", tempFile))
 
                 Dim remoteDs As New DataSet
-                Dim xmlStream2 As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(rtnString))
-                remoteDs.ReadXml(xmlStream2)
+                Dim xmlStream As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(rtnString))
+                remoteDs.ReadXml(xmlStream)
 
                 If remoteDs.Tables.Count = 1 Then
                     If remoteDs.Tables(0).Rows.Count = 1 Then
@@ -407,8 +407,8 @@ Module Lanvodex
             Dim rtnString As String = System.Text.Encoding.UTF8.GetString(webCl.UploadFile(New Uri(url), "POST", tempFile))
 
             Dim remoteDs As New DataSet
-            Dim xmlStream2 As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(rtnString))
-            remoteDs.ReadXml(xmlStream2)
+            Dim xmlStream As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(rtnString))
+            remoteDs.ReadXml(xmlStream)
             If remoteDs.Tables.Count = 1 Then
                 If remoteDs.Tables(0).Rows.Count = 1 Then
                     If Not IsDBNull(remoteDs.Tables(0).Rows(0)) Then
@@ -466,8 +466,8 @@ Module Lanvodex
                 Dim rtnString As String = System.Text.Encoding.UTF8.GetString(webCl.UploadFile(New Uri(url), "POST", tempFile))
 
                 Dim remoteDs As New DataSet
-                Dim xmlStream2 As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(rtnString))
-                remoteDs.ReadXml(xmlStream2)
+                Dim xmlStream As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(rtnString))
+                remoteDs.ReadXml(xmlStream)
 
                 If remoteDs.Tables.Count = 1 Then
                     If remoteDs.Tables(0).Rows.Count = 1 Then
@@ -514,19 +514,19 @@ Module Lanvodex
             For Each thisParam As SqlParameter In _sqlCMD.Parameters
                 Select Case thisParam.DbType
                     Case DbType.Int16
-                        parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Int16", thisParam.Value.ToString)
+                        parametersTable.Rows.Add(thisParam.ParameterName, "Int16", thisParam.Value.ToString)
                     Case DbType.Int32
-                        parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Int32", thisParam.Value.ToString)
+                        parametersTable.Rows.Add(thisParam.ParameterName, "Int32", thisParam.Value.ToString)
                     Case DbType.Int64
-                        parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Int64", thisParam.Value.ToString)
+                        parametersTable.Rows.Add(thisParam.ParameterName, "Int64", thisParam.Value.ToString)
                     Case DbType.String
-                        parametersTable.Rows.Add(thisParam.ParameterName.ToString, "VarChar", thisParam.Value.ToString)
+                        parametersTable.Rows.Add(thisParam.ParameterName, "VarChar", thisParam.Value.ToString)
                     Case DbType.DateTime
-                        parametersTable.Rows.Add(thisParam.ParameterName.ToString, "DateTime", thisParam.Value.ToString)
+                        parametersTable.Rows.Add(thisParam.ParameterName, "DateTime", thisParam.Value.ToString)
                     Case DbType.Guid
-                        parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Guid", thisParam.Value.ToString)
+                        parametersTable.Rows.Add(thisParam.ParameterName, "Guid", thisParam.Value.ToString)
                     Case DbType.Double
-                        parametersTable.Rows.Add(thisParam.ParameterName.ToString, "Float", thisParam.Value.ToString)
+                        parametersTable.Rows.Add(thisParam.ParameterName, "Float", thisParam.Value.ToString)
                 End Select
             Next
 
@@ -554,8 +554,8 @@ Module Lanvodex
                 Dim rtnString As String = System.Text.Encoding.UTF8.GetString(webCl.UploadFile(New Uri(url), "POST", tempFile))
 
                 Dim remoteDs As New DataSet
-                Dim xmlStream2 As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(rtnString))
-                remoteDs.ReadXml(xmlStream2)
+                Dim xmlStream As New MemoryStream(System.Text.Encoding.UTF8.GetBytes(rtnString))
+                remoteDs.ReadXml(xmlStream)
 
                 File.Delete(tempFile)
 

@@ -26,11 +26,11 @@ Public Class MathFunctions
     End Function
 
 
-    Public Shared Function acos(ByVal rad) As Object
+    Public Shared Function acos(ByVal cosine) As Object
         ' Arccosine through the arctangent identity. A cosine of 1 or -1, or one that rounding pushes
         ' just past it, gives zero (Nothing) or pi.
-        If Math.Abs(rad) < 1 Then acos = pi / 2 - Math.Atan(rad / Math.Sqrt(1 - rad * rad)) _
-        Else If rad <= -1 Then acos = pi
+        If Math.Abs(cosine) < 1 Then acos = pi / 2 - Math.Atan(cosine / Math.Sqrt(1 - cosine * cosine)) _
+        Else If cosine <= -1 Then acos = pi
     End Function
 
     Public Shared Function deg2rad(ByVal Deg)

@@ -28,10 +28,8 @@ Public Class TimeFunctions
         End Select
 
         ' convert time to the selected time zone
-        Dim timezone1 As TimeZoneInfo = TimeZoneInfo.FindSystemTimeZoneById(my_TimeZoneCode)
-        Dim timezone_Date As DateTime = TimeZoneInfo.ConvertTimeFromUtc(DateAdd(DateInterval.Minute, 0, _value.ToUniversalTime), timezone1)
-
-        Return timezone_Date
+        Dim targetZone As TimeZoneInfo = TimeZoneInfo.FindSystemTimeZoneById(my_TimeZoneCode)
+        Return TimeZoneInfo.ConvertTimeFromUtc(DateAdd(DateInterval.Minute, 0, _value.ToUniversalTime), targetZone)
     End Function
 
     Public Shared Function ReturnDTAsREALLocalTimeWithLocalFix(ByVal _value As DateTime)
@@ -56,10 +54,8 @@ Public Class TimeFunctions
         End Select
 
         ' convert time to the selected time zone
-        Dim timezone1 As TimeZoneInfo = TimeZoneInfo.FindSystemTimeZoneById(my_TimeZoneCode)
-        Dim timezone_Date As DateTime = TimeZoneInfo.ConvertTimeFromUtc(DateAdd(DateInterval.Minute, 0, _value.ToUniversalTime), timezone1)
-
-        Return timezone_Date
+        Dim targetZone As TimeZoneInfo = TimeZoneInfo.FindSystemTimeZoneById(my_TimeZoneCode)
+        Return TimeZoneInfo.ConvertTimeFromUtc(DateAdd(DateInterval.Minute, 0, _value.ToUniversalTime), targetZone)
     End Function
 
     Public Shared Function ReturnDTAsREALUniversalTime(ByVal _value As DateTime)
@@ -83,10 +79,8 @@ Public Class TimeFunctions
         End Select
 
         ' convert time to the selected time zone
-        Dim timezone1 As TimeZoneInfo = TimeZoneInfo.FindSystemTimeZoneById(my_TimeZoneCode)
-        Dim timezone_Date As DateTime = TimeZoneInfo.ConvertTimeFromUtc(DateAdd(DateInterval.Minute, 0, _value.ToUniversalTime), timezone1).ToUniversalTime
-
-        Return timezone_Date
+        Dim targetZone As TimeZoneInfo = TimeZoneInfo.FindSystemTimeZoneById(my_TimeZoneCode)
+        Return TimeZoneInfo.ConvertTimeFromUtc(DateAdd(DateInterval.Minute, 0, _value.ToUniversalTime), targetZone).ToUniversalTime
     End Function
 End Class
 
@@ -147,10 +141,10 @@ Public Class SharedFunctions
         Dim rect As Rectangle = New Rectangle(0, 0, bmp.Width, bmp.Height)
         Dim _BG As SolidBrush = New SolidBrush(_BGColor)
         grp.FillRectangle(_BG, New RectangleF(0, 0, bmp.Width, bmp.Height))
-        Dim fmdl As Font = New Font("Arial", 8, FontStyle.Bold)
-        grp.DrawString(Text, fmdl, _SB, rect, stringFormat)
+        Dim boxFont As Font = New Font("Arial", 8, FontStyle.Bold)
+        grp.DrawString(Text, boxFont, _SB, rect, stringFormat)
         grp.Dispose()
-        fmdl.Dispose()
+        boxFont.Dispose()
         stringFormat.Dispose()
         _SB.Dispose()
         _BG.Dispose()
@@ -269,11 +263,11 @@ Public Class CryptoZ
         Catch
             MessageBox.Show("Settings were downloaded incorrectly, the software will shutdown in attempt to repair them.", "Dispatcher", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Dim folder As New DirectoryInfo(My.Application.Info.DirectoryPath)
-            For Each line As FileInfo In folder.GetFiles("*.xml")
-                line.Delete()
+            For Each cacheFile As FileInfo In folder.GetFiles("*.xml")
+                cacheFile.Delete()
             Next
-            For Each line As FileInfo In folder.GetFiles("*.xmlE")
-                line.Delete()
+            For Each cacheFile As FileInfo In folder.GetFiles("*.xmlE")
+                cacheFile.Delete()
             Next
             Application.Exit()
             Return Nothing
